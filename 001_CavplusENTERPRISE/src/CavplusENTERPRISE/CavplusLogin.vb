@@ -47,7 +47,7 @@ Public Class CavplusLogin
                     Dim LicMngType As Boolean = False
 
                     Try
-                        If My.Computer.Network.Ping("172.16.8.200") Then
+                        If My.Computer.Network.Ping(My.Settings.CavplusE_LicenseServer_1) Then
                             MsgBox("SOLVANEX Automation - License by SERVER ...", MsgBoxStyle.Information, "CavplusEVO Info ...")
                             LicMngType = True
                         End If
@@ -55,7 +55,7 @@ Public Class CavplusLogin
                     End Try
 
                     Try
-                        If Not LicMngType AndAlso My.Computer.Network.Ping("172.21.8.70") Then
+                        If Not LicMngType AndAlso My.Computer.Network.Ping(My.Settings.CavplusE_LicenseServer_2) Then
                             MsgBox("SOLVANEX Thailand - License by SERVER ...", MsgBoxStyle.Information, "CavplusEVO Info ...")
                             LicMngType = True
                         End If
@@ -63,7 +63,7 @@ Public Class CavplusLogin
                     End Try
 
                     Try
-                        If Not LicMngType AndAlso My.Computer.Network.Ping("172.17.8.177") Then
+                        If Not LicMngType AndAlso My.Computer.Network.Ping(My.Settings.CavplusE_LicenseServer_3) Then
                             MsgBox("SOLVANEX - License by SERVER.1 ...", MsgBoxStyle.Information, "CavplusEVO Info ...")
                             LicMngType = True
                         End If
@@ -71,7 +71,7 @@ Public Class CavplusLogin
                     End Try
 
                     Try
-                        If Not LicMngType AndAlso My.Computer.Network.Ping("172.17.8.70") Then
+                        If Not LicMngType AndAlso My.Computer.Network.Ping(My.Settings.CavplusE_LicenseServer_4) Then
                             MsgBox("SOLVANEX - License by SERVER.2 ...", MsgBoxStyle.Information, "CavplusEVO Info ...")
                             LicMngType = True
                         End If

@@ -68,6 +68,85 @@ End Class
 
 Public Class Users_Management
 
+    Public Shared Sub CreateUsersDB(ByVal Project_Db_Path As String,
+                                    ByVal Project_Db_Name As String)
+
+        Try
+
+            ' ***************************************************
+            ' Create the Users Database with its USERS table
+            Dim Users_Cn As New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True;")
+            Users_Cn.Open()
+
+            Dim Users_Cmd As SQLiteCommand = Users_Cn.CreateCommand
+            Users_Cmd.CommandText = "CREATE TABLE [USERS](
+                                        [ID] Integer PRIMARY KEY ASC AUTOINCREMENT Not NULL UNIQUE,
+                                        [ID_TIMESTAMP] TIMESTAMP Default CURRENT_TIMESTAMP,
+                                        [NAME] VARCHAR(250),
+                                        [SURNAME] VARCHAR(250),
+                                        [EMAIL] VARCHAR(250),
+                                        [USERNAME] VARCHAR(250) Not NULL UNIQUE,
+                                        [PASSWORD] VARCHAR(250) Not NULL,
+                                        [USER_SOLVANEX] BOOLEAN Default 0,
+                                        [USER_ADMINISTRATOR] BOOLEAN Default 0,
+                                        [USER_VIEWER] BOOLEAN Default 0,
+                                        [USER_LIMITED_PROJECT] BOOLEAN Default 0,
+                                        [SOLVANEX_DEPARTMENT] VARCHAR(250),
+                                        [SOLVANEX_OFFICE] VARCHAR(250),
+                                        [SUPPLIER_DEPARTMENT] VARCHAR(250),
+                                        [PROJECT_ACCESSIBLE] VARCHAR(2000),
+                                        [NOTE] VARCHAR(2000));"
+            Users_Cmd.ExecuteNonQuery()
+
+            Users_Cn.Close()
+            Users_Cn.Dispose()
+
+        Catch ex As Exception
+
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
+
+        End Try
+
+    End Sub
+
+    Public Shared Sub UsersListUpdate(ByVal Project_Db_Path As String,
+                                      ByVal Project_Db_Name As String)
+
+        Try
+
+            ' ***************************************************
+            ' Add the initial users (plain text; UsersEncrypt encrypts them):
+            ' the administrator and the Windows user, who must change the default password
+            Dim Users_Cn As New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";New=False;foreign keys=True;Version=3;")
+            Users_Cn.Open()
+
+            Dim Users_List As New List(Of String()) From {
+                New String() {"ADMIN", "CE2020", "1"},
+                New String() {Environment.UserName, "SOLVANEX", "0"}}
+
+            For Each Users_Item As String() In Users_List
+                Dim Users_Cmd As SQLiteCommand = Users_Cn.CreateCommand
+                Users_Cmd.CommandText = "INSERT OR IGNORE INTO USERS (NAME, SURNAME, EMAIL, USERNAME, PASSWORD, USER_ADMINISTRATOR) VALUES (@NAME, @SURNAME, @EMAIL, @USERNAME, @PASSWORD, @USER_ADMINISTRATOR);"
+                Users_Cmd.Parameters.AddWithValue("@NAME", Users_Item(0))
+                Users_Cmd.Parameters.AddWithValue("@SURNAME", "")
+                Users_Cmd.Parameters.AddWithValue("@EMAIL", "")
+                Users_Cmd.Parameters.AddWithValue("@USERNAME", Users_Item(0))
+                Users_Cmd.Parameters.AddWithValue("@PASSWORD", Users_Item(1))
+                Users_Cmd.Parameters.AddWithValue("@USER_ADMINISTRATOR", Users_Item(2) = "1")
+                Users_Cmd.ExecuteNonQuery()
+            Next
+
+            Users_Cn.Close()
+            Users_Cn.Dispose()
+
+        Catch ex As Exception
+
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
+
+        End Try
+
+    End Sub
+
     Public Shared Sub UsersEncrypt(ByVal Project_Db_Path As String,
                                     ByVal Project_Db_Name As String,
                                     ByVal Project_Db_UsersCryptKey As String)

@@ -1,0 +1,159 @@
+Imports System.IO
+Imports System.Threading
+Imports System.Data.SQLite
+Imports CavplusENTERPRISE
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' What every test needs: a UI thread, an answer for the program's message boxes, a fresh user folder
+' and project, and a user signed in the way CavplusLogin.OK_Click does after its licence block.
+Public Module TestSupport
+
+    ' Messages shown while the current test ran (text of each box that was answered).
+    Public ReadOnly Messages As New List(Of String)
+    ' Answers given to Yes/No boxes, in order; when empty, a box is answered with its default button.
+    Public ReadOnly Answers As New Queue(Of DialogResult)
+    ' Text typed into InputBox prompts, in order.
+    Public ReadOnly Inputs As New Queue(Of String)
+    ' Files chosen in open/save dialogs, in order.
+    Public ReadOnly Files As New Queue(Of String)
+
+    Private ReadOnly Gate As New Object
+
+    ' Runs a test body on its own STA thread with a message loop; boxes and dialogs are answered.
+    Public Sub OnUi(body As Action)
+        SyncLock Gate
+            Messages.Clear()
+            Dim failure As Exception = Nothing
+            Dim t As New Thread(Sub()
+                                    Dim timer As New System.Windows.Forms.Timer With {.Interval = 150}
+                                    AddHandler timer.Tick, AddressOf AnswerDialogs
+                                    timer.Start()
+                                    Try
+                                        body()
+                                    Catch ex As Exception
+                                        failure = ex
+                                    Finally
+                                        timer.Stop()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                            f.Dispose()
+                                        Next
+                                    End Try
+                                End Sub)
+            t.SetApartmentState(ApartmentState.STA)
+            t.Start()
+            If Not t.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("UI test did not end")
+            If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        End SyncLock
+    End Sub
+
+    ' Lets the message loop run for a while (events, timers, dialogs).
+    Public Sub Pump(Optional ms As Integer = 300)
+        Dim until As Date = Date.Now.AddMilliseconds(ms)
+        While Date.Now < until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+    End Sub
+
+    Private Sub AnswerDialogs(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            Dim kind As String = f.GetType().FullName
+            If kind.Contains("MessageBox") Then
+                Messages.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & f.Text)
+                Dim answer As DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+                Dim button As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = answer)
+                If button Is Nothing Then button = f.Controls.OfType(Of Button).First()
+                button.PerformClick()
+            ElseIf kind.Contains("InputBox") OrElse kind.EndsWith("VBInputBox") Then
+                Dim box As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault()
+                If box IsNot Nothing Then box.Text = If(Inputs.Count > 0, Inputs.Dequeue(), "")
+                f.DialogResult = DialogResult.OK
+            ElseIf kind.Contains("FileDialog") OrElse kind.Contains("FolderBrowser") Then
+                Dim box As TextBox = f.Controls.Cast(Of Control).SelectMany(Function(c) AllControls(c)).OfType(Of TextBox).FirstOrDefault()
+                Dim combo As ComboBox = f.Controls.Cast(Of Control).SelectMany(Function(c) AllControls(c)).OfType(Of ComboBox).FirstOrDefault(Function(c) c.Visible AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                Dim target As Control = If(CType(combo, Control), box)
+                If target IsNot Nothing AndAlso Files.Count > 0 Then target.Text = Files.Dequeue()
+                Dim ok As Button = f.Controls.Cast(Of Control).SelectMany(Function(c) AllControls(c)).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Contains("Open") OrElse b.Text.Contains("Save") OrElse b.Text.Contains("OK"))
+                If ok IsNot Nothing Then ok.PerformClick()
+            End If
+        Next
+    End Sub
+
+    Private Iterator Function AllControls(c As Control) As IEnumerable(Of Control)
+        Yield c
+        For Each child As Control In c.Controls
+            For Each x In AllControls(child)
+                Yield x
+            Next
+        Next
+    End Function
+
+    ' A new, empty home for the program's per-user files, as CavplusLogin.VerifyCeConfigFolder lays it out.
+    Public Function NewUserFolder() As String
+        Dim root As String = Path.Combine(Path.GetTempPath(), "cetest_" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Dim folder As String = root & "/Cavplus Enterprise"
+        For Each part In {"", "/Config_Grid", "/Config_Report", "/Config_CeUser"}
+            Directory.CreateDirectory(folder & part)
+        Next
+        Dim s = My.MySettings.Default
+        s.User_MYDOCUMENT_FOLDER = folder
+        s.User_MYDOCUMENT_XMLGRID_FOLDER = folder & "/Config_Grid"
+        s.User_MYDOCUMENT_XMLREPORT_FOLDER = folder & "/Config_Report"
+        s.User_MYDOCUMENT_DBUSERS_FOLDER = folder & "/Config_CeUser"
+        s.LorsaNor_StrConn = "Data Source=" & s.User_MYDOCUMENT_DBUSERS_FOLDER & "/CE.Users.db;New=False;foreign keys=True;Version=3;"
+        Return folder
+    End Function
+
+    ' Signs a user in as CavplusLogin.OK_Click does after its licence block: the users db is made when missing,
+    ' the USERS row found by the encrypted name and password fills My.Settings.User_*. Returns False on no match.
+    Public Function SignIn(user As String, password As String) As Boolean
+        Dim s = My.MySettings.Default
+        If s.User_MYDOCUMENT_DBUSERS_FOLDER Is Nothing Then NewUserFolder()
+        s.User_SOLVANEX = False : s.User_ADMIN = False : s.User_VIEWER = False
+        If Not File.Exists(s.User_MYDOCUMENT_DBUSERS_FOLDER & "/CE.Users.db") Then
+            Users_Management.CreateUsersDB(s.User_MYDOCUMENT_DBUSERS_FOLDER, "CE.Users.db")
+            Users_Management.UsersListUpdate(s.User_MYDOCUMENT_DBUSERS_FOLDER, "CE.Users.db")
+            Users_Management.UsersEncrypt(s.User_MYDOCUMENT_DBUSERS_FOLDER, "CE.Users.db", s.CavplusE_CryptoKEY)
+        End If
+        Using connection As New SQLiteConnection(s.LorsaNor_StrConn)
+            connection.Open()
+            Dim adapter As New SQLiteDataAdapter("SELECT * FROM USERS WHERE USERNAME LIKE @USERNAME AND PASSWORD LIKE @PASSWORD;", connection)
+            adapter.SelectCommand.Parameters.AddWithValue("@USERNAME", Crypto_Management.Encrypt(user, s.CavplusE_CryptoKEY))
+            adapter.SelectCommand.Parameters.AddWithValue("@PASSWORD", Crypto_Management.Encrypt(password, s.CavplusE_CryptoKEY))
+            Dim users As New DataTable
+            adapter.Fill(users)
+            If users.Rows.Count = 0 Then Return False
+            Dim row As DataRow = users.Rows(0)
+            s.User_NAME = row("USERNAME") : s.User_PASS = row("PASSWORD") : s.User_EMAIL = row("EMAIL")
+            If Not IsDBNull(row("USER_SOLVANEX")) Then s.User_SOLVANEX = row("USER_SOLVANEX")
+            If Not IsDBNull(row("USER_ADMINISTRATOR")) Then s.User_ADMIN = row("USER_ADMINISTRATOR")
+            If Not IsDBNull(row("USER_VIEWER")) Then s.User_VIEWER = row("USER_VIEWER")
+            If Not IsDBNull(row("USER_LIMITED_PROJECT")) Then s.USER_LIMITED_PROJECT = row("USER_LIMITED_PROJECT")
+            If Not IsDBNull(row("SOLVANEX_DEPARTMENT")) Then s.User_SOLVANEX_DEPARTMENT = row("SOLVANEX_DEPARTMENT")
+            If Not IsDBNull(row("PROJECT_ACCESSIBLE")) Then s.User_PROJECT_ACCESSIBLE = row("PROJECT_ACCESSIBLE")
+        End Using
+        Return True
+    End Function
+
+    ' Runs a private or Friend handler of a form the way its control's event would.
+    Public Sub Click(target As Object, handler As String)
+        Dim m = target.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
+        If m Is Nothing Then Throw New MissingMethodException(target.GetType().Name, handler)
+        m.Invoke(target, New Object() {target, EventArgs.Empty})
+        Pump()
+    End Sub
+
+    ' Rows of a query on an SQLite file.
+    Public Function Query(dbFile As String, sql As String) As DataTable
+        Using c As New SQLiteConnection("Data Source=" & dbFile & ";Version=3;New=False;")
+            c.Open()
+            Dim t As New DataTable
+            Using a As New SQLiteDataAdapter(sql, c)
+                a.Fill(t)
+            End Using
+            Return t
+        End Using
+    End Function
+
+End Module
