@@ -60,7 +60,8 @@ Public Module TestSupport
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             Dim kind As String = f.GetType().FullName
             If kind.Contains("MessageBox") Then
-                Messages.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & f.Text)
+                Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                Messages.Add(If(text Is Nothing, "", CStr(text.GetValue(f))) & " | " & f.Text)
                 Dim answer As DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
                 Dim button As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = answer)
                 If button Is Nothing Then button = f.Controls.OfType(Of Button).First()
@@ -89,10 +90,11 @@ Public Module TestSupport
         Next
     End Function
 
-    ' A new, empty home for the program's per-user files, as CavplusLogin.VerifyCeConfigFolder lays it out.
+    ' A new, empty folder for the program's per-user files, where CavplusLogin.VerifyCeConfigFolder lays it out
+    ' (tests/run points HOME at a temporary folder).
     Public Function NewUserFolder() As String
-        Dim root As String = Path.Combine(Path.GetTempPath(), "cetest_" & Guid.NewGuid().ToString("N").Substring(0, 8))
-        Dim folder As String = root & "/Cavplus Enterprise"
+        Dim folder As String = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "/Cavplus Enterprise"
+        If Directory.Exists(folder) Then Directory.Delete(folder, True)
         For Each part In {"", "/Config_Grid", "/Config_Report", "/Config_CeUser"}
             Directory.CreateDirectory(folder & part)
         Next
@@ -133,7 +135,18 @@ Public Module TestSupport
             If Not IsDBNull(row("SOLVANEX_DEPARTMENT")) Then s.User_SOLVANEX_DEPARTMENT = row("SOLVANEX_DEPARTMENT")
             If Not IsDBNull(row("PROJECT_ACCESSIBLE")) Then s.User_PROJECT_ACCESSIBLE = row("PROJECT_ACCESSIBLE")
         End Using
+        PdfFontResolver.Register()
         Return True
+    End Function
+
+    ' Signs in as the administrator of a new install and opens the main window, as the login does.
+    Public Function OpenMainWindow() As CavplusE
+        NewUserFolder()
+        If Not SignIn("ADMIN", "CE2020") Then Throw New Exception("ADMIN could not sign in")
+        Dim main As CavplusE = My.MyProject.Forms.CavplusE
+        main.Show()
+        Pump()
+        Return main
     End Function
 
     ' Runs a private or Friend handler of a form the way its control's event would.

@@ -338,7 +338,6 @@ Public Class CavplusAccountLogged
             Dim output = New PdfDocument()
             '-------------------------------------------------------------------------------------------------------------
             output.Info.Title = "Cavplus Enterprise" & " - " & String.Format("Version {0}", My.Application.Info.Version.ToString()) & " - " & "www.solvanex.example"
-            output.SecuritySettings.PermitAccessibilityExtractContent = False
             output.SecuritySettings.PermitAnnotations = False
             output.SecuritySettings.PermitAssembleDocument = False
             output.SecuritySettings.PermitExtractContent = False
@@ -357,24 +356,24 @@ Public Class CavplusAccountLogged
             Dim penBlue As New System.Drawing.Pen(Color.Blue, 2)
             Dim penLineBlue As New System.Drawing.Pen(Color.Blue, 1)
             Dim penRed As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(255, 0, 0), 1)
-            Dim penGreen As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green), 1)
+            Dim penGreen As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim penBlack As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(0, 0, 0), 1)
             ' Create a font
-            Dim CE_Font_FNormal As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim CE_Font_FBold As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim CE_Font_Normal As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim CE_FontC_Normal As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-            Dim CE_FontC_Bold As XFont = New XFont("Arial", 8, XFontStyle.Bold)
-            Dim CE_Font9_Normal As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-            Dim CE_Font9_Bold As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-            Dim CE_Font10_Normal As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-            Dim CE_Font10_Bold As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-            Dim CE_Font12_Bold As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-            Dim CE_Font14_Bold As XFont = New XFont("Arial", 14, XFontStyle.Bold)
-            Dim CE_Font20_Bold As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-            Dim CE_Font20_Italic As XFont = New XFont("Arial", 20, XFontStyle.BoldItalic)
-            Dim CE_Font30_Bold As XFont = New XFont("Arial", 30, XFontStyle.Bold)
-            Dim CE_FontBackground As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+            Dim CE_Font_FNormal As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim CE_Font_FBold As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim CE_Font_Normal As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim CE_FontC_Normal As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim CE_FontC_Bold As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim CE_Font9_Normal As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim CE_Font9_Bold As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim CE_Font10_Normal As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim CE_Font10_Bold As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim CE_Font12_Bold As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim CE_Font14_Bold As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim CE_Font20_Bold As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim CE_Font20_Italic As XFont = New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+            Dim CE_Font30_Bold As XFont = New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim CE_FontBackground As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
             '----------------------------------
             Dim myNow As Date = Date.Now
             xgrCE_DocPDF.DrawString("©" & " " & myNow.Year.ToString & " - " & "SOLVANEX & C. Officine Meccaniche S.p.A.", CE_FontC_Bold, XBrushes.Black, 30, page.Height.Point - 25, XStringFormats.Default)

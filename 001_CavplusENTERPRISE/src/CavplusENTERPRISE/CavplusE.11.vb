@@ -106,7 +106,7 @@ Partial Public Class CavplusE
             Dim sqlitecmd As SQLiteCommand
             sqlitecmd = sqliteDBcon.CreateCommand()
 
-            For RND = 0 To Tmp_Printing_DS.Tables("Tmp_Printing_1").Rows.Count - 1
+            For RND As Integer = 0 To Tmp_Printing_DS.Tables("Tmp_Printing_1").Rows.Count - 1
 
                 Dim Rotte_FILLING_Perce_double As Double = 0
 

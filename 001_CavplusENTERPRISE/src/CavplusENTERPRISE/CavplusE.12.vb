@@ -368,8 +368,8 @@ Partial Public Class CavplusE
             Clipboard.Clear()
             ' The result replaces the clipboard content, and the message below shows the same
             ' text.
-            Clipboard.SetText(CavplusE_Cry.Crypto_Management.Encrypt(data, key))
-            MsgBox("String successfully encrypted: '" & CavplusE_Cry.Crypto_Management.Encrypt(data, key) & "' & Copy to clipboard!", vbInformation + vbOKOnly, "Cavplus Enterprise info ...")
+            Clipboard.SetText(Crypto_Management.Encrypt(data, key))
+            MsgBox("String successfully encrypted: '" & Crypto_Management.Encrypt(data, key) & "' & Copy to clipboard!", vbInformation + vbOKOnly, "Cavplus Enterprise info ...")
 
         Catch ex As Exception
 
@@ -399,8 +399,8 @@ Partial Public Class CavplusE
             ' clipboard is cleared.
             If data = vbNullString Then Exit Sub
             Clipboard.Clear()
-            Clipboard.SetText(CavplusE_Cry.Crypto_Management.Decrypt(data, key))
-            MsgBox("String successfully decrypted: '" & CavplusE_Cry.Crypto_Management.Decrypt(data, key) & "' & Copy to clipboard!", vbInformation + vbOKOnly, "Cavplus Enterprise info ...")
+            Clipboard.SetText(Crypto_Management.Decrypt(data, key))
+            MsgBox("String successfully decrypted: '" & Crypto_Management.Decrypt(data, key) & "' & Copy to clipboard!", vbInformation + vbOKOnly, "Cavplus Enterprise info ...")
 
         Catch ex As Exception
 

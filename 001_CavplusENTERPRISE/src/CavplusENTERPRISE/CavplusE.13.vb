@@ -42,7 +42,6 @@ Partial Public Class CavplusE
             'Permessi di solo lettura.
             document.SecuritySettings.OwnerPassword = "OWNER_PASSWORD"
             ' Don't let people change the document
-            document.SecuritySettings.PermitAccessibilityExtractContent = False
             document.SecuritySettings.PermitAnnotations = False
             document.SecuritySettings.PermitAssembleDocument = False
             document.SecuritySettings.PermitExtractContent = False
@@ -70,31 +69,31 @@ Partial Public Class CavplusE
             Dim blackPen As New System.Drawing.Pen(Color.Yellow, 1)
             Dim bluePen As New System.Drawing.Pen(Color.Blue, 2)
             Dim bluePen1 As New System.Drawing.Pen(Color.Blue, 1)
-            Dim redPen As New System.Drawing.Pen(Color.Black, 1)
-            Dim boldBlackPen As New System.Drawing.Pen(Color.Black, 2)
+            Dim redPen As New XPen(XColors.Black, 1)
+            Dim boldBlackPen As New XPen(XColors.Black, 2)
             'Fine creazione penne
 
             Dim pdfredPen As New XPen(XColor.FromArgb(255, 0, 0), 1)
-            Dim pdfredPennaV As New XPen(XColor.FromArgb(System.Drawing.Color.Green), 1)
+            Dim pdfredPennaV As New XPen(XColor.FromArgb(System.Drawing.Color.Green.ToArgb()), 1)
             Dim pdfgreyPen As New XPen(XColor.FromArgb(255, 0, 0), 1)
             'Fine creazione penne per disegno PDF
 
             'Creazione Fonts
-            Dim font As New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim fontsmallbold As New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim fontsmallbold8 As New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim smallFont As New XFont("Arial", 8, XFontStyle.Regular)
-            Dim smallFontBold As New XFont("Arial", 8, XFontStyle.Bold)
-            Dim normalbaseFont As New XFont("Arial", 9, XFontStyle.Regular)
-            Dim normalbaseBoldFont As New XFont("Arial", 9, XFontStyle.Bold)
-            Dim normalFont As New XFont("Arial", 10, XFontStyle.Regular)
-            Dim normalBoldFont As New XFont("Arial", 10, XFontStyle.Bold)
-            Dim headerFont As New XFont("Arial", 12, XFontStyle.Bold)
-            Dim bigFont As New XFont("Arial", 14, XFontStyle.Bold)
-            Dim biggerFont As New XFont("Arial", 20, XFontStyle.Bold)
-            Dim biggerFontItalico As New XFont("Arial", 20, XFontStyle.BoldItalic)
-            Dim ginormousFont As New XFont("Arial", 30, XFontStyle.Bold)
-            Dim superHUGEfont As New XFont("Arial", 40, XFontStyle.Bold)
+            Dim font As New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim fontsmallbold As New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim fontsmallbold8 As New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim smallFont As New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim smallFontBold As New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim normalbaseFont As New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim normalbaseBoldFont As New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim normalFont As New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim normalBoldFont As New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim headerFont As New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim bigFont As New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim biggerFont As New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim biggerFontItalico As New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+            Dim ginormousFont As New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim superHUGEfont As New XFont("Arial", 40, XFontStyleEx.Bold)
 
 
             ' The time is read once, so every page and the CSV show the same year.

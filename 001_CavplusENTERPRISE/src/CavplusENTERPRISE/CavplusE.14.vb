@@ -341,7 +341,7 @@ Partial Public Class CavplusE
 
                 Me.loadDocument = loadDocument
 
-                Dim filenamepart As String = New IO.FileInfo(fullFileName_Renamed).Name
+                Dim filenamepart As String = New System.IO.FileInfo(fullFileName_Renamed).Name
 
                 Me.label = New C1.Win.Ribbon.RibbonLabel(filenamepart)
 
@@ -370,7 +370,7 @@ Partial Public Class CavplusE
         ''' and a full path to the same file match as one entry.
         ''' </summary>
         Public Sub Update(filename As String)
-            Dim fullFileName As String = New IO.FileInfo(filename).FullName
+            Dim fullFileName As String = New System.IO.FileInfo(filename).FullName
 
             Dim index As Integer = Me.IndexOf(fullFileName)
 

@@ -93,7 +93,7 @@ Partial Public Class CavplusE
                     Dim bCreateDB As Boolean = False
                     ' Button2 is the default, so pressing Enter keeps the existing print database
                     ' unchanged. Only an explicit Yes rebuilds it.
-                    If IO.File.Exists(My.Settings.User_MYDOCUMENT_FOLDER & "\" & mySQLresult & " (Table of Cable & Interconnection).cavdb") Then
+                    If System.IO.File.Exists(My.Settings.User_MYDOCUMENT_FOLDER & "\" & mySQLresult & " (Table of Cable & Interconnection).cavdb") Then
                         Dim result = MessageBox.Show("The print database exists already." & vbNewLine & "Do you want to recreate ?", "Cavplus Enterprise info ...", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
 
                         If result = DialogResult.Yes Then
@@ -125,7 +125,7 @@ Partial Public Class CavplusE
                         Dim myTmpSql As String = Nothing
                         ' Attaching the temp copy as PRINT_DB lets each INSERT ... SELECT move
                         ' rows between the two files on one connection.
-                        myTmpSql = "ATTACH DATABASE [" & IO.Path.GetTempPath & "\Tmpdoc_tci_ce.tmp] AS PRINT_DB;"
+                        myTmpSql = "ATTACH DATABASE [" & System.IO.Path.GetTempPath & "\Tmpdoc_tci_ce.tmp] AS PRINT_DB;"
                         Tmp_cmd.CommandText = myTmpSql
                         Tmp_cmd.ExecuteNonQuery()
 
@@ -469,7 +469,7 @@ Partial Public Class CavplusE
                         .DefaultExt = "pdf",
                         .FileName = System.IO.Path.GetFileNameWithoutExtension(My.Settings.CavplusE_PrjDB_Name) & "_Planning",
                         .Title = "Cavplus project",
-                        .Filter = IO.Path.GetFileNameWithoutExtension(My.Settings.CavplusE_PrjDB_Name) & "_Planning (*.csv)|*.csv",
+                        .Filter = System.IO.Path.GetFileNameWithoutExtension(My.Settings.CavplusE_PrjDB_Name) & "_Planning (*.csv)|*.csv",
                         .FilterIndex = 1,
                         .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.Desktop
                     }

@@ -32,7 +32,6 @@ Partial Public Class CavplusE
             ' permission flags below are enforced. The result allows printing and form filling but
             ' denies copying, assembly, annotation and modification.
             CavplusE_Report.SecuritySettings.OwnerPassword = "OWNER_PASSWORD_PLACEHOLDER"
-            CavplusE_Report.SecuritySettings.PermitAccessibilityExtractContent = False
             CavplusE_Report.SecuritySettings.PermitAnnotations = False
             CavplusE_Report.SecuritySettings.PermitAssembleDocument = False
             CavplusE_Report.SecuritySettings.PermitExtractContent = False
@@ -49,29 +48,29 @@ Partial Public Class CavplusE
             Dim Giallo As System.Drawing.Pen = New System.Drawing.Pen(Color.Yellow, 1)
             Dim BluSpesso As System.Drawing.Pen = New System.Drawing.Pen(Color.Blue, 2)
             Dim BluSottile As System.Drawing.Pen = New System.Drawing.Pen(Color.Blue, 1)
-            Dim NeroSottile As System.Drawing.Pen = New System.Drawing.Pen(Color.Black, 1)
-            Dim NeroSpesso As System.Drawing.Pen = New System.Drawing.Pen(Color.Black, 2)
+            Dim NeroSottile As XPen = New XPen(XColors.Black, 1)
+            Dim NeroSpesso As XPen = New XPen(XColors.Black, 2)
             '-------------------------------------------------------------------------------------------------------------------------------------------
 
             Dim RossoXX As PdfSharp.Drawing.XPen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(255, 0, 0), 1)
-            Dim VerdeXX As PdfSharp.Drawing.XPen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green), 1)
+            Dim VerdeXX As PdfSharp.Drawing.XPen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim NeroXX As PdfSharp.Drawing.XPen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(255, 0, 0), 1)
             '------------------------------------------------------------------------------------------------------------------------------------------
-            Dim FontRegular7 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontBold7 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontRegular8 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 8, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontRegular8B As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontBold8B As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontRegular9 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontBold9 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontRegular10 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontBold10 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontBold12 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontBold14 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 14, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontBold20 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontRegular20 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyle.BoldItalic)
-            Dim FontBold30 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 30, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontBold40 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 40, PdfSharp.Drawing.XFontStyle.Bold)
+            Dim FontRegular7 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontBold7 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontRegular8 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 8, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontRegular8B As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontBold8B As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontRegular9 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontBold9 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontRegular10 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontBold10 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontBold12 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontBold14 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 14, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontBold20 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontRegular20 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyleEx.BoldItalic)
+            Dim FontBold30 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 30, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontBold40 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 40, PdfSharp.Drawing.XFontStyleEx.Bold)
 
 
             '---------------------------------------------------------------------------------------------------------------------------------------------

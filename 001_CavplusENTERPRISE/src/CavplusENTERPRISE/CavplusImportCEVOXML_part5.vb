@@ -23,7 +23,7 @@ Partial Public Class CavplusImportCEVOXML
     End Function
 
     ' renders a numeric value as an SQL number literal; any other text is placed inside an SQL string literal
-    Private Shared Function SQLnumber(value As String) As String
+    Private Shared Function SQLnumberOrText(value As String) As String
         Dim number As Decimal
         ' Float allows a sign, a decimal point, an exponent and surrounding blanks, but not
         ' thousands separators. Examples: "8" gives 8, " -2.5 " gives -2.5, "1e3" gives 1000, and
@@ -163,12 +163,12 @@ Partial Public Class CavplusImportCEVOXML
                 ' INSERT records
 
                 Dim SQLstring As String = Nothing
-                ' Only ROUTE_DIMENSION goes through SQLnumber and may be emitted unquoted. Every
+                ' Only ROUTE_DIMENSION goes through SQLnumberOrText and may be emitted unquoted. Every
                 ' other value is a quoted text literal, GROUP_FAVOURITE included, so "false" is
                 ' written as 'false'.
                 SQLstring = "INSERT INTO " & tableNAME & " (ROUTE_CODE, ROUTE_DIMENSION, ROUTE_TYPE, ROUTE_DESCRIPTION_1, ROUTE_DESCRIPTION_2, ROUTE_DESCRIPTION_3, GROUP_ROUTE, GROUP_FAVOURITE) " &
                             "VALUES ('" & SQLescape(ROUTECODE) & "'," &
-                                        SQLnumber(ROUTEDIMENSION) & ",'" &
+                                        SQLnumberOrText(ROUTEDIMENSION) & ",'" &
                                         SQLescape(ROUTETYPE) & "','" &
                                         SQLescape(ROUTEDESCRIPTION1) & "','" &
                                         SQLescape(ROUTEDESCRIPTION2) & "','" &
@@ -417,8 +417,8 @@ Partial Public Class CavplusImportCEVOXML
                 If Page1_Number = "" Then Page1_Number = "0"
                 ' The "" test also matches Nothing under VB string comparison, so an empty
                 ' NUMERO_PAGINA1 is written as the number 0 rather than the text ''. A non-numeric
-                ' value still reaches the SQL, as a quoted literal from SQLnumber.
-                Page1_Number = SQLnumber(Page1_Number)
+                ' value still reaches the SQL, as a quoted literal from SQLnumberOrText.
+                Page1_Number = SQLnumberOrText(Page1_Number)
 
                 Dim tableNAME As String = "HEADING_TABLE_CABLE"
 
@@ -695,7 +695,7 @@ Partial Public Class CavplusImportCEVOXML
 
                 ' check for missing values ....
                 If Page1_Number = "" Then Page1_Number = "0"
-                Page1_Number = SQLnumber(Page1_Number)
+                Page1_Number = SQLnumberOrText(Page1_Number)
 
 
                 Dim tableNAME As String = "HEADING_TABLE_INTERCONNECTION"

@@ -1,5 +1,5 @@
 Imports System.Data.SQLite
-Imports CavplusE_Cry.Crypto_Management
+Imports CavplusENTERPRISE.Crypto_Management
 
 Namespace CavplusENTERPRISE
 ''' <summary>

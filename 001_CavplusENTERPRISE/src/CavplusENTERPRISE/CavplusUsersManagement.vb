@@ -253,7 +253,6 @@ Public Class CavplusUsersManagement
             ' Create a new PDF document
             Dim document As New PdfDocument
             document.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString()) & " - www.solvanex.com"
-            document.SecuritySettings.PermitAccessibilityExtractContent = False
             document.SecuritySettings.PermitAnnotations = False
             document.SecuritySettings.PermitAssembleDocument = False
             document.SecuritySettings.PermitExtractContent = False
@@ -285,26 +284,26 @@ Public Class CavplusUsersManagement
 
             'Cavalnet collor
             Dim PenRed As XPen = New XPen(XColor.FromArgb(255, 0, 0), 1)
-            Dim PenGreen As XPen = New XPen(XColor.FromArgb(Color.Green), 1)
+            Dim PenGreen As XPen = New XPen(XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim PenBlack As XPen = New XPen(XColor.FromArgb(0, 0, 0), 1)
 
-            Dim CavalnetFontNormalTitlet As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim CavalnetFontNormalTitletBold As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim CavalnetFontNormal As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim CavalnetFontNormalB As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-            Dim CavalnetFontNormalBold As XFont = New XFont("Arial", 8, XFontStyle.Bold)
+            Dim CavalnetFontNormalTitlet As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim CavalnetFontNormalTitletBold As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim CavalnetFontNormal As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim CavalnetFontNormalB As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim CavalnetFontNormalBold As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
 
-            Dim CavalnetFontB10 As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-            Dim CavalnetFontB10Bold As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-            Dim CavalnetFont10 As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-            Dim CavalnetFont10BOLD As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-            Dim CavalnetFont12BOLD As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-            Dim CavalnetFont14Bold As XFont = New XFont("Arial", 14, XFontStyle.Bold)
+            Dim CavalnetFontB10 As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim CavalnetFontB10Bold As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim CavalnetFont10 As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim CavalnetFont10BOLD As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim CavalnetFont12BOLD As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim CavalnetFont14Bold As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
 
-            Dim CavalnetFont20Bold As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-            Dim CavalnetFont20BI As XFont = New XFont("Arial", 20, XFontStyle.BoldItalic)
-            Dim CavalnetFont30Bold As XFont = New XFont("Arial", 30, XFontStyle.Bold)
-            Dim DeviceFontDrawTextBold As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+            Dim CavalnetFont20Bold As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim CavalnetFont20BI As XFont = New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+            Dim CavalnetFont30Bold As XFont = New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim DeviceFontDrawTextBold As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
 
             Dim datetimeCurrent As Date = System.DateTime.Now
 

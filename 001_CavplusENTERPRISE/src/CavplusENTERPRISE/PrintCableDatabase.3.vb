@@ -22,7 +22,6 @@ Partial Public Class PrintCableDatabase
             Dim document As PdfDocument = New PdfDocument
             document.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString) & " - www.maker.example"
 
-            document.SecuritySettings.PermitAccessibilityExtractContent = False
             document.SecuritySettings.PermitAnnotations = False
             document.SecuritySettings.PermitAssembleDocument = False
             document.SecuritySettings.PermitExtractContent = False
@@ -44,25 +43,25 @@ Partial Public Class PrintCableDatabase
             Dim CustomPen3 As New Pen(Color.Blue, 1)
 
             Dim Red As New XPen(XColor.FromArgb(255, 0, 0), 1)          'rosso
-            Dim Green As New XPen(XColor.FromArgb(Color.Green), 1)      'green
+            Dim Green As New XPen(XColor.FromArgb(Color.Green.ToArgb()), 1)      'green
             Dim Black As New XPen(XColor.FromArgb(0, 0, 0), 1)          'nero
 
             'definisce alcuni formati carattere nestandard
-            Dim FontDescriptionDS_6 As New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim FontDescriptionDS_6b As New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim FontDescriptionDS_7 As New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim FontDescriptionDS_1 As New XFont("Arial", 8, XFontStyle.Regular)
-            Dim FontDescriptionDS_2b As New XFont("Arial", 8, XFontStyle.Bold)
-            Dim FontDescriptionDS_2 As New XFont("Arial", 9, XFontStyle.Regular)
-            Dim FontDescriptionDS_3 As New XFont("Arial", 9, XFontStyle.Bold)
-            Dim FontDescriptionDS_4 As New XFont("Arial", 10, XFontStyle.Regular)
-            Dim FontDescriptionDS_5 As New XFont("Arial", 10, XFontStyle.Bold)
-            Dim FontDescriptionDS_5b As New XFont("Arial", 12, XFontStyle.Bold)
-            Dim FontDescriptionDS_5c As New XFont("Arial", 14, XFontStyle.Bold)
-            Dim FontDescriptionDS_5e As New XFont("Arial", 20, XFontStyle.Bold)
-            Dim FontDescriptionDS_5f As New XFont("Arial", 20, XFontStyle.BoldItalic)
-            Dim FontDescriptionDS_1b As New XFont("Arial", 30, XFontStyle.Bold)
-            Dim FontDescriptionDS_1d As New XFont("Arial", 40, XFontStyle.Bold)
+            Dim FontDescriptionDS_6 As New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim FontDescriptionDS_6b As New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim FontDescriptionDS_7 As New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim FontDescriptionDS_1 As New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim FontDescriptionDS_2b As New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim FontDescriptionDS_2 As New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim FontDescriptionDS_3 As New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim FontDescriptionDS_4 As New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim FontDescriptionDS_5 As New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim FontDescriptionDS_5b As New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim FontDescriptionDS_5c As New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim FontDescriptionDS_5e As New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim FontDescriptionDS_5f As New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+            Dim FontDescriptionDS_1b As New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim FontDescriptionDS_1d As New XFont("Arial", 40, XFontStyleEx.Bold)
 
 
             'copyright

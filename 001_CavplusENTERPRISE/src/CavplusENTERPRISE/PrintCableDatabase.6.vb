@@ -54,7 +54,6 @@ Partial Public Class PrintCableDatabase
                 Pdfdocument.SecuritySettings.OwnerPassword = "<PDF_OWNER_PASSWORD>"
                 ' Printing and form filling stay allowed. Copying, annotating, reassembling and
                 ' editing are refused by viewers that honour the PDF permissions.
-                Pdfdocument.SecuritySettings.PermitAccessibilityExtractContent = False
                 Pdfdocument.SecuritySettings.PermitAnnotations = False
                 Pdfdocument.SecuritySettings.PermitAssembleDocument = False
                 Pdfdocument.SecuritySettings.PermitExtractContent = False
@@ -75,27 +74,27 @@ Partial Public Class PrintCableDatabase
                 Dim penYellowGuide As Pen = New Pen(Color.Yellow, 1)
                 Dim penBlueGuide As Pen = New Pen(Color.Blue, 2)
                 Dim penBlue As Pen = New Pen(Color.Blue, 1)
-                Dim penBlack1 As Pen = New Pen(Color.Black, 1)
-                Dim penBlack2 As Pen = New Pen(Color.Black, 2)
+                Dim penBlack1 As XPen = New XPen(XColors.Black, 1)
+                Dim penBlack2 As XPen = New XPen(XColors.Black, 2)
                 Dim xpenRed As XPen = New XPen(XColor.FromArgb(255, 0, 0), 1)
-                Dim xpenGreed As XPen = New XPen(XColor.FromArgb(Color.Green), 1)
+                Dim xpenGreed As XPen = New XPen(XColor.FromArgb(Color.Green.ToArgb()), 1)
                 Dim penredth As XPen = New XPen(XColor.FromArgb(255, 0, 0), 1)
 
-                Dim xfontArial7 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-                Dim xfontArial7Bold As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-                Dim xfontArial8 As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-                Dim xfontArial8R As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-                Dim xfontArial8B As XFont = New XFont("Arial", 8, XFontStyle.Bold)
-                Dim xfontArial9R As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-                Dim xfontArial9B As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-                Dim xfontArial10R As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-                Dim xfontArial10B As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-                Dim xfontArial12B As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-                Dim xfontArial14B As XFont = New XFont("Arial", 14, XFontStyle.Bold)
-                Dim xfontArial20B As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-                Dim xfontArial20BU As XFont = New XFont("Arial", 20, XFontStyle.Bold Or XFontStyle.Italic)
-                Dim xfontArial30B As XFont = New XFont("Arial", 30, XFontStyle.Bold)
-                Dim xfontArial40B As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+                Dim xfontArial7 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+                Dim xfontArial7Bold As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+                Dim xfontArial8 As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+                Dim xfontArial8R As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+                Dim xfontArial8B As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
+                Dim xfontArial9R As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+                Dim xfontArial9B As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+                Dim xfontArial10R As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+                Dim xfontArial10B As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+                Dim xfontArial12B As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+                Dim xfontArial14B As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
+                Dim xfontArial20B As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+                Dim xfontArial20BU As XFont = New XFont("Arial", 20, XFontStyleEx.Bold Or XFontStyleEx.Italic)
+                Dim xfontArial30B As XFont = New XFont("Arial", 30, XFontStyleEx.Bold)
+                Dim xfontArial40B As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
 
                 Dim oggidata As Date = Date.Now
 

@@ -41,7 +41,6 @@ Partial Public Class PrintCableDatabase
                 ' Printing and form filling stay allowed, while copying, annotating, assembling
                 ' and modifying are turned off. These flags are applied together with the owner
                 ' password set above.
-                document.SecuritySettings.PermitAccessibilityExtractContent = False
                 document.SecuritySettings.PermitAnnotations = False
                 document.SecuritySettings.PermitAssembleDocument = False
                 document.SecuritySettings.PermitExtractContent = False
@@ -56,26 +55,26 @@ Partial Public Class PrintCableDatabase
                 Dim PenBITMAPLine As New System.Drawing.Pen(System.Drawing.Color.Yellow, 1)
                 Dim PenBITMAPLine2 As New System.Drawing.Pen(System.Drawing.Color.Blue, 2)
                 Dim PenBITMAPLine3 As New System.Drawing.Pen(System.Drawing.Color.Blue, 1)
-                Dim PenBITMAPLine4 As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
-                Dim PenBITMAPLine5 As New System.Drawing.Pen(System.Drawing.Color.Black, 2)
+                Dim PenBITMAPLine4 As New XPen(XColors.Black, 1)
+                Dim PenBITMAPLine5 As New XPen(XColors.Black, 2)
                 Dim CE_PenRosso As New PdfSharp.Drawing.XPen(XColor.FromArgb(255, 0, 0), 1)
-                Dim CE_PenVerde As New PdfSharp.Drawing.XPen(XColor.FromArgb(System.Drawing.Color.Green), 1)
+                Dim CE_PenVerde As New PdfSharp.Drawing.XPen(XColor.FromArgb(System.Drawing.Color.Green.ToArgb()), 1)
                 Dim CE_PenRosso3 As New PdfSharp.Drawing.XPen(XColor.FromArgb(255, 0, 0), 1)
-                Dim Font5 As New XFont("Arial Narrow", 7, XFontStyle.Regular)
-                Dim Font5B As New XFont("Arial Narrow", 7, XFontStyle.Bold)
-                Dim Font6 As New XFont("Arial Narrow", 8, XFontStyle.Regular)
-                Dim Font7 As New XFont("Arial", 8, XFontStyle.Regular)
-                Dim Font7B As New XFont("Arial", 8, XFontStyle.Bold)
-                Dim Font7C As New XFont("Arial", 9, XFontStyle.Regular)
-                Dim Font7CB As New XFont("Arial", 9, XFontStyle.Bold)
-                Dim Font7D As New XFont("Arial", 10, XFontStyle.Regular)
-                Dim Font7DB As New XFont("Arial", 10, XFontStyle.Bold)
-                Dim Font7E As New XFont("Arial", 12, XFontStyle.Bold)
-                Dim Font8 As New XFont("Arial", 14, XFontStyle.Bold)
-                Dim Font9 As New XFont("Arial", 20, XFontStyle.Bold)
-                Dim Font9I As New XFont("Arial", 20, XFontStyle.BoldItalic)
-                Dim Font9NU As New XFont("Arial", 30, XFontStyle.Bold)
-                Dim Font9NU_LOGO As New XFont("Arial", 40, XFontStyle.Bold)
+                Dim Font5 As New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+                Dim Font5B As New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+                Dim Font6 As New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+                Dim Font7 As New XFont("Arial", 8, XFontStyleEx.Regular)
+                Dim Font7B As New XFont("Arial", 8, XFontStyleEx.Bold)
+                Dim Font7C As New XFont("Arial", 9, XFontStyleEx.Regular)
+                Dim Font7CB As New XFont("Arial", 9, XFontStyleEx.Bold)
+                Dim Font7D As New XFont("Arial", 10, XFontStyleEx.Regular)
+                Dim Font7DB As New XFont("Arial", 10, XFontStyleEx.Bold)
+                Dim Font7E As New XFont("Arial", 12, XFontStyleEx.Bold)
+                Dim Font8 As New XFont("Arial", 14, XFontStyleEx.Bold)
+                Dim Font9 As New XFont("Arial", 20, XFontStyleEx.Bold)
+                Dim Font9I As New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+                Dim Font9NU As New XFont("Arial", 30, XFontStyleEx.Bold)
+                Dim Font9NU_LOGO As New XFont("Arial", 40, XFontStyleEx.Bold)
                 Dim CurrentDate As DateTime = DateTime.Now
                 ' The footer sits 25 pt above the bottom edge. The grey watermark is drawn before
                 ' any row, so the row text is painted over it.

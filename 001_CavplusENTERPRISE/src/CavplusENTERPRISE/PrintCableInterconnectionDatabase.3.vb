@@ -22,7 +22,6 @@ Partial Public Class PrintCableInterconnectionDatabase
             Dim count_page As Integer = 1
             Dim oPDF As New PdfDocument
             oPDF.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString) & " - www.solvanex.com"
-            oPDF.SecuritySettings.PermitAccessibilityExtractContent = False
             oPDF.SecuritySettings.PermitAnnotations = False
             oPDF.SecuritySettings.PermitAssembleDocument = False
             oPDF.SecuritySettings.PermitExtractContent = False
@@ -42,25 +41,25 @@ Partial Public Class PrintCableInterconnectionDatabase
             Dim Color_BLUE = New System.Drawing.Pen(Color.Blue, 2)
             Dim Color_BLUE_small = New System.Drawing.Pen(Color.Blue, 1)
             Dim Color_red = New PdfSharp.Drawing.XPen(XColor.FromArgb(255, 0, 0), 1)
-            Dim color_green = New PdfSharp.Drawing.XPen(XColor.FromArgb(Color.Green), 1)
+            Dim color_green = New PdfSharp.Drawing.XPen(XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim Black_small = New PdfSharp.Drawing.XPen(XColor.FromArgb(0, 0, 0), 1)
 
             'Font
-            Dim Font10 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim Font10bold As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim Font11 As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim Font12 As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-            Dim Font12bold As XFont = New XFont("Arial", 8, XFontStyle.Bold)
-            Dim Font13 As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-            Dim Font13bold As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-            Dim Font14 As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-            Dim Font14bold As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-            Dim Font16bold As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-            Dim Font18bold As XFont = New XFont("Arial", 14, XFontStyle.Bold)
-            Dim Font20bold As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-            Dim Font20boldItalic As XFont = New XFont("Arial", 20, XFontStyle.BoldItalic)
-            Dim Font30 As XFont = New XFont("Arial", 30, XFontStyle.Bold)
-            Dim Font40 As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+            Dim Font10 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim Font10bold As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim Font11 As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim Font12 As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim Font12bold As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim Font13 As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim Font13bold As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim Font14 As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim Font14bold As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim Font16bold As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim Font18bold As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim Font20bold As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim Font20boldItalic As XFont = New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+            Dim Font30 As XFont = New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim Font40 As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
 
             Dim Data_Corrente As DateTime = DateTime.Now()
 

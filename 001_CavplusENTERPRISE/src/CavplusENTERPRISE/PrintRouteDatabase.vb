@@ -344,7 +344,6 @@ Public Class PrintRouteDatabase
             Dim Pgn_Number As Integer = 1
             Dim document As New PdfDocument()
             document.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString) & " - www.solvanex.example"
-            document.SecuritySettings.PermitAccessibilityExtractContent = False
             document.SecuritySettings.PermitAnnotations = False
             document.SecuritySettings.PermitAssembleDocument = False
             document.SecuritySettings.PermitExtractContent = False
@@ -361,24 +360,24 @@ Public Class PrintRouteDatabase
             Dim Sfondo_Testo As Drawing.Pen = New Drawing.Pen(Drawing.Color.Blue, 2)
             Dim Cornice1 As Drawing.Pen = New Drawing.Pen(Drawing.Color.Blue, 1)
             Dim Shape_1 As XPen = New XPen(XColor.FromArgb(255, 0, 0), 1)
-            Dim Shape_2 As XPen = New XPen(XColor.FromArgb(Drawing.Color.Green), 1)
+            Dim Shape_2 As XPen = New XPen(XColor.FromArgb(Drawing.Color.Green.ToArgb()), 1)
             Dim tratto As XPen
             tratto = New XPen(XColor.FromArgb(0, 0, 0), 1)
-            Dim font_8 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim font_9 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim font_10 As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim font_11 As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-            Dim font_11G As XFont = New XFont("Arial", 8, XFontStyle.Bold)
-            Dim font_12 As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-            Dim font_12G As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-            Dim font_13 As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-            Dim font_13G As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-            Dim font_14 As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-            Dim font_14G As XFont = New XFont("Arial", 14, XFontStyle.Bold)
-            Dim font_18G As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-            Dim font_18GSIG As XFont = New XFont("Arial", 20, XFontStyle.Italic Or XFontStyle.Bold)
-            Dim font_24G As XFont = New XFont("Arial", 30, XFontStyle.Bold)
-            Dim font_30G As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+            Dim font_8 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim font_9 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim font_10 As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim font_11 As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim font_11G As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim font_12 As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim font_12G As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim font_13 As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim font_13G As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim font_14 As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim font_14G As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim font_18G As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim font_18GSIG As XFont = New XFont("Arial", 20, XFontStyleEx.Italic Or XFontStyleEx.Bold)
+            Dim font_24G As XFont = New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim font_30G As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
             '
             Dim oggi As Date = Date.Now
             gfx.DrawString("© " & oggi.Year.ToString & " - SOLVANEX Engineering Group", font_11G, XBrushes.Black, 30, page.Height.Point - 25, XStringFormats.Default)

@@ -273,7 +273,6 @@ Partial Public Class ProjectCable
             pdfDoc.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString) & " - www.solvanex.example"
             ' Printing, including full-quality printing, and form filling are permitted. Content
             ' extraction, accessibility extraction, assembling, annotating and modifying are not.
-            pdfDoc.SecuritySettings.PermitAccessibilityExtractContent = False
             pdfDoc.SecuritySettings.PermitAnnotations = False
             pdfDoc.SecuritySettings.PermitAssembleDocument = False
             pdfDoc.SecuritySettings.PermitExtractContent = False
@@ -290,23 +289,23 @@ Partial Public Class ProjectCable
             Dim penBlue2 As New Pen(Color.Blue, 2)
             Dim penBlue As New Pen(Color.Blue, 1)
             Dim penRed_PDF As New XPen(XColor.FromArgb(255, 0, 0), 1.0)
-            Dim penGreen_PDF As New XPen(XColor.FromArgb(Color.Green), 1.0)
+            Dim penGreen_PDF As New XPen(XColor.FromArgb(Color.Green.ToArgb()), 1.0)
             Dim penBlack_PDF As New XPen(XColor.FromArgb(0, 0, 0), 1.0)
-            Dim fontarial_Data_PDF As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim fontarial_Title_PDF As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim fontarial8 As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim fontarial10 As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-            Dim fontarial10_PDF_Bold As XFont = New XFont("Arial", 8, XFontStyle.Bold)
-            Dim fontarial12_PDF As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-            Dim fontarial12_PDF_Bold As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-            Dim fontarial14_PDF As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-            Dim fontarial14_PDF_Bold As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-            Dim fontarial16_PDF_Bold As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-            Dim fontarial20_PDF_Bold As XFont = New XFont("Arial", 14, XFontStyle.Bold)
-            Dim fontarial26_PDF_Bold As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-            Dim fontarial26Italic_PDF As XFont = New XFont("Arial", 20, XFontStyle.BoldItalic)
-            Dim fontarial30_PDF_Bold As XFont = New XFont("Arial", 30, XFontStyle.Bold)
-            Dim fontarial40_PDF_Bold As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+            Dim fontarial_Data_PDF As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim fontarial_Title_PDF As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim fontarial8 As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim fontarial10 As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim fontarial10_PDF_Bold As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim fontarial12_PDF As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim fontarial12_PDF_Bold As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim fontarial14_PDF As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim fontarial14_PDF_Bold As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim fontarial16_PDF_Bold As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim fontarial20_PDF_Bold As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim fontarial26_PDF_Bold As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim fontarial26Italic_PDF As XFont = New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+            Dim fontarial30_PDF_Bold As XFont = New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim fontarial40_PDF_Bold As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
 
             Dim now As DateTime = DateTime.Now()
             gfxPDF.DrawString("© " & now.Year.ToString & " - SOLVANEX & C. Officine Meccaniche S.p.A.", fontarial10_PDF_Bold, XBrushes.Black, 30, pdfPage.Height.Point - 25,

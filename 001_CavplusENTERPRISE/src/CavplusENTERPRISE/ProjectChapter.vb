@@ -353,7 +353,6 @@ Public Class ProjectChapter
             '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             PrintingPDFDoc.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString()) & " - www.solvanex.example"
             '''''''''''''''''''''''''''''''''''''''''''''
-            PrintingPDFDoc.SecuritySettings.PermitAccessibilityExtractContent = False
             PrintingPDFDoc.SecuritySettings.PermitAnnotations = False
             PrintingPDFDoc.SecuritySettings.PermitAssembleDocument = False
             PrintingPDFDoc.SecuritySettings.PermitExtractContent = False
@@ -373,24 +372,24 @@ Public Class ProjectChapter
             Dim egdiBlue2 As New Pen(Color.Blue, 2)
             Dim egdiBlue05 As New Pen(Color.Blue, 1)
             Dim PdfXpRed = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(255, 0, 0), 1.0)
-            Dim PdfXpGreen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green), 1.0)
+            Dim PdfXpGreen = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green.ToArgb()), 1.0)
             Dim PdfXpBlack05 = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(0, 0, 0), 1.0)
             '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-            Dim PdfText07 As New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim PdfText07B As New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim PdfText08 As New PdfSharp.Drawing.XFont("Arial Narrow", 8, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim PdfText08Nar As New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim PdfText08BNar As New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim PdfText09 As New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim PdfText09B As New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim PdfText10 As New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim PdfText10B As New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim PdfText12B As New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim PdfText14B As New PdfSharp.Drawing.XFont("Arial", 14, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim PdfText20B As New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim PdfText20BI As New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyle.BoldItalic)
-            Dim PdfText30B As New PdfSharp.Drawing.XFont("Arial", 30, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim PdfText40B As New PdfSharp.Drawing.XFont("Arial", 40, PdfSharp.Drawing.XFontStyle.Bold)
+            Dim PdfText07 As New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim PdfText07B As New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim PdfText08 As New PdfSharp.Drawing.XFont("Arial Narrow", 8, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim PdfText08Nar As New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim PdfText08BNar As New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim PdfText09 As New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim PdfText09B As New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim PdfText10 As New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim PdfText10B As New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim PdfText12B As New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim PdfText14B As New PdfSharp.Drawing.XFont("Arial", 14, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim PdfText20B As New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim PdfText20BI As New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyleEx.BoldItalic)
+            Dim PdfText30B As New PdfSharp.Drawing.XFont("Arial", 30, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim PdfText40B As New PdfSharp.Drawing.XFont("Arial", 40, PdfSharp.Drawing.XFontStyleEx.Bold)
             '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             Dim CopyrightDate As DateTime = DateTime.Now
 

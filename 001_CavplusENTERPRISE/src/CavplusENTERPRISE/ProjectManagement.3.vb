@@ -434,7 +434,6 @@ Partial Public Class ProjectManagement
             Dim document As PdfDocument = New PdfDocument
             document.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString) & " - www.solvanex.example"
 
-            document.SecuritySettings.PermitAccessibilityExtractContent = False
             document.SecuritySettings.PermitAnnotations = False
             document.SecuritySettings.PermitAssembleDocument = False
             document.SecuritySettings.PermitExtractContent = False
@@ -453,24 +452,24 @@ Partial Public Class ProjectManagement
             Dim myPen3 As New Pen(Color.Blue, 1.0F)
 
             Dim pen As XPen = New XPen(XColor.FromArgb(255, 0, 0), 1)
-            Dim penGREEN As XPen = New XPen(XColor.FromArgb(Color.Green), 1)
+            Dim penGREEN As XPen = New XPen(XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim penGRAY1 As XPen = New XPen(XColor.FromArgb(0, 0, 0), 1)
 
-            Dim font7 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim font7B As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim font8 As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim font82 As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-            Dim font8BIO As XFont = New XFont("Arial", 8, XFontStyle.Bold)
-            Dim font9 As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-            Dim fontBIO9 As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-            Dim font10 As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-            Dim fontBIO10 As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-            Dim fontBIO12 As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-            Dim fontBIO14 As XFont = New XFont("Arial", 14, XFontStyle.Bold)
-            Dim fontBIO20 As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-            Dim fontBIO20CORS As XFont = New XFont("Arial", 20, XFontStyle.BoldItalic)
-            Dim fontBIO30 As XFont = New XFont("Arial", 30, XFontStyle.Bold)
-            Dim fontBIO40GRIGIO As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+            Dim font7 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim font7B As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim font8 As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim font82 As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim font8BIO As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim font9 As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim fontBIO9 As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim font10 As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim fontBIO10 As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim fontBIO12 As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim fontBIO14 As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim fontBIO20 As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim fontBIO20CORS As XFont = New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+            Dim fontBIO30 As XFont = New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim fontBIO40GRIGIO As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
             Dim data As DateTime
             data = DateTime.Now
 

@@ -393,7 +393,6 @@ Public Class ProjectReferenceDrawing
 
             document.Info.Title = "Cavplus Enterprise - " + String.Format("Version {0}", My.Application.Info.Version.ToString) + " - www.company.example"
 
-            document.SecuritySettings.PermitAccessibilityExtractContent = False
             document.SecuritySettings.PermitAnnotations = False
             document.SecuritySettings.PermitAssembleDocument = False
             document.SecuritySettings.PermitExtractContent = False
@@ -413,33 +412,33 @@ Public Class ProjectReferenceDrawing
             Dim pen_Blue_fine As New Pen(Color.Blue, 1)
 
             Dim pen_Red As New XPen(XColor.FromArgb(255, 0, 0), 1)
-            Dim pen_Green As New XPen(XColor.FromArgb(Color.Green), 1)
+            Dim pen_Green As New XPen(XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim pen_Black As New XPen(XColor.FromArgb(0, 0, 0), 1)
 
-            Dim font_Arial_Narrow As New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim font_Bold_Arial_Narrow As New XFont("Arial Narrow", 7, XFontStyle.Bold)
+            Dim font_Arial_Narrow As New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim font_Bold_Arial_Narrow As New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
 
-            Dim font_Arial_Narrow_8 As New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim font_Arial As New XFont("Arial", 8, XFontStyle.Regular)
+            Dim font_Arial_Narrow_8 As New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim font_Arial As New XFont("Arial", 8, XFontStyleEx.Regular)
 
-            Dim font_Bold_Arial__8 As New XFont("Arial", 8, XFontStyle.Bold)
+            Dim font_Bold_Arial__8 As New XFont("Arial", 8, XFontStyleEx.Bold)
 
-            Dim font_Arial_9 As New XFont("Arial", 9, XFontStyle.Regular)
-            Dim font_Bold_Arial_9 As New XFont("Arial", 9, XFontStyle.Bold)
+            Dim font_Arial_9 As New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim font_Bold_Arial_9 As New XFont("Arial", 9, XFontStyleEx.Bold)
 
-            Dim font_Arial_10 As New XFont("Arial", 10, XFontStyle.Regular)
-            Dim font_Bold_Arial_10 As New XFont("Arial", 10, XFontStyle.Bold)
+            Dim font_Arial_10 As New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim font_Bold_Arial_10 As New XFont("Arial", 10, XFontStyleEx.Bold)
 
-            Dim font_Bold_Arial_12 As New XFont("Arial", 12, XFontStyle.Bold)
+            Dim font_Bold_Arial_12 As New XFont("Arial", 12, XFontStyleEx.Bold)
 
-            Dim font_Bold_Arial_14 As New XFont("Arial", 14, XFontStyle.Bold)
+            Dim font_Bold_Arial_14 As New XFont("Arial", 14, XFontStyleEx.Bold)
 
-            Dim font_Bold_Arial_20 As New XFont("Arial", 20, XFontStyle.Bold)
-            Dim font_Arial_20Italic As New XFont("Arial", 20, XFontStyle.BoldItalic)
+            Dim font_Bold_Arial_20 As New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim font_Arial_20Italic As New XFont("Arial", 20, XFontStyleEx.BoldItalic)
 
-            Dim font_Bold_Arial_30 As New XFont("Arial", 30, XFontStyle.Bold)
+            Dim font_Bold_Arial_30 As New XFont("Arial", 30, XFontStyleEx.Bold)
 
-            Dim font_Bold_Arial_40 As New XFont("Arial", 40, XFontStyle.Bold)
+            Dim font_Bold_Arial_40 As New XFont("Arial", 40, XFontStyleEx.Bold)
 
             Dim time As DateTime = DateTime.Now
             gfx.DrawString("© " + time.Year.ToString + " - Example Engineering Ltd.", font_Bold_Arial__8, XBrushes.Black, 30, page.Height.Point - 25, XStringFormats.Default)

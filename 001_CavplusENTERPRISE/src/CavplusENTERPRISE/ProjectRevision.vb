@@ -412,7 +412,6 @@ Public Class ProjectRevision
 
             Dim CE_Doc As New PdfSharp.Pdf.PdfDocument
             CE_Doc.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString) & " - www.northwind-engineering.example"
-            CE_Doc.SecuritySettings.PermitAccessibilityExtractContent = False
             CE_Doc.SecuritySettings.PermitAnnotations = False
             CE_Doc.SecuritySettings.PermitAssembleDocument = False
             CE_Doc.SecuritySettings.PermitExtractContent = False       '.... Provides only the option to copy the content out of the document.
@@ -434,25 +433,25 @@ Public Class ProjectRevision
             Dim CE_BluPesante As New Pen(Color.Blue, 2)
             Dim CE_BluSottile As New Pen(Color.Blue, 1)
             Dim CE_PennaRossa As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(255, 0, 0), 1)
-            Dim CE_PennaVerde As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green), 1)
+            Dim CE_PennaVerde As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim CE_PennaNera As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(0, 0, 0), 1)
 
             '*** DEFINE SOME FONTS USED FOR DRAWING  ***
-            Dim CE_Font_7_normal As New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim CE_Font_7_bold As New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim CE_Font_8_normal_Narrow As New PdfSharp.Drawing.XFont("Arial Narrow", 8, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim CE_Font_8_normal_Arial As New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim CE_Font_8_bold_Arial As New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim CE_Font_9_normal As New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim CE_Font_9_bold As New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim CE_Font_10_normal As New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim CE_Font_10_bold As New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim CE_Font_12_normal As New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim CE_Font_14_bold As New PdfSharp.Drawing.XFont("Arial", 14, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim CE_Font_20_bold As New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim CE_Font_20_italic As New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyle.BoldItalic)
-            Dim CE_Font_30_bold As New PdfSharp.Drawing.XFont("Arial", 30, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim CE_Font_40_bold As New PdfSharp.Drawing.XFont("Arial", 40, PdfSharp.Drawing.XFontStyle.Bold)
+            Dim CE_Font_7_normal As New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim CE_Font_7_bold As New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim CE_Font_8_normal_Narrow As New PdfSharp.Drawing.XFont("Arial Narrow", 8, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim CE_Font_8_normal_Arial As New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim CE_Font_8_bold_Arial As New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim CE_Font_9_normal As New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim CE_Font_9_bold As New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim CE_Font_10_normal As New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim CE_Font_10_bold As New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim CE_Font_12_normal As New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim CE_Font_14_bold As New PdfSharp.Drawing.XFont("Arial", 14, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim CE_Font_20_bold As New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim CE_Font_20_italic As New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyleEx.BoldItalic)
+            Dim CE_Font_30_bold As New PdfSharp.Drawing.XFont("Arial", 30, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim CE_Font_40_bold As New PdfSharp.Drawing.XFont("Arial", 40, PdfSharp.Drawing.XFontStyleEx.Bold)
 
             '******************************
             '*** INSERIRE IL TESTO INIZIO
@@ -1077,7 +1076,7 @@ Public Class ProjectRevision
                     If String.IsNullOrEmpty(C1TrueDBGrid1.Columns("Drawn").Text.ToString) Then
                         C1TrueDBGrid1.EditActive = True
                         ' Fills an empty Drawn cell with the user name from settings, decrypted.
-                        C1TrueDBGrid1.Columns("Drawn").Text = CavplusE_Cry.Crypto_Management.Decrypt(My.Settings.User_NAME, My.Settings.CavplusE_CryptoKEY)
+                        C1TrueDBGrid1.Columns("Drawn").Text = Crypto_Management.Decrypt(My.Settings.User_NAME, My.Settings.CavplusE_CryptoKEY)
                     End If
                 End If
 
@@ -1136,7 +1135,7 @@ Public Class ProjectRevision
             If C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).Caption.ToString = "Drawn" Then
                 If String.IsNullOrEmpty(C1TrueDBGrid1.Columns("Drawn").Text.ToString) Then
                     C1TrueDBGrid1.EditActive = True
-                    C1TrueDBGrid1.Columns("Drawn").Text = CavplusE_Cry.Crypto_Management.Decrypt(My.Settings.User_NAME, My.Settings.CavplusE_CryptoKEY)
+                    C1TrueDBGrid1.Columns("Drawn").Text = Crypto_Management.Decrypt(My.Settings.User_NAME, My.Settings.CavplusE_CryptoKEY)
                 End If
             End If
 

@@ -339,7 +339,6 @@ Public Class ProjectRoute
 
             Dim document As PdfDocument = New PdfDocument
             document.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString) & " - " & "www.company.example"
-            document.SecuritySettings.PermitAccessibilityExtractContent = False
             document.SecuritySettings.PermitAnnotations = False
             document.SecuritySettings.PermitAssembleDocument = False
             document.SecuritySettings.PermitExtractContent = False
@@ -359,24 +358,24 @@ Public Class ProjectRoute
             Dim Obj_Linea_3 As Pen = New Pen(System.Drawing.Color.Blue, 1)
 
             Dim Xpen_Red As XPen = New XPen(XColor.FromArgb(255, 0, 0), 1)
-            Dim Xpen_Green As XPen = New XPen(XColor.FromArgb(System.Drawing.Color.Green), 1)
+            Dim Xpen_Green As XPen = New XPen(XColor.FromArgb(System.Drawing.Color.Green.ToArgb()), 1)
             Dim Xpen_Black As XPen = New XPen(XColor.FromArgb(0, 0, 0), 1)
 
-            Dim Normal_Font_Size_7 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim Bold_Font_Size_7 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim Normal_Font_Size_8_1 As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim Normal_Font_Size_8 As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-            Dim Bold_Font_Size_8 As XFont = New XFont("Arial", 8, XFontStyle.Bold)
-            Dim Normal_Font_Size_9 As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-            Dim Bold_Font_Size_9 As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-            Dim Normal_Font_Size_10 As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-            Dim Bold_Font_Size_10 As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-            Dim Bold_Font_Size_12 As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-            Dim Bold_Font_Size_14 As XFont = New XFont("Arial", 14, XFontStyle.Bold)
-            Dim Bold_Font_Size_20 As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-            Dim Bold_Italic_Font_Size_20 As XFont = New XFont("Arial", 20, XFontStyle.BoldItalic)
-            Dim Bold_Font_Size_30 As XFont = New XFont("Arial", 30, XFontStyle.Bold) 'Title 1
-            Dim Bold_Font_Size_40 As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+            Dim Normal_Font_Size_7 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim Bold_Font_Size_7 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim Normal_Font_Size_8_1 As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim Normal_Font_Size_8 As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim Bold_Font_Size_8 As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim Normal_Font_Size_9 As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim Bold_Font_Size_9 As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim Normal_Font_Size_10 As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim Bold_Font_Size_10 As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim Bold_Font_Size_12 As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim Bold_Font_Size_14 As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim Bold_Font_Size_20 As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim Bold_Italic_Font_Size_20 As XFont = New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+            Dim Bold_Font_Size_30 As XFont = New XFont("Arial", 30, XFontStyleEx.Bold) 'Title 1
+            Dim Bold_Font_Size_40 As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
 
             Dim TimeDateStamp As Date = Date.Now
 

@@ -36,8 +36,8 @@ Public Class SystemCable
             Me.Dock = DockStyle.None
             ' The size read before the Dock change is applied again, so the form keeps the
             ' dimensions it had at load.
-            Me.Size = New Drawing.Size(Largh, Altez)
-            Me.Location = New Drawing.Point(0, 0)
+            Me.Size = New System.Drawing.Size(Largh, Altez)
+            Me.Location = New System.Drawing.Point(0, 0)
 
             '@@ Esegue il caricamento dei dati
             '@@ Collegato l'Oggetto Binding al valore della propriet DataSource 
@@ -284,12 +284,11 @@ Public Class SystemCable
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
             ' The file sits next to the project database, named after it: Plant.db in C:\P gives
             ' C:\P\Plant.pdf, rewritten on every export.
-            Dim PdfFile As String = My.Settings.CavplusE_PrjDB_Path + "\" + IO.Path.GetFileNameWithoutExtension(My.Settings.CavplusE_PrjDB_Name) + ".pdf"
+            Dim PdfFile As String = My.Settings.CavplusE_PrjDB_Path + "\" + System.IO.Path.GetFileNameWithoutExtension(My.Settings.CavplusE_PrjDB_Name) + ".pdf"
             Dim CurrentPage As Integer = 1
             '@@ Crea il documento
             Dim PdfDocument As PdfDocument = New PdfDocument
             PdfDocument.Info.Title = "Cavplus Enterprise - " + String.Format("Version {0}", My.Application.Info.Version.ToString) + " - www.solvanex.com"
-            PdfDocument.SecuritySettings.PermitAccessibilityExtractContent = False
             PdfDocument.SecuritySettings.PermitAnnotations = False
             PdfDocument.SecuritySettings.PermitAssembleDocument = False
             PdfDocument.SecuritySettings.PermitExtractContent = False
@@ -309,23 +308,23 @@ Public Class SystemCable
             Dim BluPen2 As New Pen(Color.Blue, 2)
             Dim BluPen1 As New Pen(Color.Blue, 1)
             Dim RedPen1 As XPen = New XPen(XColor.FromArgb(255, 0, 0), 1)
-            Dim GreenPen1 As XPen = New XPen(XColor.FromArgb(Color.Green), 1)
+            Dim GreenPen1 As XPen = New XPen(XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim BlackPen1 As XPen = New XPen(XColor.FromArgb(0, 0, 0), 1)
-            Dim FontNorm8 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim FontHead8 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim FontHTime8 As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim FontHTime8bold As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-            Dim FontHTime8bold_bold As XFont = New XFont("Arial", 8, XFontStyle.Bold)
-            Dim FontNorm9 As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-            Dim FontHead9 As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-            Dim FontNorm10 As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-            Dim FontHead10 As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-            Dim FontHead12 As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-            Dim FontHead14 As XFont = New XFont("Arial", 14, XFontStyle.Bold)
-            Dim FontHead20 As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-            Dim FontItali20 As XFont = New XFont("Arial", 20, XFontStyle.BoldItalic)
-            Dim FontHead30 As XFont = New XFont("Arial", 30, XFontStyle.Bold)
-            Dim FontHead40 As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+            Dim FontNorm8 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim FontHead8 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim FontHTime8 As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim FontHTime8bold As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim FontHTime8bold_bold As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim FontNorm9 As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim FontHead9 As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim FontNorm10 As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim FontHead10 As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim FontHead12 As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim FontHead14 As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim FontHead20 As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim FontItali20 As XFont = New XFont("Arial", 20, XFontStyleEx.BoldItalic)
+            Dim FontHead30 As XFont = New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim FontHead40 As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
             '@@ Copyright
             Dim oDate As Date = Date.Now()
             GraphPDF.DrawString("© " + oDate.Year.ToString + " - SOLVANEX & C. Officine Meccaniche S.p.A.", FontHTime8bold_bold, XBrushes.Black, 30, PDFPage.Height.Point - 25, XStringFormats.Default)

@@ -273,7 +273,6 @@ Public Class SystemRoute
             Dim CE_PageNum As Integer = 1
             Dim pdfDoc As New PdfDocument()
             pdfDoc.Info.Title = "Cavplus Enterprise - " & String.Format("Version {0}", My.Application.Info.Version.ToString()) & " - www.solvanex.example"
-            pdfDoc.SecuritySettings.PermitAccessibilityExtractContent = False
             pdfDoc.SecuritySettings.PermitAnnotations = False
             pdfDoc.SecuritySettings.PermitAssembleDocument = False
             pdfDoc.SecuritySettings.PermitExtractContent = False
@@ -291,23 +290,23 @@ Public Class SystemRoute
             Dim pblue As New Pen(Color.Blue, 2)
             Dim pblue1 As New Pen(Color.Blue, 1)
             Dim pred As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(255, 0, 0), 1)
-            Dim pgreen1 As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green), 1)
+            Dim pgreen1 As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim pblack1 As New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(0, 0, 0), 1)
-            Dim FontPage As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontPageBld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim Font8 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 8, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontArial8 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontArial8Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontArial9 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontArial9Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontArial10 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyle.Regular)
-            Dim FontArial10Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontArial12Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontArial14Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 14, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontArial20Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontArial20BldItalic As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyle.BoldItalic)
-            Dim FontArial30Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 30, PdfSharp.Drawing.XFontStyle.Bold)
-            Dim FontArial40Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 40, PdfSharp.Drawing.XFontStyle.Bold)
+            Dim FontPage As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontPageBld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 7, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim Font8 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial Narrow", 8, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontArial8 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontArial8Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 8, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontArial9 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontArial9Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 9, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontArial10 As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyleEx.Regular)
+            Dim FontArial10Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 10, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontArial12Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontArial14Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 14, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontArial20Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontArial20BldItalic As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 20, PdfSharp.Drawing.XFontStyleEx.BoldItalic)
+            Dim FontArial30Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 30, PdfSharp.Drawing.XFontStyleEx.Bold)
+            Dim FontArial40Bld As PdfSharp.Drawing.XFont = New PdfSharp.Drawing.XFont("Arial", 40, PdfSharp.Drawing.XFontStyleEx.Bold)
             Dim DateLocal As DateTime = DateTime.Now
             GFX.DrawString("© " & DateLocal.Year.ToString & " - SOLVANEX & C. Officine Meccaniche S.p.A.", FontArial8Bld, XBrushes.Black,
                              30, pdfPage.Height.Point - 25, XStringFormats.Default)

@@ -339,7 +339,6 @@ Public Class SystemWire
             ' Create a new 'PDF' document
             Dim CESubProg_Pdf_MyDocument As New PdfDocument
             CESubProg_Pdf_MyDocument.Info.Title = "Cavplus Enterprise" & " - " & String.Format("Version {0}", My.Application.Info.Version.ToString) & " - " & "www.solvanex.com"
-            CESubProg_Pdf_MyDocument.SecuritySettings.PermitAccessibilityExtractContent = False
             CESubProg_Pdf_MyDocument.SecuritySettings.PermitAnnotations = False
             CESubProg_Pdf_MyDocument.SecuritySettings.PermitAssembleDocument = False
             CESubProg_Pdf_MyDocument.SecuritySettings.PermitExtractContent = False
@@ -358,24 +357,24 @@ Public Class SystemWire
             Dim CESubProg_WindowPen_2 As New Pen(Color.Blue, 2)
             Dim CESubProg_WindowPen_3 As New Pen(Color.Blue, 1)
             Dim CESubProgDrawPen_1 As New XPen(XColor.FromArgb(255, 0, 0), 1)
-            Dim CESubProgDrawPen_2 As New XPen(XColor.FromArgb(Color.Green), 1)
+            Dim CESubProgDrawPen_2 As New XPen(XColor.FromArgb(Color.Green.ToArgb()), 1)
             Dim CESubProgDrawPen_3 As New XPen(XColor.FromArgb(0, 0, 0), 1)
 
-            Dim CESubProgFont_1 As XFont = New XFont("Arial Narrow", 7, XFontStyle.Regular)
-            Dim CESubProgFont_1_b As XFont = New XFont("Arial Narrow", 7, XFontStyle.Bold)
-            Dim CESubProgFont_2 As XFont = New XFont("Arial Narrow", 8, XFontStyle.Regular)
-            Dim CESubProgFont_3 As XFont = New XFont("Arial", 8, XFontStyle.Regular)
-            Dim CESubProgFont_3_b As XFont = New XFont("Arial", 8, XFontStyle.Bold)
-            Dim CESubProgFont_4 As XFont = New XFont("Arial", 9, XFontStyle.Regular)
-            Dim CESubProgFont_4_b As XFont = New XFont("Arial", 9, XFontStyle.Bold)
-            Dim CESubProgFont_5 As XFont = New XFont("Arial", 10, XFontStyle.Regular)
-            Dim CESubProgFont_5_b As XFont = New XFont("Arial", 10, XFontStyle.Bold)
-            Dim CESubProgFont_6 As XFont = New XFont("Arial", 12, XFontStyle.Bold)
-            Dim CESubProgFont_7 As XFont = New XFont("Arial", 14, XFontStyle.Bold)
-            Dim CESubProgFont_8 As XFont = New XFont("Arial", 20, XFontStyle.Bold)
-            Dim CESubProgFont_8_b As XFont = New XFont("Arial", 20, XFontStyle.Bold Or XFontStyle.Italic)
-            Dim CESubProgFont_9 As XFont = New XFont("Arial", 30, XFontStyle.Bold)
-            Dim CESubProgFont_10 As XFont = New XFont("Arial", 40, XFontStyle.Bold)
+            Dim CESubProgFont_1 As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Regular)
+            Dim CESubProgFont_1_b As XFont = New XFont("Arial Narrow", 7, XFontStyleEx.Bold)
+            Dim CESubProgFont_2 As XFont = New XFont("Arial Narrow", 8, XFontStyleEx.Regular)
+            Dim CESubProgFont_3 As XFont = New XFont("Arial", 8, XFontStyleEx.Regular)
+            Dim CESubProgFont_3_b As XFont = New XFont("Arial", 8, XFontStyleEx.Bold)
+            Dim CESubProgFont_4 As XFont = New XFont("Arial", 9, XFontStyleEx.Regular)
+            Dim CESubProgFont_4_b As XFont = New XFont("Arial", 9, XFontStyleEx.Bold)
+            Dim CESubProgFont_5 As XFont = New XFont("Arial", 10, XFontStyleEx.Regular)
+            Dim CESubProgFont_5_b As XFont = New XFont("Arial", 10, XFontStyleEx.Bold)
+            Dim CESubProgFont_6 As XFont = New XFont("Arial", 12, XFontStyleEx.Bold)
+            Dim CESubProgFont_7 As XFont = New XFont("Arial", 14, XFontStyleEx.Bold)
+            Dim CESubProgFont_8 As XFont = New XFont("Arial", 20, XFontStyleEx.Bold)
+            Dim CESubProgFont_8_b As XFont = New XFont("Arial", 20, XFontStyleEx.Bold Or XFontStyleEx.Italic)
+            Dim CESubProgFont_9 As XFont = New XFont("Arial", 30, XFontStyleEx.Bold)
+            Dim CESubProgFont_10 As XFont = New XFont("Arial", 40, XFontStyleEx.Bold)
 
             Dim CESubProg_Now As DateTime = DateTime.Now
 

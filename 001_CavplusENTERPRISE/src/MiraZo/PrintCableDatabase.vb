@@ -11,15 +11,9 @@ Imports LorsaNor
 Imports System.Data.SQLite
 Imports PelrerioE_Cry
 
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 Partial Public Class PrintCableDatabase
     Inherits C1.Win.Ribbon.C1RibbonForm
-
-    Private CE_TableName As String
-    Private CE_VerifyNewRow As Boolean
-    Private CE_LastQuery As String
-    Private CE_CheckFirstRow As Integer
-    Private CE_CheckTimestamp As Date
 
 
 #Region "= Grid TableBase: editing Events ... ="
@@ -50,7 +44,7 @@ Partial Public Class PrintCableDatabase
             End If
 
             ' Aggiorno il dato ...
-            Dim conn As New SQLiteConnection(My.MySettings.Default.PelrerioE_PrintDB_StrConn)
+            Dim conn As New SQLiteConnection(My.MySettings.Default.CavplusE_PrintDB_StrConn)
             conn.Open()
             Dim command As SQLiteCommand = conn.CreateCommand
 
@@ -73,7 +67,7 @@ Partial Public Class PrintCableDatabase
             ' record to the project.
             CE_ValueColDataField = CE_ValueColDataField & "PROJECT_FRAMEWORK" & ", "
             CE_RecordValues = CE_RecordValues & "@pFramework, "
-            command.Parameters.AddWithValue("@pFramework", My.MySettings.Default.PelrerioE_PrjDB_Framework)
+            command.Parameters.AddWithValue("@pFramework", My.MySettings.Default.CavplusE_PrjDB_Framework)
 
             ' Cuts the trailing ", " from both lists. For example, "A, PROJECT_FRAMEWORK, "
             ' becomes "A, PROJECT_FRAMEWORK". This cannot underflow, because the framework entry
@@ -94,7 +88,7 @@ Partial Public Class PrintCableDatabase
 
             ' Copies the stored framework value into the grid row so the row matches what was
             ' written.
-            C1TrueDBGrid1.Columns("PROJECT_FRAMEWORK").Value = My.MySettings.Default.PelrerioE_PrjDB_Framework
+            C1TrueDBGrid1.Columns("PROJECT_FRAMEWORK").Value = My.MySettings.Default.CavplusE_PrjDB_Framework
 
             ' Clearing the flag limits an insert to one per arming, so a later update of the same
             ' row does not insert it again.
@@ -185,7 +179,7 @@ Partial Public Class PrintCableDatabase
         Try
             Dim DataWork As New System.Data.SQLite.SQLiteConnection()
 
-            DataWork.ConnectionString = My.MySettings.Default.PelrerioE_PrintDB_StrConn
+            DataWork.ConnectionString = My.MySettings.Default.CavplusE_PrintDB_StrConn
             DataWork.Open()
 
             Dim SelectQRY = CE_Sub_QRYString
@@ -283,7 +277,7 @@ Partial Public Class PrintCableDatabase
 
             If MsgBoxStyle = vbYes Then
 
-                Dim conn As New SQLiteConnection(My.MySettings.Default.PelrerioE_PrintDB_StrConn)
+                Dim conn As New SQLiteConnection(My.MySettings.Default.CavplusE_PrintDB_StrConn)
                 conn.Open()
                 Dim command As SQLiteCommand = conn.CreateCommand
 
@@ -332,7 +326,7 @@ Partial Public Class PrintCableDatabase
 
                     C1TrueDBGrid1.Row = 0
 
-                    Dim conn As New SQLiteConnection(My.MySettings.Default.PelrerioE_PrintDB_StrConn)
+                    Dim conn As New SQLiteConnection(My.MySettings.Default.CavplusE_PrintDB_StrConn)
                     conn.Open()
                     Dim command As SQLiteCommand = conn.CreateCommand
                     Dim CE_QueryUpdate As String
@@ -448,7 +442,7 @@ Partial Public Class PrintCableDatabase
                 Me.Cursor = Cursors.WaitCursor
                 ' Results are limited to the current project and sorted by the field being
                 ' searched.
-                CE_QRYString = "SELECT * FROM " & CE_TableName & " WHERE " & CE_FieldString_DataField & " LIKE " & "'" & CE_SQLRicerca & "'" & " AND PROJECT_FRAMEWORK" & " LIKE " & "'" & Replace(My.MySettings.Default.PelrerioE_PrjDB_Framework, "'", "''") & "'" & " ORDER BY " & CE_FieldString_DataField & "; "
+                CE_QRYString = "SELECT * FROM " & CE_TableName & " WHERE " & CE_FieldString_DataField & " LIKE " & "'" & CE_SQLRicerca & "'" & " AND PROJECT_FRAMEWORK" & " LIKE " & "'" & Replace(My.MySettings.Default.CavplusE_PrjDB_Framework, "'", "''") & "'" & " ORDER BY " & CE_FieldString_DataField & "; "
 
                 Load_DataBASE(CE_QRYString, CE_TableName)
             End If
@@ -473,7 +467,7 @@ Partial Public Class PrintCableDatabase
                         ' the clauses are joined by OR. With columns A, PROJECT_FRAMEWORK, C this
                         ' gives "(PROJECT_FRAMEWORK LIKE 'f' AND A LIKE 'p')  OR
                         ' (PROJECT_FRAMEWORK LIKE 'f' AND C LIKE 'p')".
-                        CE_QRYString = CE_QRYString & " (PROJECT_FRAMEWORK LIKE " & "'" & Replace(My.MySettings.Default.PelrerioE_PrjDB_Framework, "'", "''") & "'" & " AND " & C1TrueDBGrid1.Columns(iCol).DataField.ToString & " LIKE " & "'" & CE_SQLRicerca & "') "
+                        CE_QRYString = CE_QRYString & " (PROJECT_FRAMEWORK LIKE " & "'" & Replace(My.MySettings.Default.CavplusE_PrjDB_Framework, "'", "''") & "'" & " AND " & C1TrueDBGrid1.Columns(iCol).DataField.ToString & " LIKE " & "'" & CE_SQLRicerca & "') "
                         If iCol <> C1TrueDBGrid1.Columns.Count - 1 Then
                             CE_QRYString = CE_QRYString & " OR"
                         End If

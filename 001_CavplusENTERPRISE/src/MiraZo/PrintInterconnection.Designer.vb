@@ -1,4 +1,4 @@
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class PrintInterconnection
     Inherits C1.Win.Ribbon.C1RibbonForm

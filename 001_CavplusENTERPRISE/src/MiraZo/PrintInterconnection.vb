@@ -15,7 +15,7 @@ Imports MiraZo.CE_Various
 
 Imports System.Data.SQLite
 
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 ''' <summary>
 ''' Print-preview form that loads a report template and fills its main report and subreports from
 ''' the SQLite file, adding logos and a note text.
@@ -278,7 +278,7 @@ Public Class PrintInterconnection
             Dim Tmp_MiraZoIsOpen As Boolean = False
 
             For CountPos As Integer = 0 To System.Windows.Forms.Application.OpenForms.Count - 1
-                If System.Windows.Forms.Application.OpenForms.Item(CountPos).Name.ToString = "PelrerioE" Then
+                If System.Windows.Forms.Application.OpenForms.Item(CountPos).Name.ToString = "CavplusE" Then
                     Tmp_MiraZoIsOpen = True
                 End If
             Next

@@ -1,30 +1,8 @@
 Imports System.Data.SQLite
 
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 Partial Public Class PrintInterconnectionDatabase
     Inherits C1.Win.Ribbon.C1RibbonForm
-
-    Private CE_TableName As String
-    Private CE_FilePrinting As String
-    Private CE_NoteType As String
-    Private CE_Logo As String
-    ''' <summary>
-    ''' While True, the refresh in Aggiorna_Dati_Griglia is skipped.
-    ''' </summary>
-    Private CE_VerifyNewRow As Boolean
-    ''' <summary>
-    ''' Aggiorna_Dati_Griglia reruns this query when it reloads the grid.
-    ''' </summary>
-    Private CE_LastQuery As String
-    Private CE_CheckFirstRow As Integer
-    Private CE_CheckTimestamp As Date
-
-    Friend WithEvents RibbonButton1 As C1.Win.Ribbon.RibbonButton
-    Friend WithEvents RibbonLabel1 As C1.Win.Ribbon.RibbonLabel
-    Friend WithEvents RibbonLabel2 As C1.Win.Ribbon.RibbonLabel
-    Friend WithEvents C1TrueDBGrid1 As C1.Win.C1TrueDBGrid.C1TrueDBGrid
-    Friend WithEvents Rec_Timestamp As Label
-    Friend WithEvents Rec_ID As Label
 
     ''' <summary>
     ''' Runs the given query and returns the ID_TIMESTAMP of its first row. It returns Nothing when
@@ -34,7 +12,7 @@ Partial Public Class PrintInterconnectionDatabase
         Try
             Dim CE_Sub_sqlite_conn As New SQLiteConnection
 
-            CE_Sub_sqlite_conn.ConnectionString = My.Settings.PelrerioE_PrintDB_StrConn
+            CE_Sub_sqlite_conn.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
 
             '  Open the database.
             CE_Sub_sqlite_conn.Open()
@@ -87,7 +65,7 @@ Partial Public Class PrintInterconnectionDatabase
 
             ' The print view opens as an MDI child of PelrerioE, filling it, and gets this form's
             ' table, file, note type and logo.
-            Dim VModule As New PrintInterconnection(CE_TableName, CE_FilePrinting, CE_NoteType, CE_Logo) With {.MdiParent = PelrerioE, .Dock = DockStyle.Fill}
+            Dim VModule As New PrintInterconnection(CE_TableName, CE_FilePrinting, CE_NoteType, CE_Logo) With {.MdiParent = CavplusE, .Dock = DockStyle.Fill}
             VModule.Show()
 
         Catch ex As Exception
@@ -187,7 +165,7 @@ Partial Public Class PrintInterconnectionDatabase
             Dim CE_Risposta As DialogResult = MessageBox.Show("Do you want to delete the current record ?", "MiraZo info ...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If CE_Risposta = DialogResult.Yes Then
 
-                Dim CE_conn_local_delete As New SQLiteConnection(My.Settings.PelrerioE_PrintDB_StrConn)
+                Dim CE_conn_local_delete As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
                 CE_conn_local_delete.Open()
                 Dim b_comand_del As SQLiteCommand = CE_conn_local_delete.CreateCommand
                 Dim CE_Save_Command_Delete As String = "DELETE FROM " & CE_TableName & " WHERE ID = @ID;"
@@ -237,7 +215,7 @@ Partial Public Class PrintInterconnectionDatabase
                 For j = 1 To C1TrueDBGrid1.Splits(0).Rows.Count - 1
                     C1TrueDBGrid1.Row = 0
 
-                    Dim CE_conn_local_delete As New SQLiteConnection(My.Settings.PelrerioE_PrintDB_StrConn)
+                    Dim CE_conn_local_delete As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
                     CE_conn_local_delete.Open()
                     Dim b_comand_del As SQLiteCommand = CE_conn_local_delete.CreateCommand
                     Dim CE_Save_Command_Delete As String = "DELETE FROM " & CE_TableName & " WHERE ID = @ID;"
@@ -377,7 +355,7 @@ Partial Public Class PrintInterconnectionDatabase
                 Me.Cursor = Cursors.WaitCursor
 
                 '  Search into the current field.
-                CE_SearchQueryString = "SELECT * FROM " & CE_TableName & " WHERE " & CE_Field_Name & " LIKE '" & CE_SearchIputString & "'" & " AND PROJECT_FRAMEWORK LIKE '" & My.Settings.PelrerioE_PrjDB_Framework & "'" & " ORDER BY " & CE_Field_Name & "; "
+                CE_SearchQueryString = "SELECT * FROM " & CE_TableName & " WHERE " & CE_Field_Name & " LIKE '" & CE_SearchIputString & "'" & " AND PROJECT_FRAMEWORK LIKE '" & My.Settings.CavplusE_PrjDB_Framework & "'" & " ORDER BY " & CE_Field_Name & "; "
                 ' A single "*" becomes "%" and matches every row, so the table is only re-sorted
                 ' by the current field, still limited to the configured framework.
                 Load_DataBASE(CE_SearchQueryString, CE_TableName)
@@ -418,7 +396,7 @@ Partial Public Class PrintInterconnectionDatabase
                     If C1TrueDBGrid1.Columns(i).DataField.ToString <> "PROJECT_FRAMEWORK" Then
 
                         '  Search loop active per recors where Project_Framework = My.Settings.PelrerioE_PrjDB_Framework ... 
-                        CE_SearchQueryString &= " (PROJECT_FRAMEWORK LIKE '" & My.Settings.PelrerioE_PrjDB_Framework & "'" & " AND " & C1TrueDBGrid1.Columns(i).DataField.ToString & " LIKE '" & CE_SearchIputString & "') "
+                        CE_SearchQueryString &= " (PROJECT_FRAMEWORK LIKE '" & My.Settings.CavplusE_PrjDB_Framework & "'" & " AND " & C1TrueDBGrid1.Columns(i).DataField.ToString & " LIKE '" & CE_SearchIputString & "') "
 
                         ' " OR" goes between clauses but not after the last column. With
                         ' non-framework columns A, B, C this gives "(...A...) OR (...B...) OR

@@ -11,7 +11,7 @@ Imports System.Data.SQLite
 Imports C1.Win.FlexReport
 Imports System.Windows
 
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 Public Class PrintRoute
     Dim CE_TableName As String = Nothing
     Dim CE_FilePrinting As String = Nothing
@@ -256,7 +256,7 @@ Public Class PrintRoute
     Private Sub PrintRoute_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Try
             For I As Integer = 0 To Application.OpenForms.Count - 1
-                If Application.OpenForms(I).Name.ToString = "PelrerioE" Then
+                If Application.OpenForms(I).Name.ToString = "CavplusE" Then
                 Else
                 End If
             Next I

@@ -4,43 +4,17 @@ Imports C1.C1Excel
 Imports C1.Win.C1InputPanel
 Imports C1.Win.C1FlexGrid.Util
 
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 Partial Public Class ProjectCable
     Inherits C1.Win.Ribbon.C1RibbonForm
 
-    Dim CE_TableName As String
-    Dim CE_VerifyNewRow As Boolean
-    Dim CE_LastQuery As String
-    Dim CE_CheckFirstRow As Integer
-    Dim CE_DimW As Integer
-    Dim CE_DimH As Integer
-    Dim CE_CheckTimestamp As DateTime
-
-    Dim CESqlite_Dataset As DataSet
-    Dim CESqlite_DataAdapter As SQLite.SQLiteDataAdapter
-    Dim CESqlite_CommandBuilder As SQLite.SQLiteCommandBuilder
-
-    Friend WithEvents C1TrueDBGrid1 As C1.Win.C1TrueDBGrid.C1TrueDBGrid
-    Friend WithEvents Rec_Timestamp As System.Windows.Forms.Label
-    Friend WithEvents Rec_ID As System.Windows.Forms.Label
-    Friend WithEvents C1TrueDBDropdownCable As C1.Win.C1TrueDBGrid.C1TrueDBDropdown
-    Friend WithEvents BindingSource2 As System.Windows.Forms.BindingSource
-    Friend WithEvents C1TrueDBGrid2 As C1.Win.C1TrueDBGrid.C1TrueDBGrid
-    Friend WithEvents BindingSource3 As System.Windows.Forms.BindingSource
-    Friend WithEvents FRValSearchString As InputTextBox
-    Friend WithEvents FRValReplaceString As InputTextBox
-    Friend WithEvents FRCheckCableName As C1.Win.C1InputPanel.InputCheckBox
-    Friend WithEvents FRCheckCableCode As C1.Win.C1InputPanel.InputCheckBox
-    Friend WithEvents FRTxtFindReplace As System.Windows.Forms.TextBox
-    Friend WithEvents UDCTxtUpdate As System.Windows.Forms.TextBox
-    Friend WithEvents UCD_ActiveColumn_Val As InputTextBox
 
     '-------------------------------------------------------------------------------------------------------------------------------------------------------------
     Public Sub Load_DataBASE_Dropdown(ByVal Dropdown_CE_Sub_QRYString As String, ByVal Dropdown_CE_Sub_TableName As String)
         Try
             Dim DropdownBindingSource1 As New BindingSource
             Dim DropdownSqlite_Connection As New SQLite.SQLiteConnection
-            DropdownSqlite_Connection.ConnectionString = My.Settings.PelrerioE_PrjDB_StrConn
+            DropdownSqlite_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             DropdownSqlite_Connection.Open()     ' Open DB connection
             Dim DropdownSqlite_Dataset As DataSet
             Dim DropdownSqlite_DataAdapter As SQLite.SQLiteDataAdapter
@@ -78,7 +52,7 @@ Partial Public Class ProjectCable
     Public Sub Load_DataBASE_Linked_SystemCable(ByVal CE_Sub_QRYStringLinkedSystemCable As String, ByVal CE_Sub_TableNameLinkedSystemCable As String)
         Try
             Dim CESqlite_Connection As New SQLite.SQLiteConnection
-            CESqlite_Connection.ConnectionString = My.Settings.PelrerioE_PrjDB_StrConn
+            CESqlite_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CESqlite_Connection.Open()     ' Open DB connection
             Dim StdSQLiteQueryString As String = CE_Sub_QRYStringLinkedSystemCable
             CESqlite_Dataset = New DataSet
@@ -188,7 +162,7 @@ Partial Public Class ProjectCable
             CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
             Dim Sqlite_Connection As SQLite.SQLiteConnection
             Dim Sqlite_Command As SQLite.SQLiteCommand
-            Sqlite_Connection = New SQLite.SQLiteConnection(My.Settings.PelrerioE_PrjDB_StrConn)
+            Sqlite_Connection = New SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             Sqlite_Connection.Open()     ' Open DB connection
             ' Create a command object    
             Sqlite_Command = Sqlite_Connection.CreateCommand()
@@ -246,7 +220,7 @@ Partial Public Class ProjectCable
                 End If
             Else
                 ' Here to insert new row sqlite command code 
-                Dim Sqlite_Connection As SQLite.SQLiteConnection = New SQLite.SQLiteConnection(My.Settings.PelrerioE_PrjDB_StrConn)
+                Dim Sqlite_Connection As SQLite.SQLiteConnection = New SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                 Sqlite_Connection.Open()     ' Open DB connection
                 Dim Sqlite_Command As SQLite.SQLiteCommand = Sqlite_Connection.CreateCommand()
                 Dim CreateStringColumn As String = Nothing
@@ -266,7 +240,7 @@ Partial Public Class ProjectCable
                 ' below always has a trailing ", " to remove.
                 CreateStringColumn = CreateStringColumn & "PROJECT_FRAMEWORK" & ", "
                 CreateStringValues = CreateStringValues & "@ProjectFramework" & ", "
-                Sqlite_Command.Parameters.AddWithValue("@ProjectFramework", My.Settings.PelrerioE_PrjDB_Framework)
+                Sqlite_Command.Parameters.AddWithValue("@ProjectFramework", My.Settings.CavplusE_PrjDB_Framework)
                 ' Removes the final ", ", e.g. "A, B, " becomes "A, B".
                 CreateStringColumn = CreateStringColumn.Remove(CreateStringColumn.Count - 2, 2)
                 CreateStringValues = CreateStringValues.Remove(CreateStringValues.Count - 2, 2)
@@ -278,7 +252,7 @@ Partial Public Class ProjectCable
                     Sqlite_Connection = Nothing
                 End If
                 ' The grid row is set to the framework value that was just stored.
-                C1TrueDBGrid1.Columns("PROJECT_FRAMEWORK").Value = My.Settings.PelrerioE_PrjDB_Framework
+                C1TrueDBGrid1.Columns("PROJECT_FRAMEWORK").Value = My.Settings.CavplusE_PrjDB_Framework
                 ' The flag is cleared only after a successful insert. On failure it stays set and
                 ' e.Cancel keeps the row in edit.
                 CE_VerifyNewRow = False
@@ -348,7 +322,7 @@ Partial Public Class ProjectCable
         ' rows or on any error, after showing the error.
         Try
             Dim SqliteTmp_Connection As New SQLite.SQLiteConnection
-            SqliteTmp_Connection.ConnectionString = My.Settings.PelrerioE_PrjDB_StrConn
+            SqliteTmp_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SqliteTmp_Connection.Open()     ' Open DB connection
             Dim SQLiteQueryString As String = CE_Sub_QRYString
             Dim SqliteTmp_Dataset As DataSet = New DataSet

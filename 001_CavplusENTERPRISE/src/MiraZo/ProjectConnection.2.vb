@@ -2,12 +2,10 @@ Imports System.Data
 Imports System.Data.SQLite
 
 
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 Partial Public Class ProjectConnection
     Inherits C1.Win.Ribbon.C1RibbonForm
 
-    Private WithEvents BindingSource1 As System.Windows.Forms.BindingSource
-    Private WithEvents BindingSource2 As System.Windows.Forms.BindingSource
 
 
 
@@ -388,7 +386,7 @@ Partial Public Class ProjectConnection
 
             ' Create and open connection 
             Dim CESqlite_ConnPRJ As New SQLiteConnection
-            CESqlite_ConnPRJ.ConnectionString = My.Settings.PelrerioE_PrjDB_StrConn
+            CESqlite_ConnPRJ.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CESqlite_ConnPRJ.Open()
 
             Dim query As String = CE_Sub_QRYString
@@ -428,7 +426,7 @@ Partial Public Class ProjectConnection
 
             ' Create and open connection 
             Dim CESqlite_ConnPRJ As New SQLiteConnection
-            CESqlite_ConnPRJ.ConnectionString = My.Settings.PelrerioE_PrjDB_StrConn
+            CESqlite_ConnPRJ.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CESqlite_ConnPRJ.Open()
 
             Dim query As String = CE_Sub_QRYString
@@ -512,7 +510,7 @@ Partial Public Class ProjectConnection
             ' Remembers the top visible row of the grid at the time of the save.
             CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
 
-            Dim CESqlite_ConnPRJ As New SQLiteConnection(My.Settings.PelrerioE_PrjDB_StrConn)
+            Dim CESqlite_ConnPRJ As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             CESqlite_ConnPRJ.Open()
 
             Dim ComandoPRJ As SQLiteCommand

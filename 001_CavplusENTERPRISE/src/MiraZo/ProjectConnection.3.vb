@@ -10,7 +10,7 @@ Imports C1.Win.C1Document
 Imports PdfSharp
 Imports PdfSharp.Pdf
 
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 Partial Public Class ProjectConnection
     Inherits C1.Win.Ribbon.C1RibbonForm
 
@@ -18,7 +18,7 @@ Partial Public Class ProjectConnection
     Private Sub DeleteButton_Click(sender As Object, e As EventArgs) Handles DeleteButton.Click
         Try
             If MessageBox.Show("Do you want to delete the current record ?", "MiraZo info ...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                Dim CavConnDB As SQLiteConnection = New SQLite.SQLiteConnection(My.Settings.PelrerioE_PrjDB_StrConn)
+                Dim CavConnDB As SQLiteConnection = New SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                 CavConnDB.Open()
                 Dim CavcmdDB As SQLiteCommand = CavConnDB.CreateCommand
                 ' A table name cannot be bound as a parameter, so it is concatenated. CE_TableName
@@ -66,7 +66,7 @@ Partial Public Class ProjectConnection
                     ' Always row 0, because each Delete shifts the remaining rows up. Rec_ID must
                     ' show the row-0 record before the DELETE runs, or the wrong ID is removed.
                     C1TrueDBGrid1.Row = 0
-                    Dim CavConnDB As SQLiteConnection = New SQLite.SQLiteConnection(My.Settings.PelrerioE_PrjDB_StrConn)
+                    Dim CavConnDB As SQLiteConnection = New SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                     CavConnDB.Open()
                     Dim CavcmdDB As SQLiteCommand = CavConnDB.CreateCommand
                     Dim CavstrSQL As String = "DELETE FROM " & CE_TableName & " WHERE ID = @ID;"

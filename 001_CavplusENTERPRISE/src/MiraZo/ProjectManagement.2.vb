@@ -2,10 +2,10 @@ Imports C1.Win.C1FlexGrid
 Imports System.Data.SqlClient
 Imports System.Data.SQLite
 Imports PelrerioE_db.DBase_management
-Imports PelrerioE_Cry.Crypto_Management
+Imports CavplusENTERPRISE.Crypto_Management
 Imports LorsaNor.Users_Configuration
 
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 Partial Public Class ProjectManagement
     Inherits C1.Win.Ribbon.C1RibbonForm
 
@@ -36,7 +36,7 @@ Partial Public Class ProjectManagement
             If MessageBox.Show("Do you want to delete the current record ?", "MiraZo info ...",
                    MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
 
-                Dim conn As SQLiteConnection = New SQLiteConnection(My.Settings.PelrerioE_PrjDB_StrConn)
+                Dim conn As SQLiteConnection = New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                 conn.Open()
                 Dim cmd As SQLiteCommand = conn.CreateCommand
                 ' Only the ID can be a parameter. The table name is an SQL identifier, so it is
@@ -90,7 +90,7 @@ Partial Public Class ProjectManagement
                     ' here.
                     C1TrueDBGrid1.Row = 0
 
-                    Dim conn As SQLiteConnection = New SQLiteConnection(My.Settings.PelrerioE_PrjDB_StrConn)
+                    Dim conn As SQLiteConnection = New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                     conn.Open()
                     Dim cmd As SQLiteCommand = conn.CreateCommand
                     Dim sqlString As String = "DELETE FROM " & CE_TableName & " WHERE ID = @id;"
@@ -183,7 +183,7 @@ Partial Public Class ProjectManagement
                     If Len(C1TrueDBGrid1.Columns(10).Text.ToString) = 0 Then
                         ' The user name is stored encrypted in settings and is decrypted on every
                         ' fill.
-                        C1TrueDBGrid1.Columns(10).Text = Decrypt(My.Settings.User_NAME, My.Settings.PelrerioE_CryptoKEY)
+                        C1TrueDBGrid1.Columns(10).Text = Decrypt(My.Settings.User_NAME, My.Settings.CavplusE_CryptoKEY)
                     End If
                 End If
 
@@ -249,7 +249,7 @@ Partial Public Class ProjectManagement
 
             If C1TrueDBGrid1.Col = 10 Then
                 If Len(C1TrueDBGrid1.Columns(10).Text.ToString) = 0 Then
-                    C1TrueDBGrid1.Columns(10).Text = Decrypt(My.Settings.User_NAME, My.Settings.PelrerioE_CryptoKEY)
+                    C1TrueDBGrid1.Columns(10).Text = Decrypt(My.Settings.User_NAME, My.Settings.CavplusE_CryptoKEY)
                 End If
             End If
 

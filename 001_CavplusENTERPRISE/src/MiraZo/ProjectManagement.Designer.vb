@@ -1,4 +1,4 @@
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 Partial Class ProjectManagement
     Inherits C1.Win.Ribbon.C1RibbonForm
 
@@ -491,7 +491,6 @@ Partial Class ProjectManagement
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents BindingSource1 As BindingSource
 
 End Class
 End Namespace

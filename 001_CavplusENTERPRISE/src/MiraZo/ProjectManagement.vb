@@ -4,26 +4,9 @@ Imports C1.Win.C1TrueDBGrid
 Imports C1.C1Excel
 Imports C1.Win.C1Command
 
-Namespace MiraZo
+Namespace CavplusENTERPRISE
 Partial Public Class ProjectManagement
     Inherits C1.Win.Ribbon.C1RibbonForm
-
-    Friend WithEvents RibbonButton1 As C1.Win.Ribbon.RibbonButton
-    Friend WithEvents RibbonLabel1 As C1.Win.Ribbon.RibbonLabel
-    Friend WithEvents RibbonLabel2 As C1.Win.Ribbon.RibbonLabel
-    Friend WithEvents C1TrueDBGrid1 As C1.Win.C1TrueDBGrid.C1TrueDBGrid
-    Friend WithEvents Rec_Timestamp As System.Windows.Forms.Label
-    Friend WithEvents Rec_ID As System.Windows.Forms.Label
-    Friend WithEvents QueryComboBox As System.Windows.Forms.ComboBox
-
-    Private CE_TableName As String
-    Private CE_VerifyNewRow As Boolean
-    Private CE_LastQuery As String
-    Private CE_CheckFirstRow As Integer
-    Private CE_CheckTimestamp As Date
-    Private CESqlite_Dataset As DataSet
-    Private CESqlite_DataAdapter As SQLiteDataAdapter
-    Private CESqlite_CommandBuilder As SQLiteCommandBuilder
 
     ''' <summary>
     ''' Returns the stored ROUTE_NAME of the first matching row, or Nothing when there is no match
@@ -33,7 +16,7 @@ Partial Public Class ProjectManagement
     ''' </summary>
     Public Function VerifyRoute(RouteName As String)
         Try
-            Dim connString = My.Settings.PelrerioE_PrjDB_StrConn
+            Dim connString = My.Settings.CavplusE_PrjDB_StrConn
             Dim sqliteConn As New SQLiteConnection()
             sqliteConn.ConnectionString = connString
             sqliteConn.Open()
@@ -70,7 +53,7 @@ Partial Public Class ProjectManagement
         Try
             CE_LastQuery = CE_Sub_QRYString
             QueryComboBox.Text = CE_LastQuery.ToString
-            Dim connString = My.Settings.PelrerioE_PrjDB_StrConn
+            Dim connString = My.Settings.CavplusE_PrjDB_StrConn
             Dim sqliteConn As New SQLiteConnection()
             sqliteConn.ConnectionString = connString
             sqliteConn.Open()
@@ -143,7 +126,7 @@ Partial Public Class ProjectManagement
             End If
             ' The scroll position is saved here so that the reload in AfterUpdate can restore it.
             CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
-            Dim connString = My.Settings.PelrerioE_PrjDB_StrConn
+            Dim connString = My.Settings.CavplusE_PrjDB_StrConn
             Dim conn As New SQLiteConnection(connString)
             Dim cmd As SQLiteCommand
             conn.Open()
@@ -180,14 +163,14 @@ Partial Public Class ProjectManagement
             ' If it is not, the exception cancels the move, but only after the UPDATE above has
             ' already run.
             If C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString = "PROJECT_FRAMEWORK" Then
-                My.Settings.PelrerioE_PrjDB_Framework = "**"
+                My.Settings.CavplusE_PrjDB_Framework = "**"
                 My.Settings.REV_Cable = Nothing
                 My.Settings.REV_Connection = Nothing
                 My.Settings.REV_Route = Nothing
                 My.Settings.REV_Installation = Nothing
                 My.Settings.REV_Reel = Nothing
-                CType(MdiParent, PelrerioE).FrameworkLabel.Text = "Framework: " & My.Settings.PelrerioE_PrjDB_Framework
-                CType(MdiParent, PelrerioE).RevisionLabel.Text = "Rev: " & My.Settings.REV_Cable & " - " & My.Settings.REV_Connection & " - " & My.Settings.REV_Route & " - " & My.Settings.REV_Installation & " - " & My.Settings.REV_Reel
+                CType(MdiParent, CavplusE).FrameworkLabel.Text = "Framework: " & My.Settings.CavplusE_PrjDB_Framework
+                CType(MdiParent, CavplusE).RevisionLabel.Text = "Rev: " & My.Settings.REV_Cable & " - " & My.Settings.REV_Connection & " - " & My.Settings.REV_Route & " - " & My.Settings.REV_Installation & " - " & My.Settings.REV_Reel
             End If
             ' Each saved edit records the current row as the project selection in the user
             ' settings.
@@ -230,7 +213,7 @@ Partial Public Class ProjectManagement
                     C1TrueDBGrid1.DataChanged = False
                 End If
             Else
-                Dim connString = My.Settings.PelrerioE_PrjDB_StrConn
+                Dim connString = My.Settings.CavplusE_PrjDB_StrConn
                 Dim conn As New SQLiteConnection(connString)
                 Dim cmd As SQLiteCommand
                 conn.Open()
@@ -335,7 +318,7 @@ Partial Public Class ProjectManagement
     ''' </summary>
     Public Function CheckTimeStamp(CE_Sub_QRYString As String)
         Try
-            Dim connString = My.Settings.PelrerioE_PrjDB_StrConn
+            Dim connString = My.Settings.CavplusE_PrjDB_StrConn
             Dim sqliteConn As New SQLiteConnection()
             sqliteConn.ConnectionString = connString
             sqliteConn.Open()

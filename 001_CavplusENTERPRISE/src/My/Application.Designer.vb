@@ -18,6 +18,7 @@ Namespace My
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
         Protected Overrides Sub OnCreateMainForm()
+            Global.CavplusENTERPRISE.PdfFontResolver.Register()
             Me.MainForm = Global.CavplusENTERPRISE.CavplusLogin
         End Sub
     End Class

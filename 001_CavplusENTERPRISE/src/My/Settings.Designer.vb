@@ -249,14 +249,14 @@ Namespace My
         
         Public CavplusE_CryptoKEY As String = "YOUR_CRYPTO_KEY_HERE"
         
-        'Addresses of the four licence servers pinged at login; shipped empty.
-        Public CavplusE_LicenseServer_1 As String = ""
+        'Addresses of the four licence servers pinged at login; shipped empty (Nothing: the ping fails).
+        Public CavplusE_LicenseServer_1 As String
         
-        Public CavplusE_LicenseServer_2 As String = ""
+        Public CavplusE_LicenseServer_2 As String
         
-        Public CavplusE_LicenseServer_3 As String = ""
+        Public CavplusE_LicenseServer_3 As String
         
-        Public CavplusE_LicenseServer_4 As String = ""
+        Public CavplusE_LicenseServer_4 As String
         
         Friend BGA_SystemDevices As String() = New String() {"Win32_Processor", "Win32_Keyboard", "Win32_PointingDevice", "Win32_CDROMDrive", "Win32_DiskDrive", "Win32_FloppyDrive", "Win32_TapeDrive", "Win32_1394Controller", "Win32_BaseBoard", "Win32_MotherboardDevice", "Win32_BIOS", "Win32_Bus", "Win32_CacheMemory", "Win32_FloppyController", "Win32_IDEController", "Win32_InfraredDevice", "Win32_IRQResource", "Win32_MemoryArray", "Win32_MemoryDevice", "Win32_OnBoardDevice", "Win32_ParallelPort", "Win32_PCMCIAController", "Win32_PhysicalMemory", "Win32_PhysicalMemoryArray", "Win32_PNPEntity", "Win32_PortConnector", "Win32_PortResource", "Win32_SCSIController", "Win32_SerialPort", "Win32_SerialPortConfiguration", "Win32_SMBIOSMemory", "Win32_SoundDevice", "Win32_SystemEnclosure", "Win32_SystemMemoryResource", "Win32_SystemSlot", "Win32_USBController", "Win32_USBHub", "Win32_NetworkAdapter", "Win32_AssociatedBattery", "Win32_Battery", "Win32_CurrentProbe", "Win32_PortableBattery", "Win32_UninterruptiblePowerSupply", "Win32_VoltageProbe", "Win32_Printer", "Win32_POTSModem", "Win32_POTSModemToSerialPort", "Win32_DesktopMonitor", "Win32_DisplayConfiguration", "Win32_DisplayControllerConfiguration", "Win32_VideoConfiguration", "Win32_VideoController", "Win32_Fan", "Win32_HeatPipe", "Win32_Refrigeration", "Win32_TemperatureProbe"}
         
