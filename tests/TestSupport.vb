@@ -149,6 +149,55 @@ Public Module TestSupport
         Return main
     End Function
 
+    ' A new project file made by Db_Management.CreateDB and opened by CavplusE.LoadDocument, as App menu > New does
+    ' once its save dialog has a name. Returns the file's path.
+    Public Function NewProject(main As CavplusE, Optional name As String = "Plant.cavdb") As String
+        Dim folder As String = My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/Projects"
+        Directory.CreateDirectory(folder)
+        CavplusE_db.Db_Management.CreateDB(folder, name)
+        main.LoadDocument(folder & "/" & name)
+        Pump()
+        Return folder & "/" & name
+    End Function
+
+    ' Test data: a framework row in PROJECT_DOCUMENT and, when asked, a heading row (revision and document code) in
+    ' each HEADING_TABLE_*.
+    Public Sub AddFramework(framework As String, Optional withHeadings As Boolean = True, Optional language As String = "E")
+        Dim db As String = My.MySettings.Default.CavplusE_PrjDB_Path_Name
+        Execute(db, "INSERT INTO PROJECT_DOCUMENT (PROJECT_CONTRACT, PROJECT_AREA, PROJECT_PLANT_TYPE, PROJECT_DOCUMENT_TYPE, PROJECT_FRAMEWORK, PROJECT_CREATION_USER, PROJECT_LENGUAGE_1, PROJECT_WP_SYSTEM_PLANT, PROJECT_WP_MACRO_AREA, PROJECT_DESCRIPTION) VALUES ('C1', 'A-1', 'PUMP', 'CL-1', @f, 'ADMIN', @l, 'P01', 'PRODUCTION', 'Framework ' || @f)", "@f", framework, "@l", language)
+        If Not withHeadings Then Return
+        For Each t In {"HEADING_TABLE_CABLE", "HEADING_TABLE_INTERCONNECTION", "HEADING_TABLE_ROUTE", "HEADING_TABLE_CABLE_INSTALLATION", "HEADING_TABLE_REEL"}
+            Execute(db, "INSERT INTO " & t & " (PROJECT_FRAMEWORK, REVISION_NUMBER, REVISION_DESCRIPTION, DOCUMENT_CODE_SOLVANEX) VALUES (@f, 'A', 'First issue', 'DOC-' || @f || '-" & t.Replace("HEADING_TABLE_", "") & "')", "@f", framework)
+        Next
+    End Sub
+
+    ' Selects a framework the way a user does: Project Management > Framework, the framework's row, Select Framework.
+    Public Function SelectFramework(main As CavplusE, framework As String) As ProjectManagement
+        Click(main, "ProjectDocumentButton_Click")
+        Dim pm As ProjectManagement = My.MyProject.Forms.ProjectManagement
+        Dim grid = pm.C1TrueDBGrid1
+        For r As Integer = 0 To grid.Splits(0).Rows.Count - 1
+            If CStr(grid.Item(r, "PROJECT_FRAMEWORK")) = framework Then grid.Row = r : Exit For
+        Next
+        Pump()
+        Click(pm, "SelectFrameworkButton_Click")
+        Return pm
+    End Function
+
+    ' Runs one statement with parameters given as name, value pairs.
+    Public Sub Execute(dbFile As String, sql As String, ParamArray nameValues As Object())
+        Using c As New SQLiteConnection("Data Source=" & dbFile & ";Version=3;New=False;")
+            c.Open()
+            Using cmd = c.CreateCommand()
+                cmd.CommandText = sql
+                For i As Integer = 0 To nameValues.Length - 2 Step 2
+                    cmd.Parameters.AddWithValue(CStr(nameValues(i)), nameValues(i + 1))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
     ' Runs a private or Friend handler of a form the way its control's event would.
     Public Sub Click(target As Object, handler As String)
         Dim m = target.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
