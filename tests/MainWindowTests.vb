@@ -20,4 +20,18 @@ Public Class MainWindowTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub New_AsksForAFileAndCreatesTheProject()
+        OnUi(Sub()
+                 Dim main = OpenMainWindow()
+                 Dim file As String = My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/Second.cavdb"
+                 Files.Enqueue(file)
+                 Click(main, "NewButton_Click")
+                 Pump(1000)
+                 Assert.True(IO.File.Exists(file))
+                 Assert.Equal("Cavplus Enterprise [Second.cavdb]", main.Text)
+                 Assert.Equal(1, Query(file, "SELECT COUNT(*) FROM SYSTEM_CABLE").Rows(0)(0))
+             End Sub)
+    End Sub
+
 End Class

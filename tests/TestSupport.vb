@@ -23,7 +23,7 @@ Public Module TestSupport
     ' Runs a test body on its own STA thread with a message loop; boxes and dialogs are answered.
     Public Sub OnUi(body As Action)
         SyncLock Gate
-            Messages.Clear()
+            Messages.Clear() : Answers.Clear() : Inputs.Clear() : Files.Clear()
             Dim failure As Exception = Nothing
             Dim t As New Thread(Sub()
                                     Dim timer As New System.Windows.Forms.Timer With {.Interval = 150}
@@ -66,17 +66,17 @@ Public Module TestSupport
                 Dim button As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = answer)
                 If button Is Nothing Then button = f.Controls.OfType(Of Button).First()
                 button.PerformClick()
-            ElseIf kind.Contains("InputBox") OrElse kind.EndsWith("VBInputBox") Then
-                Dim box As TextBox = f.Controls.OfType(Of TextBox).FirstOrDefault()
-                If box IsNot Nothing Then box.Text = If(Inputs.Count > 0, Inputs.Dequeue(), "")
-                f.DialogResult = DialogResult.OK
-            ElseIf kind.Contains("FileDialog") OrElse kind.Contains("FolderBrowser") Then
-                Dim box As TextBox = f.Controls.Cast(Of Control).SelectMany(Function(c) AllControls(c)).OfType(Of TextBox).FirstOrDefault()
-                Dim combo As ComboBox = f.Controls.Cast(Of Control).SelectMany(Function(c) AllControls(c)).OfType(Of ComboBox).FirstOrDefault(Function(c) c.Visible AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                Dim target As Control = If(CType(combo, Control), box)
-                If target IsNot Nothing AndAlso Files.Count > 0 Then target.Text = Files.Dequeue()
-                Dim ok As Button = f.Controls.Cast(Of Control).SelectMany(Function(c) AllControls(c)).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Contains("Open") OrElse b.Text.Contains("Save") OrElse b.Text.Contains("OK"))
-                If ok IsNot Nothing Then ok.PerformClick()
+            ElseIf f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox).Any() Then
+                ' Microsoft.VisualBasic.InputBox (a plain Form: prompt label, text box, OK, Cancel)
+                f.Controls.OfType(Of TextBox).First().Text = If(Inputs.Count > 0, Inputs.Dequeue(), "")
+                f.Controls.OfType(Of Button).First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text = "OK").PerformClick()
+            ElseIf kind.EndsWith("DialogForm") AndAlso Files.Count > 0 Then
+                ' Open/Save file dialog: the file name box is the editable plain ComboBox
+                Dim name As ComboBox = AllControls(f).OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Visible AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                If name IsNot Nothing Then
+                    name.Text = Files.Dequeue()
+                    AllControls(f).OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                End If
             End If
         Next
     End Sub

@@ -91,6 +91,7 @@ Namespace C1.Win.C1InputPanel
 
         Private breakValue As BreakType = BreakType.Row
         Private tipText As String
+        Private showing As Boolean
 
         Public Sub New()
             Maximum = Decimal.MaxValue
@@ -127,7 +128,9 @@ Namespace C1.Win.C1InputPanel
             End Get
             Set(value As String)
                 Dim number As Decimal
-                If String.IsNullOrEmpty(value) Then
+                If showing Then
+                    MyBase.Text = value
+                ElseIf String.IsNullOrEmpty(value) Then
                     MyBase.Text = ""
                 ElseIf Decimal.TryParse(value, number) Then
                     Me.Value = number
@@ -146,8 +149,13 @@ Namespace C1.Win.C1InputPanel
                 Return MyBase.Value
             End Get
             Set(value As Decimal)
-                MyBase.Value = Math.Max(Minimum, Math.Min(Maximum, value))
-                UpdateEditText()
+                showing = True
+                Try
+                    MyBase.Value = Math.Max(Minimum, Math.Min(Maximum, value))
+                    UpdateEditText()
+                Finally
+                    showing = False
+                End Try
             End Set
         End Property
     End Class
