@@ -63,7 +63,7 @@ Public Module TestSupport
                 Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                 Messages.Add(If(text Is Nothing, "", CStr(text.GetValue(f))) & " | " & f.Text)
                 Dim answer As DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
-                Dim button As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = answer)
+                Dim button As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = answer.ToString())
                 If button Is Nothing Then button = f.Controls.OfType(Of Button).First()
                 button.PerformClick()
             ElseIf f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox).Any() Then
