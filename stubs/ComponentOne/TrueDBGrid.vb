@@ -203,7 +203,8 @@ Namespace C1.Win.C1TrueDBGrid
                 Return RowTemplate.Height
             End Get
             Set(value As Integer)
-                If value > 0 Then RowTemplate.Height = value
+                ' Mono draws no cell text in a row less than 5 pixels taller than the font.
+                If value > 0 Then RowTemplate.Height = Math.Max(value, Font.Height + 5)
             End Set
         End Property
 #End Region
@@ -553,6 +554,8 @@ Namespace C1.Win.C1TrueDBGrid
             If m_rowDirty Then
                 Try
                     drv.EndEdit()
+                    ' Mono's DataView announces a committed new row a second time: drop the extra grid row.
+                    If BoundSource IsNot Nothing AndAlso MyBase.Rows.Count <> BoundSource.Count Then BoundSource.ResetBindings(False)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Grid", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return False
@@ -634,6 +637,18 @@ Namespace C1.Win.C1TrueDBGrid
                 m_cellChanged = True
                 NoteEdit()
             End If
+        End Sub
+
+        ''' <summary>The first keystroke in the add-new row starts it (OnAddNew), before any move.</summary>
+        Protected Overrides Sub OnEditingControlShowing(e As DataGridViewEditingControlShowingEventArgs)
+            MyBase.OnEditingControlShowing(e)
+            RemoveHandler e.Control.TextChanged, AddressOf Editor_TextChanged
+            AddHandler e.Control.TextChanged, AddressOf Editor_TextChanged
+        End Sub
+
+        Private Sub Editor_TextChanged(sender As Object, e As EventArgs)
+            If Not IsCurrentCellInEditMode OrElse sender IsNot EditingControl OrElse m_newRow Is Nothing OrElse CurrentRowView() IsNot m_newRow Then Exit Sub
+            If DirectCast(sender, Control).Text <> Convert.ToString(CurrentCell.FormattedValue) Then NoteEdit()
         End Sub
 
         Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
@@ -725,10 +740,10 @@ Namespace C1.Win.C1TrueDBGrid
             End Get
         End Property
 
-        ''' <summary>Rows in the view, plus the add-new row when AllowAddNew.</summary>
+        ''' <summary>Rows in the view, plus the add-new row when AllowAddNew (an untouched new row is that row).</summary>
         Friend ReadOnly Property ViewRowCount As Integer
             Get
-                Return MyBase.Rows.Count + If(m_allowAddNew, 1, 0)
+                Return MyBase.Rows.Count + If(m_allowAddNew AndAlso (m_newRow Is Nothing OrElse m_newRowStarted), 1, 0)
             End Get
         End Property
 
@@ -1217,6 +1232,7 @@ Namespace C1.Win.C1TrueDBGrid
             Public Visible As Boolean = True
             Public Order As Integer = -1
             Public Caption As String
+            Public Sequence As Integer     ' place of the column in the file: its index in Columns
         End Class
 
         ''' <summary>Reads column order/width/visibility/caption; a missing or foreign file is ignored.</summary>
@@ -1236,6 +1252,7 @@ Namespace C1.Win.C1TrueDBGrid
                     Integer.TryParse(n.GetAttribute("Order"), l.Order)
                     l.Visible = (n.GetAttribute("Visible") <> "False")
                     If n.HasAttribute("Caption") Then l.Caption = n.GetAttribute("Caption")
+                    l.Sequence = m_layout.Count
                     m_layout(name) = l
                 Next
             Catch ex As Exception
@@ -1248,6 +1265,23 @@ Namespace C1.Win.C1TrueDBGrid
             If m_layout.Count = 0 Then Exit Sub
             m_quiet += 1
             Try
+                ' Columns(i) follows the file's column sequence (the program reads columns by index).
+                Dim inFile As New List(Of DataGridViewColumn)
+                For Each c As DataGridViewColumn In MyBase.Columns
+                    If m_layout.ContainsKey(c.DataPropertyName) Then inFile.Add(c)
+                Next
+                inFile.Sort(Function(a, b) m_layout(a.DataPropertyName).Sequence.CompareTo(m_layout(b.DataPropertyName).Sequence))
+                For k As Integer = 0 To inFile.Count - 1
+                    If inFile(k).Index <> k Then
+                        ' A new column in its place (Mono shows no data in a column taken out and put back).
+                        Dim moved = DirectCast(inFile(k).Clone(), DataGridViewColumn)
+                        Dim w = GridColumn.Of(Me, inFile(k))
+                        MyBase.Columns.Remove(inFile(k))
+                        moved.Tag = w
+                        w.SetColumn(moved)
+                        MyBase.Columns.Insert(k, moved)
+                    End If
+                Next
                 Dim ordered As New List(Of KeyValuePair(Of Integer, DataGridViewColumn))
                 For Each c As DataGridViewColumn In MyBase.Columns
                     Dim l As ColumnLayout = Nothing
