@@ -1273,13 +1273,8 @@ Namespace C1.Win.C1TrueDBGrid
                 inFile.Sort(Function(a, b) m_layout(a.DataPropertyName).Sequence.CompareTo(m_layout(b.DataPropertyName).Sequence))
                 For k As Integer = 0 To inFile.Count - 1
                     If inFile(k).Index <> k Then
-                        ' A new column in its place (Mono shows no data in a column taken out and put back).
-                        Dim moved = DirectCast(inFile(k).Clone(), DataGridViewColumn)
-                        Dim w = GridColumn.Of(Me, inFile(k))
                         MyBase.Columns.Remove(inFile(k))
-                        moved.Tag = w
-                        w.SetColumn(moved)
-                        MyBase.Columns.Insert(k, moved)
+                        MyBase.Columns.Insert(k, inFile(k))
                     End If
                 Next
                 Dim ordered As New List(Of KeyValuePair(Of Integer, DataGridViewColumn))

@@ -67,7 +67,7 @@ Public Class CavplusAccountLogged
             'carico i dati 
             '-------------------------------------------------------------
             Dim CE_Sub_QRY As String = "SELECT * FROM NETWORK_LOCKED; "
-            CE_TableName = "SYSTEM_ROUTE"
+            CE_TableName = "NETWORK_LOCKED"
             Call Load_DataBASE(CE_Sub_QRY, CE_TableName)
             '-------------------------------------------------------------
 

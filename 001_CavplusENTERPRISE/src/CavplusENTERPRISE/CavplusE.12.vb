@@ -269,7 +269,7 @@ Partial Public Class CavplusE
 
             Me.SuspendPainting()
             If Not frmTheme Is Nothing Then
-                C1.Win.C1Themes.C1ThemeController.ApplyThemeToControlTree(SystemCable, frmTheme)
+                C1.Win.C1Themes.C1ThemeController.ApplyThemeToControlTree(CavplusAccountLogged, frmTheme)
             End If
             Me.ResumePainting()
 

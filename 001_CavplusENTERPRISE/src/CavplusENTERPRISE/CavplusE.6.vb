@@ -155,7 +155,7 @@ Partial Public Class CavplusE
                 ' PRINT_DB is the alias of the temporary copy of the project database, not of the
                 ' print file. From here on, unqualified table names refer to the print database
                 ' opened on DB_conn, and PRINT_DB.x names refer to the project copy.
-                SqlQuery = "ATTACH DATABASE [" & System.IO.Path.GetTempPath & "\Tmpdoc_tc_ce.tmp" & "] AS PRINT_DB;"
+                SqlQuery = "ATTACH DATABASE [" & Replace(System.IO.Path.GetTempPath & "\Tmpdoc_tc_ce.tmp", "\", "/") & "] AS PRINT_DB;"
                 DB_Comm.CommandText = SqlQuery
                 DB_Comm.ExecuteNonQuery()
 

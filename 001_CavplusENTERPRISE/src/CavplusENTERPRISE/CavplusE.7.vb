@@ -130,7 +130,7 @@ Partial Public Class CavplusE
         '-----------------------------------------
         '--- ATTACH  DATABASE TO DB CONNECTION ---
         '-----------------------------------------
-        CmdText = "ATTACH DATABASE [" & Path.GetTempPath() & "\Tmpdoc_ti_ce.tmp" & "] AS PRINT_DB;"
+        CmdText = "ATTACH DATABASE [" & Replace(Path.GetTempPath() & "\Tmpdoc_ti_ce.tmp", "\", "/") & "] AS PRINT_DB;"
         CmdConstraint.CommandText = CmdText
         CmdConstraint.ExecuteNonQuery()
 

@@ -119,7 +119,7 @@ Partial Public Class CavplusE
 
                 ' Attaches the temp copy, not the project file itself. Unprefixed names then
                 ' resolve to the print database and PRINT_DB names the source.
-                stlVerify = "ATTACH DATABASE [" & IO.Path.GetTempPath & "\Tmpdoc_tro_ce.tmp] AS PRINT_DB;"
+                stlVerify = "ATTACH DATABASE [" & Replace(IO.Path.GetTempPath & "\Tmpdoc_tro_ce.tmp", "\", "/") & "] AS PRINT_DB;"
                 cmdVerify.CommandText = stlVerify
                 cmdVerify.ExecuteNonQuery()
 

@@ -125,7 +125,7 @@ Partial Public Class CavplusE
                         Dim myTmpSql As String = Nothing
                         ' Attaching the temp copy as PRINT_DB lets each INSERT ... SELECT move
                         ' rows between the two files on one connection.
-                        myTmpSql = "ATTACH DATABASE [" & System.IO.Path.GetTempPath & "\Tmpdoc_tci_ce.tmp] AS PRINT_DB;"
+                        myTmpSql = "ATTACH DATABASE [" & Replace(System.IO.Path.GetTempPath & "\Tmpdoc_tci_ce.tmp", "\", "/") & "] AS PRINT_DB;"
                         Tmp_cmd.CommandText = myTmpSql
                         Tmp_cmd.ExecuteNonQuery()
 

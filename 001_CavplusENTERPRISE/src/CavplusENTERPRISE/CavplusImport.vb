@@ -176,6 +176,7 @@ Public Class CavplusImport
             If CE_CV_OpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 InputFileCombo.Items.Add(CE_CV_OpenFileDialog.FileName)
                 InputFileCombo.SelectedIndex = InputFileCombo.Items.Count - 1
+                SourceInputFile = CE_CV_OpenFileDialog.FileName
             End If
             '
             Cursor = Cursors.Default

@@ -6,7 +6,7 @@ Partial Public Class CavplusImportCEVOXML
     Inherits C1.Win.Ribbon.C1RibbonForm
 
 #Region "Import TABELLA_INTERCONNESSIONI"
-    Private Sub ImportCONNECTIONButton_Click(sender As Object, e As EventArgs)
+    Private Sub ImportCONNECTIONButton_Click(sender As Object, e As EventArgs) Handles ImportCONNECTIONButton.Click
         Try
 
             Dim ConnectionList As Xml.XmlNodeList
@@ -264,7 +264,7 @@ Partial Public Class CavplusImportCEVOXML
         End Try
     End Sub
 
-    Private Sub DeleteTABLEINTERCONNECTIONButton_Click(sender As Object, e As EventArgs)
+    Private Sub DeleteTABLEINTERCONNECTIONButton_Click(sender As Object, e As EventArgs) Handles DeleteTABLEINTERCONNECTIONButton.Click
         Try
             Me.Cursor = Cursors.WaitCursor
             Application.DoEvents()
@@ -303,7 +303,7 @@ Partial Public Class CavplusImportCEVOXML
     ''' Imports routes. A route is accepted only if its CODICE_PERCORSO exists as ROUTE_CODE in
     ''' SYSTEM_ROUTE. No count check follows.
     ''' </summary>
-    Private Sub ImportROUTEButton_Click(sender As Object, e As EventArgs)
+    Private Sub ImportROUTEButton_Click(sender As Object, e As EventArgs) Handles ImportROUTEButton.Click
         Try
 
             Dim RouteList As Xml.XmlNodeList
@@ -424,7 +424,7 @@ Partial Public Class CavplusImportCEVOXML
         End Try
     End Sub
 
-    Private Sub DelteTABLEROUTEButton_Click(sender As Object, e As EventArgs)
+    Private Sub DelteTABLEROUTEButton_Click(sender As Object, e As EventArgs) Handles DelteTABLEROUTEButton.Click
         Try
             Me.Cursor = Cursors.WaitCursor
             Application.DoEvents()
@@ -463,7 +463,7 @@ Partial Public Class CavplusImportCEVOXML
     ''' Imports cable installations with no reference lookup. A record is reported as an error only
     ''' when XMLQueryUpdate returns something other than True.
     ''' </summary>
-    Private Sub ImportCABLEINSTALLATIONButton_Click(sender As Object, e As EventArgs)
+    Private Sub ImportCABLEINSTALLATIONButton_Click(sender As Object, e As EventArgs) Handles ImportCABLEINSTALLATIONButton.Click
         Try
 
             Dim CableInstallationList As Xml.XmlNodeList
@@ -563,7 +563,7 @@ Partial Public Class CavplusImportCEVOXML
         End Try
     End Sub
 
-    Private Sub DeleteTABLECABLEINSTALLATIONButton_Click(sender As Object, e As EventArgs)
+    Private Sub DeleteTABLECABLEINSTALLATIONButton_Click(sender As Object, e As EventArgs) Handles DeleteTABLECABLEINSTALLATIONButton.Click
         Try
             Me.Cursor = Cursors.WaitCursor
             Application.DoEvents()

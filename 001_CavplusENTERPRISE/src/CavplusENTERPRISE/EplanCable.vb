@@ -692,7 +692,7 @@ Public Class EplanCable
                             style.Font = New System.Drawing.Font("Arial Black", 8, FontStyle.Bold)
                             style.TextAlign = TextAlignEnum.CenterCenter
                         End If
-                        Dim rng As CellRange = flex.GetCellRange(ROWsheet, 16)
+                        Dim rng As CellRange = flex.GetCellRange(ROWsheet, 19)
                         rng.Style = style
 
                         CheckCellPrj = True

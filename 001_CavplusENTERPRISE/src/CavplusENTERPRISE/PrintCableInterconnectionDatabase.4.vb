@@ -48,12 +48,13 @@ Partial Public Class PrintCableInterconnectionDatabase
 
             End If
 
-            ' This insert always runs. It produces one row per wire connection of each cable whose
+            ' From Board mode. It produces one row per wire connection of each cable whose
             ' from board is a chapter's reference board, tagged 'FROMinterconnection' for the
             ' connection pass. The inner joins drop any cable with no SYSTEM_CABLE entry or no
             ' SYSTEM_WIRE_CONNECTION rows. A board listed in several chapters repeats its cables
             ' once per chapter. CABLE_LENGTH_TOTAL holds the preliminary length until the length
             ' pass.
+            If IntTYPERadioButton1.Checked = True Then
             sql_cmd = "INSERT INTO TABLE_CABLE_INTERCONNECTION_DOCUMENT ( PROJECT_FRAMEWORK, CHAPTER_NUMBER, CABLE_NAME, CABLE_CODE, " +
                                  "CABLE_SECTION, CABLE_TYPE, CABLE_DIAMETER, CONNECTION_NAME, CABLE_REFERENCE_BOARD, " +
                                  "CABLE_FROM_BOARD, CABLE_FROM_TERMINAL, CABLE_TO_BOARD, CABLE_TO_TERMINAL, CABLE_NOISE_LEVEL, " +
@@ -74,6 +75,7 @@ Partial Public Class PrintCableInterconnectionDatabase
 
             DB_Cmd.CommandText = sql_cmd
             DB_Cmd.ExecuteNonQuery()
+            End If
 
 
             If IntTYPERadioButton2.Checked = True Then

@@ -185,7 +185,7 @@ Partial Public Class ProjectCable
             Dim tmpConnection As New SQLiteConnection
             ' Each click opens its own connection to the sizing database in the application folder
             ' and closes it after reading one value.
-            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             tmpConnection.Open()
 
             Dim SSQL As String
@@ -262,7 +262,7 @@ Partial Public Class ProjectCable
             End If
 
             Dim tmpConnection As New SQLiteConnection
-            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             tmpConnection.Open()
 
             Dim SSQL As String
@@ -362,7 +362,7 @@ Partial Public Class ProjectCable
             End If
 
             Dim tmpConnection As New SQLiteConnection
-            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             tmpConnection.Open()
 
             Dim SSQL As String
@@ -454,7 +454,7 @@ Partial Public Class ProjectCable
 
 
             Dim tmpConnection As New SQLiteConnection
-            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             tmpConnection.Open()
 
             Dim SSQL As String
@@ -523,7 +523,7 @@ Partial Public Class ProjectCable
             End If
 
             Dim tmpConnection As New SQLiteConnection
-            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             tmpConnection.Open()
 
             Dim SSQL As String

@@ -157,7 +157,7 @@ Partial Public Class ProjectCable
             End If
             Dim SizingDBConn As New SQLiteConnection
             ' The sizing database is read from the application's own folder.
-            SizingDBConn.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            SizingDBConn.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             SizingDBConn.Open()
             Dim SizingDBCmd As String = Nothing
             ' Only the exact strings COPPER and ALLUMINIUM pick a table. Any other conductor text
@@ -278,7 +278,7 @@ Partial Public Class ProjectCable
                 Exit Sub
             End If
             Dim SizingDBConn As New SQLiteConnection
-            SizingDBConn.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            SizingDBConn.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             SizingDBConn.Open()
             Dim SizingDBCmd As String = Nothing
             If SizeValConductor.Text = "COPPER" Then
@@ -365,7 +365,7 @@ Partial Public Class ProjectCable
                 Exit Sub
             End If
             Dim SizingDBConn As New SQLiteConnection
-            SizingDBConn.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            SizingDBConn.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             SizingDBConn.Open()
             Dim SizingDBCmd As String = Nothing
             If SizeValConductor.Text = "COPPER" Then

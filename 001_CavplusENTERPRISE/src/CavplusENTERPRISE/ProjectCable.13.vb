@@ -144,7 +144,7 @@ Partial Public Class ProjectCable
 
                         cable_length_preliminary = C1TrueDBGrid1.Columns("CABLE_LENGTH_PRELIMINARY").Value
 
-                        Dim ConnString As String = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+                        Dim ConnString As String = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
                         Dim SQLConnSizDB As New SQLite.SQLiteConnection
                         SQLConnSizDB.ConnectionString = ConnString
                         SQLConnSizDB.Open()

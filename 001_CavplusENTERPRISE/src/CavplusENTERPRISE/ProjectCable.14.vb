@@ -122,7 +122,7 @@ Partial Public Class ProjectCable
                 Dim tmpConnection As New SQLiteConnection
                 ' Each handler opens its own connection to CE.Sizing.db in the application
                 ' directory and closes it after reading one row.
-                tmpConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+                tmpConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
                 tmpConnection.Open()
 
                 Dim tmpSQL As String = Nothing
@@ -247,7 +247,7 @@ Partial Public Class ProjectCable
                 ' Open connection with database
                 ' *********************************************************************************************************************************************************************************
                 Dim tmpConnection As New SQLiteConnection
-                tmpConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+                tmpConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
                 tmpConnection.Open()
 
                 Dim tmpSQL As String = Nothing
@@ -359,7 +359,7 @@ Partial Public Class ProjectCable
                 ' Open connection with database
                 ' *********************************************************************************************************************************************************************************
                 Dim tmpConnection As New SQLiteConnection
-                tmpConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+                tmpConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
                 tmpConnection.Open()
 
                 Dim tmpSQL As String = Nothing
@@ -509,7 +509,7 @@ Partial Public Class ProjectCable
                 ' Open connection with database
                 ' *********************************************************************************************************************************************************************************
                 Dim tmpConnection As New SQLiteConnection
-                tmpConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+                tmpConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
                 tmpConnection.Open()
 
                 Dim tmpSQL As String = Nothing

@@ -70,7 +70,7 @@ Partial Public Class ProjectCable
             Dim ConnectionString As SQLiteConnection = New SQLiteConnection()
             ' The database file CE.Sizing.db is read from the application folder, and foreign key
             ' enforcement is turned on for this connection.
-            ConnectionString.ConnectionString() = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            ConnectionString.ConnectionString() = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             ConnectionString.Open()
 
             Dim Cmd As String = Nothing
@@ -210,7 +210,7 @@ Partial Public Class ProjectCable
             End If
 
             Dim ConnectionString As SQLiteConnection = New SQLiteConnection()
-            ConnectionString.ConnectionString() = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            ConnectionString.ConnectionString() = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             ConnectionString.Open()
 
             Dim Cmd As String = Nothing
@@ -390,7 +390,7 @@ Partial Public Class ProjectCable
             End If
 
             Dim ConnectionString As SQLiteConnection = New SQLiteConnection()
-            ConnectionString.ConnectionString() = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            ConnectionString.ConnectionString() = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             ConnectionString.Open()
 
             Dim Cmd As String = Nothing
@@ -524,7 +524,7 @@ Partial Public Class ProjectCable
             End If
 
             Dim ConnectionString As SQLiteConnection = New SQLiteConnection()
-            ConnectionString.ConnectionString() = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            ConnectionString.ConnectionString() = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             ConnectionString.Open()
 
             Dim Cmd As String = Nothing

@@ -53,7 +53,7 @@ Partial Public Class ProjectCable
 
             Dim _ConnSizingDb As SQLiteConnection
             _ConnSizingDb = New SQLiteConnection
-            _ConnSizingDb.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\" & "CE.Sizing.db" & ";" & "New=False; Password=;foreign keys=true;Version=3;"
+            _ConnSizingDb.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\" & "CE.Sizing.db" & ";" & "New=False;foreign keys=true;Version=3;"
             _ConnSizingDb.Open()
             Dim sSQL As String = Nothing
             Dim NRws As Integer

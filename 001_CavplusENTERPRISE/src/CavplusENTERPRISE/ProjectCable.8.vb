@@ -345,7 +345,7 @@ Partial Public Class ProjectCable
             Dim SizingConnection As New SQLiteConnection
             ' The sizing reference database is read from the executable's directory, not from the
             ' project connection string in My.Settings.
-            SizingConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            SizingConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             SizingConnection.Open()
             ' The query text is executed unchanged. Any value built into it by the caller must
             ' already be escaped.
@@ -395,7 +395,7 @@ Partial Public Class ProjectCable
         Try
 
             Dim SizingConnection As New SQLiteConnection
-            SizingConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False; Password=;foreign keys=true;Version=3;"
+            SizingConnection.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             SizingConnection.Open()
             Dim dbSelect As String = CE_Sub_QRYString
             Dim Tmp_DS_Sizing_DB_Ampacity As New DataSet

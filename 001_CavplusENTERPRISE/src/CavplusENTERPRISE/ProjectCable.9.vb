@@ -252,7 +252,7 @@ Partial Public Class ProjectCable
                 ' On update the revision date comes from the date control, so a date the user
                 ' edited or loaded is kept rather than restamped.
                 CMDPRJ.Parameters.AddWithValue("@SIZE_REVISION_DATE", SizeValSizingRevisionDate.Value.ToString("yyyy-MM-dd HH:mm:ss.fff"))
-                CMDPRJ.Parameters.AddWithValue("@SIZE_PEN_PROPOSED_SOLVANEX_CODE", SizeValPEProposedSolvanexCode.Text.ToString)
+                CMDPRJ.Parameters.AddWithValue("@SIZE_PEN_PROPOSED_SOLVANEX_CODE", SizeValPENProposedSolvanexCode.Text.ToString)
             Else
                 SQLCmd = "INSERT INTO TABLE_CABLE_SIZING 
                                         (CABLE_NAME, SIZE_REVISION_DATE, SIZE_VOLTAGE, SIZE_SYSTEM, SIZE_AMPACITY, SIZE_DV_MAX,
@@ -388,7 +388,7 @@ Partial Public Class ProjectCable
             CMDPRJ.Parameters.AddWithValue("@SIZE_PE_PROPOSED_AMPACITY", SizeValPEProposedAmpacity.Value.ToString)
             CMDPRJ.Parameters.AddWithValue("@SIZE_PE_PROPOSED_TABLE", SizeValPEProposedTable.Text.ToString)
             CMDPRJ.Parameters.AddWithValue("@SIZE_PE_PROPOSED_CABLE_PHASE", SizeValPEProposedCablePhase.Value.ToString)
-            CMDPRJ.Parameters.AddWithValue("@SIZE_PE_PROPOSED_SOLVANEX_CODE", SizeValPENProposedSolvanexCode.Text.ToString)
+            CMDPRJ.Parameters.AddWithValue("@SIZE_PE_PROPOSED_SOLVANEX_CODE", SizeValPEProposedSolvanexCode.Text.ToString)
             CMDPRJ.Parameters.AddWithValue("@SIZE_N_AMPACITY", SizeValNAmpacity.Value.ToString)
             CMDPRJ.Parameters.AddWithValue("@SIZE_N_SECTION", SizeValNSection.Value.ToString)
             CMDPRJ.Parameters.AddWithValue("@SIZE_N_PROPOSED_FORMATION", SizeValNProposedFormation.Text.ToString)

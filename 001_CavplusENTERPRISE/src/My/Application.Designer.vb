@@ -19,6 +19,10 @@ Namespace My
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
         Protected Overrides Sub OnCreateMainForm()
             Global.CavplusENTERPRISE.PdfFontResolver.Register()
+            'Every setting is given its own value once: Mono saves a setting that still holds its default as empty.
+            For Each Setting As Global.System.Configuration.SettingsProperty In My.Settings.Properties
+                My.Settings(Setting.Name) = My.Settings(Setting.Name)
+            Next
             Me.MainForm = Global.CavplusENTERPRISE.CavplusLogin
         End Sub
     End Class

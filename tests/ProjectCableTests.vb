@@ -1,0 +1,222 @@
+Imports System.IO
+Imports CavplusENTERPRISE
+Imports C1.Win.C1TrueDBGrid
+
+' Project cable jobs: the cable list (J16) and cable sizing (J17).
+Public Class ProjectCableTests
+
+    ' System catalogs (test data): wire W3 with 3 connections, W2 with 2, and a cable code for each (plus a 1-core code).
+    Private Shared Sub AddCatalog(db As String)
+        Execute(db, "INSERT INTO SYSTEM_WIRE (WIRE_CODE, WIRE_DESCRIPTION) VALUES ('W3', 'Three wires'), ('W2', 'Two wires')")
+        Execute(db, "INSERT INTO SYSTEM_WIRE_CONNECTION (WIRE_CODE, CONNECTION_NAME) VALUES ('W3', 'L1'), ('W3', 'L2'), ('W3', 'L3'), ('W2', 'L1'), ('W2', 'N')")
+        Execute(db, "INSERT INTO SYSTEM_CABLE (CABLE_CODE, CABLE_SECTION, CABLE_TYPE, CABLE_DIAMETER, WIRE_CODE) VALUES ('C3G25', '3x2.5', 'FG16', 11.5, 'W3'), ('C2X15', '2x1.5', 'FROR', 8.2, 'W2'), ('C1X10', '1x10', 'FG16R', 7.6, 'W3')")
+    End Sub
+
+    ' Signs in, makes a project with framework FW1 (headings give REV_Cable/REV_Connection), fills the catalogs and
+    ' the cables given, then opens Project Data > Cable.
+    Private Shared Function OpenCables(ByRef db As String, ParamArray cables As String()) As ProjectCable
+        ' Mono writes a user setting never read before a Save as empty; the dock side is read as a number on load.
+        My.MySettings.Default.UI_ProjectCable_CablePropertyDock = "4"
+        Dim main = OpenMainWindow()
+        db = NewProject(main)
+        AddFramework("FW1")
+        AddCatalog(db)
+        For Each c In cables
+            Execute(db, "INSERT INTO TABLE_CABLE (PROJECT_FRAMEWORK, CABLE_REVISION, CABLE_NAME, CABLE_CODE, CABLE_REFERENCE_BOARD, CABLE_LENGTH_PRELIMINARY) VALUES ('FW1', 'A', @n, 'C3G25', 'MCC1', 50)", "@n", c)
+        Next
+        SelectFramework(main, "FW1")
+        ' The grid layouts the login copies from the program's folder into the user's Config_Grid folder.
+        For Each f In Directory.GetFiles(Path.GetDirectoryName(GetType(ProjectCable).Assembly.Location), "CEnterprise_Grid_*.*")
+            File.Copy(f, My.MySettings.Default.User_MYDOCUMENT_XMLGRID_FOLDER & "/" & Path.GetFileName(f), True)
+        Next
+        Click(main, "ProjectCableButton_Click")
+        Return My.MyProject.Forms.ProjectCable
+    End Function
+
+    ' Types text into a cell of the current row as a user does (the editor stays open until the cell is left).
+    Private Shared Sub Type(grid As C1TrueDBGrid, field As String, text As String)
+        grid.Col = grid.Columns.IndexOf(field)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        grid.NotifyCurrentCellDirty(True)
+        Pump(50)
+    End Sub
+
+    ' Stands on a row the way a click does (the form refreshes the current cable on the grid's MouseClick).
+    Private Shared Sub Pick(pc As ProjectCable, row As Integer)
+        pc.C1TrueDBGrid1.Row = row
+        Pump()
+        GetType(ProjectCable).GetMethod("C1TrueDBGrid1_MouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(pc, {pc.C1TrueDBGrid1, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Pump()
+    End Sub
+
+    ' Presses a key in the cable grid (F7, F8 ...) as the grid's KeyDown event does.
+    Private Shared Sub Key(pc As ProjectCable, k As Keys)
+        GetType(ProjectCable).GetMethod("C1TrueDBGrid1_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(pc, {pc.C1TrueDBGrid1, New KeyEventArgs(k)})
+        Pump()
+    End Sub
+
+    Private Shared Function Cables(db As String) As String
+        Return String.Join(";", Query(db, "SELECT CABLE_NAME || '|' || CABLE_CODE || '|' || CABLE_REVISION || '|' || CABLE_REFERENCE_BOARD || '|' || IFNULL(CABLE_NOISE_LEVEL, '') FROM TABLE_CABLE ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+    End Function
+
+    <Fact>
+    Public Sub CableList_AddDuplicateRenameDelete()
+        OnUi(Sub()
+                 Dim db As String = Nothing
+                 Dim pc = OpenCables(db)
+                 Dim g = pc.C1TrueDBGrid1
+                 Click(pc, "AddNewButton_Click")
+                 Type(g, "CABLE_NAME", "MCC1-W3001")
+                 Type(g, "CABLE_CODE", "C3G25")
+                 Type(g, "CABLE_TO_BOARD", "M1")
+                 Click(pc, "AddNewButton_Click")
+                 Type(g, "CABLE_NAME", "JB7-W2010")
+                 Type(g, "CABLE_TO_BOARD", "M2")
+                 g.Row = 0
+                 Pump()
+                 ' Revision, reference board, noise level and the default code come from the name.
+                 Assert.Equal("MCC1-W3001|C3G25|A|MCC1|3;JB7-W2010|CE.Sys.Cable|A|JB7|2", Cables(db))
+
+                 For Each t In {"L1", "L2", "L3"}
+                     Execute(db, "INSERT INTO TABLE_INTERCONNECTION (CABLE_NAME, CONNECTION_REVISION, CONNECTION_FROM) VALUES ('MCC1-W3001', 'A', @t)", "@t", t)
+                 Next
+                 Click(pc, "ViewAllRibbonButton_Click")
+                 Pick(pc, 0)
+                 Key(pc, Keys.F7)
+                 g.Row = 0
+                 Pump()
+                 Assert.Contains("MCC1-W3002|CE.Sys.Cable|A|MCC1|3", Cables(db))
+
+                 Click(pc, "ViewAllRibbonButton_Click")
+                 g.Row = 0 : g.Col = 0 : Pump()
+                 pc.FRValSearchString.Text = "JB7-W2010"
+                 pc.FRValReplaceString.Text = "JB9-W2010"
+                 pc.FRCheckCableName.Checked = False
+                 Click(pc, "FRBtnFindReplace_Click")
+                 Assert.Contains("JB9-W2010|CE.Sys.Cable", Cables(db))
+
+                 Click(pc, "ViewAllRibbonButton_Click")
+                 Pick(pc, 0)
+                 Answers.Enqueue(DialogResult.Yes)
+                 Key(pc, Keys.F8)
+                 Assert.Equal("JB9-W2010|CE.Sys.Cable|A|JB7|2;MCC1-W3002|CE.Sys.Cable|A|MCC1|3", Cables(db))
+                 Assert.Equal(0L, Query(db, "SELECT COUNT(*) FROM TABLE_INTERCONNECTION").Rows(0)(0))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CableCode_WithFewerWiresThanTheConnections_IsRefused()
+        OnUi(Sub()
+                 Dim db As String = Nothing
+                 Dim pc = OpenCables(db, "MCC1-W3001", "MCC1-W3002")
+                 Dim g = pc.C1TrueDBGrid1
+                 For Each t In {"L1", "L2", "L3"}
+                     Execute(db, "INSERT INTO TABLE_INTERCONNECTION (CABLE_NAME, CONNECTION_REVISION, CONNECTION_FROM) VALUES ('MCC1-W3001', 'A', @t)", "@t", t)
+                 Next
+                 Pick(pc, 0)
+                 Type(g, "CABLE_CODE", "C2X15")
+                 g.Col = g.Columns.IndexOf("CABLE_NOTE")
+                 Pump()
+                 Assert.Contains("New Cable code not correct for current interconnection ... | MiraZo error ...", Messages)
+                 Assert.Equal("C3G25", CStr(g.Columns("CABLE_CODE").Value))
+
+                 ' A cable with no connections takes the two-wire code.
+                 Pick(pc, 1)
+                 Type(g, "CABLE_CODE", "C2X15")
+                 g.Col = g.Columns.IndexOf("CABLE_NOTE")
+                 Pump()
+                 Assert.Equal("MCC1-W3001|C3G25|A|MCC1|;MCC1-W3002|C2X15|A|MCC1|", Cables(db))
+             End Sub)
+    End Sub
+
+    ' Fills the sizing inputs of a 30 kW, 400 V three-phase load on one-core copper cables in a tray.
+    Private Shared Sub SizingInputs(pc As ProjectCable, system As String, powerType As String)
+        Click(pc, "SizeBtnNewCalculation_Click")
+        pc.SizeChkLinkCableSizing.Checked = True
+        pc.SizeValVoltage.Text = "400"
+        pc.SizeValSystem.Text = system
+        pc.SizeValPowerType.Text = powerType
+        pc.SizeValPower.Text = "30"
+        pc.SizeValPowerFactor.Text = "0.8"
+        pc.SizeValEfficiency.Text = "0.9"
+        pc.SizeValConductor.Text = "COPPER"
+        pc.SizeValCoresType.Text = "1 CORE"
+        pc.SizeValLaying.Text = "Cable tray (FA)"
+        pc.SizeValInsulation.Text = "XLPE-HEPR"
+        pc.SizeValCircuitNumbers.Text = "2"
+        pc.SizeValTemperatureAmbient.Text = "40"
+        pc.SizeValDvPercMax.Text = "4"
+    End Sub
+
+    <Fact>
+    Public Sub Sizing_RunSavedAndProposedCodeWrittenIntoTheCable()
+        OnUi(Sub()
+                 Dim db As String = Nothing
+                 Dim pc = OpenCables(db, "MCC1-W3001")
+                 Assert.True(pc.C1DockingTabPage3.Enabled)
+                 Pick(pc, 0)
+                 pc.C1DockingTab1.SelectedIndex = 2
+                 SizingInputs(pc, "3P+PE (motor)", "Active Power")
+                 For Each b In {"SizeBtnCalculateAmpacity", "SizeBtnCustomDerating", "SizeBtnK2A", "SizeBtnK3A", "SizeBtnCalculateAmpacityDerated",
+                                "SizeBtnSelectFormationCable", "SizeBtnDVpercCable", "SizeBtnIIMax", "SizeBtnAmpacityCCMax", "SizeBtnTimeBreaker",
+                                "SizeBtnI2TK2S2", "SizeBtnPeSection"}
+                     Click(pc, b & "_Click")
+                 Next
+                 pc.C1TrueDBGrid2.Row = 3 : Pump()
+                 Click(pc, "UpdateCableCodeSizingButton_Click")
+                 Click(pc, "UpdateCableCodePESizingButton_Click")
+                 Click(pc, "SizeBtnSaveSizing_Click")
+                 Dim r = Query(db, "SELECT * FROM TABLE_CABLE_SIZING").Rows(0)
+                 ' I = 30 kW / (sqrt(3) 400 V 0.8 0.9) = 60 A; K2A(40 C, XLPE) 0.91 x K3A(2 circuits) 0.8 = 0.728; 60 / 0.728 = 82.4 A.
+                 Assert.Equal("MCC1-W3001", r("CABLE_NAME"))
+                 Assert.Equal(60L, r("SIZE_AMPACITY"))
+                 Assert.Equal(0.728, CDbl(r("SIZE_AMPACITY_CORRECTION_FACTORS")), 3)
+                 ' The largest 1-core tray ampacity not above 82.4 A: 1x10 (71 A), one cable per phase.
+                 Assert.Equal("1x10", r("SIZE_PROPOSED_FORMATION"))
+                 Assert.Equal(71L, r("SIZE_PROPOSED_AMPACITY"))
+                 Assert.Equal(1L, r("SIZE_PROPOSED_CABLE_PHASE"))
+                 Assert.True(CDbl(r("SIZE_DV")) > 0)
+                 Assert.Equal("Verified", r("SIZE_I2T_K2S2"))
+                 ' PE: 1 kA x sqrt(0.1 s) / 115 = 2.75 mm2, next section 1x4.
+                 Assert.Equal("1x4", r("SIZE_PE_PROPOSED_FORMATION"))
+                 Assert.Equal("C1X10", r("SIZE_PROPOSED_SOLVANEX_CODE"))
+                 Assert.Equal("C1X10", r("SIZE_PE_PROPOSED_SOLVANEX_CODE"))
+                 Assert.Equal("", r("SIZE_PEN_PROPOSED_SOLVANEX_CODE"))
+
+                 Click(pc, "InputButton1_Click")
+                 pc.C1TrueDBGrid1.Col = pc.C1TrueDBGrid1.Columns.IndexOf("CABLE_NOTE")
+                 Pump()
+                 Assert.Equal("C1X10", Query(db, "SELECT CABLE_CODE FROM TABLE_CABLE").Rows(0)(0))
+
+                 Answers.Enqueue(DialogResult.Yes)
+                 Click(pc, "SizeBtnDeleteSizing_Click")
+                 Assert.Equal(0L, Query(db, "SELECT COUNT(*) FROM TABLE_CABLE_SIZING").Rows(0)(0))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Sizing_RefusesWhatItCannotSize()
+        OnUi(Sub()
+                 Dim db As String = Nothing
+                 Dim pc = OpenCables(db, "MCC1-W3001")
+                 Pick(pc, 0)
+                 pc.C1DockingTab1.SelectedIndex = 2
+                 ' A DC line carries no reactive power.
+                 SizingInputs(pc, "DC", "Reactive Power")
+                 Click(pc, "SizeBtnCalculateAmpacity_Click")
+                 Assert.Equal("", pc.SizeValAmpacity.Text)
+                 Assert.Contains(Messages, Function(m) m.StartsWith("Calculation Not possible"))
+
+                 ' A derated current below every table ampacity has no formation.
+                 SizingInputs(pc, "3P+PE (motor)", "Active Power")
+                 pc.SizeValPower.Text = "1"
+                 For Each b In {"SizeBtnCalculateAmpacity", "SizeBtnCustomDerating", "SizeBtnK2A", "SizeBtnK3A", "SizeBtnCalculateAmpacityDerated", "SizeBtnSelectFormationCable"}
+                     Click(pc, b & "_Click")
+                 Next
+                 Assert.Equal("", pc.SizeValCableProposedFormation.Text)
+                 Assert.Contains("Coefficient not applicable in relation to the reference parameter ... | Cavplus Enterprise info ...", Messages)
+             End Sub)
+    End Sub
+
+End Class
