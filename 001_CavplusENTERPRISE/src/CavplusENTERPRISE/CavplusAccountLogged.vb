@@ -198,9 +198,9 @@ Public Class CavplusAccountLogged
             '-------------------------------------------------------------
             'carico i dati 
             '-------------------------------------------------------------
-            Dim CE_Sub_QRY As String = "SELECT * FROM SYSTEM_ROUTE; "
+            Dim CE_Sub_QRY As String = "SELECT * FROM NETWORK_LOCKED; "
 
-            CE_TableName = "SYSTEM_ROUTE"
+            CE_TableName = "NETWORK_LOCKED"
             Load_DataBASE(CE_Sub_QRY, CE_TableName)
             '-------------------------------------------------------------
 
@@ -487,7 +487,7 @@ Public Class CavplusAccountLogged
 
     ''' <summary>
     ''' Runs the query box text as the grid's source. Edits, deletes and the timestamp check still
-    ''' address SYSTEM_ROUTE by ID, so a query used for editing has to return that table's ID and
+    ''' address NETWORK_LOCKED by ID, so a query used for editing has to return that table's ID and
     ''' ID_TIMESTAMP columns.
     ''' </summary>
     Private Sub QueryButton_Click(sender As Object, e As EventArgs) Handles QueryButton.Click
@@ -499,7 +499,7 @@ Public Class CavplusAccountLogged
             'carico i dati 
             '-------------------------------------------------------------
 
-            CE_TableName = "SYSTEM_ROUTE"
+            CE_TableName = "NETWORK_LOCKED"
             Load_DataBASE(CE_LastQuery, CE_TableName)
             '-------------------------------------------------------------
 
