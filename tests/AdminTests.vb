@@ -1,29 +1,9 @@
 Imports System.IO
-Imports C1.Win.C1TrueDBGrid
 Imports CavplusENTERPRISE
 
 ' Administration and account jobs (J38-J41): Users Logged, Users Management, the users-db and string
 ' crypto tools, Account info.
 Public Class AdminTests
-
-    ' Types a value into a cell of the current row: stand on the cell, open its editor, type.
-    Private Shared Sub Type(grid As C1TrueDBGrid, field As String, text As String)
-        grid.Col = grid.Columns.IndexOf(field)
-        grid.BeginEdit(True)
-        grid.Columns(field).Text = text
-    End Sub
-
-    ' Index of the row whose field holds the value.
-    Private Shared Function RowOf(grid As C1TrueDBGrid, field As String, value As String) As Integer
-        For r As Integer = 0 To grid.Rows.Count - 1
-            If Convert.ToString(grid.Item(r, field)) = value Then Return r
-        Next
-        Return -1
-    End Function
-
-    Private Shared Function Rows(db As String, sql As String) As String
-        Return String.Join(" ", Query(db, sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
-    End Function
 
     ' The USERS rows of the users db, decrypted, one "USERNAME|PASSWORD|EMAIL" string a row.
     Private Shared Function Users(usersDb As String) As String()
@@ -38,12 +18,9 @@ Public Class AdminTests
                  My.MySettings.Default.CavplusE_PrjDB_Name = Nothing
                  Click(main, "UsersLoggedButton_Click")
                  Assert.Equal({"Create a new project, load or open last one ... | Cavplus Enterprise info ..."}, Messages)
-                 Dim db = NewProject(main)
-                 AddFramework("FW1")
-                 SelectFramework(main, "FW1")
+                 Dim db = OpenProject(main)
                  Execute(db, "INSERT INTO NETWORK_LOCKED (PROJECT_USERNAME, PROJECT_FRAMEWORK) VALUES ('OTHER', 'FW1')")
                  Execute(db, "INSERT INTO SYSTEM_ROUTE (ROUTE_CODE, ROUTE_DIMENSION, ROUTE_TYPE) VALUES ('R-P', 100, 'P')")
-                 Messages.Clear()
                  main.ribbonStyleCombo.SelectedItem = "Blue"
                  Click(main, "UsersLoggedButton_Click")
                  Dim form As CavplusAccountLogged = My.MyProject.Forms.CavplusAccountLogged
@@ -53,16 +30,16 @@ Public Class AdminTests
                  Assert.Equal({admin, "OTHER"}, Enumerable.Range(0, grid.Rows.Count).Select(Function(r) Convert.ToString(grid.Item(r, "PROJECT_USERNAME"))))
                  grid.Row = RowOf(grid, "PROJECT_USERNAME", "OTHER")
                  Pump()
-                 Type(grid, "PROJECT_USER_NOTE", "away")
+                 TypeCells(grid, "PROJECT_USER_NOTE", "away")
                  grid.Row = 0
                  Pump()
-                 Assert.Equal("OTHER|away", Rows(db, "SELECT PROJECT_USERNAME, PROJECT_USER_NOTE FROM NETWORK_LOCKED WHERE PROJECT_USER_NOTE IS NOT NULL"))
+                 Assert.Equal({"OTHER|away"}, Rows(db, "SELECT PROJECT_USERNAME, PROJECT_USER_NOTE FROM NETWORK_LOCKED WHERE PROJECT_USER_NOTE IS NOT NULL"))
                  grid.Row = RowOf(grid, "PROJECT_USERNAME", "OTHER")
                  Pump()
                  Answers.Enqueue(DialogResult.Yes)
                  Click(form, "DeleteButton_Click")
-                 Assert.Equal(admin, Rows(db, "SELECT PROJECT_USERNAME FROM NETWORK_LOCKED"))
-                 Assert.Equal("CE.Sys.Route R-P", Rows(db, "SELECT ROUTE_CODE FROM SYSTEM_ROUTE ORDER BY ID"))
+                 Assert.Equal({admin}, Rows(db, "SELECT PROJECT_USERNAME FROM NETWORK_LOCKED"))
+                 Assert.Equal({"CE.Sys.Route", "R-P"}, Rows(db, "SELECT ROUTE_CODE FROM SYSTEM_ROUTE ORDER BY ID"))
                  Assert.Equal(1, grid.Rows.Count)
                  Assert.DoesNotContain(Messages, Function(m) m.Contains("error"))
              End Sub)
@@ -80,16 +57,12 @@ Public Class AdminTests
                  Click(um, "DecryptDataToolStripMenuItem_Click")
                  Assert.Equal("ADMIN", grid.Item(0, "USERNAME"))
                  Click(um, "AddNewButton_Click")
-                 Type(grid, "NAME", "Bob")
-                 Type(grid, "SURNAME", "Rossi")
-                 Type(grid, "EMAIL", "bob@plant.example")
-                 Type(grid, "USERNAME", "BOB")
-                 Type(grid, "PASSWORD", "first")
+                 TypeCells(grid, "NAME", "Bob", "SURNAME", "Rossi", "EMAIL", "bob@plant.example", "USERNAME", "BOB", "PASSWORD", "first")
                  grid.Row = 0
                  Pump()
                  grid.Row = RowOf(grid, "USERNAME", "BOB")
                  Pump()
-                 Type(grid, "PASSWORD", "second")
+                 TypeCells(grid, "PASSWORD", "second")
                  grid.Row = 0
                  Pump()
                  Click(um, "EncryptDataToolStripMenuItem_Click")
@@ -112,7 +85,7 @@ Public Class AdminTests
                  Assert.Equal(encrypted, Rows(usersDb, "SELECT USERNAME, PASSWORD FROM USERS ORDER BY ID"))
                  Answers.Enqueue(DialogResult.Yes)
                  Click(main, "UsersDbDecrypt_Click")
-                 Assert.Equal("ADMIN|CE2020", Rows(usersDb, "SELECT USERNAME, PASSWORD FROM USERS WHERE ID = 1"))
+                 Assert.Equal({"ADMIN|CE2020"}, Rows(usersDb, "SELECT USERNAME, PASSWORD FROM USERS WHERE ID = 1"))
                  Answers.Enqueue(DialogResult.Yes)
                  Click(main, "UsersDbEncrypt_Click")
                  Assert.Equal(encrypted, Rows(usersDb, "SELECT USERNAME, PASSWORD FROM USERS ORDER BY ID"))

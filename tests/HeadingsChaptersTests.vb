@@ -41,9 +41,7 @@ Public Class HeadingsChaptersTests
     Public Sub ReferenceDrawings_TwoRows_StaleEditRefused()
         OnUi(Sub()
                  Dim main = OpenMainWindow()
-                 Dim db = NewProject(main)
-                 AddFramework("FW1")
-                 SelectFramework(main, "FW1")
+                 Dim db = OpenProject(main)
                  Click(main, "ReferenceDrawingsRibbonButton_Click")
                  Dim drawings = main.MdiChildren.OfType(Of ProjectReferenceDrawing).Single()
                  Dim grid = drawings.C1TrueDBGrid1
@@ -53,8 +51,7 @@ Public Class HeadingsChaptersTests
                      grid.Columns("DRAWING_TITLE").Text = "Title " & n
                  Next
                  Click(drawings, "AddNewButton_Click")
-                 Dim rows = Query(db, "SELECT DRAWING_NUMBER, DRAWING_TITLE, PROJECT_FRAMEWORK FROM HEADING_REFERENCE_DRAWINGS ORDER BY ID")
-                 Assert.Equal({"D-001|Title D-001|FW1", "D-002|Title D-002|FW1"}, rows.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+                 Assert.Equal({"D-001|Title D-001|FW1", "D-002|Title D-002|FW1"}, Rows(db, "SELECT DRAWING_NUMBER, DRAWING_TITLE, PROJECT_FRAMEWORK FROM HEADING_REFERENCE_DRAWINGS ORDER BY ID"))
 
                  Click(drawings, "ViewAllToolStripMenuItem_Click")
                  grid.MoveFirst()
@@ -88,7 +85,7 @@ Public Class HeadingsChaptersTests
                      chapter.ListBox1.SetSelected(i, True)
                  Next
                  Dim drop As New DragEventArgs(New DataObject(chapter.ListBox1.SelectedItems), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move)
-                 chapter.GetType().GetMethod("ListBox2_DragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(chapter, New Object() {chapter.ListBox2, drop})
+                 Click(chapter, "ListBox2_DragDrop", drop)
                  Assert.Equal({"B2"}, chapter.ListBox1.Items.Cast(Of String))
                  Assert.Equal({"B1", "B3", "B4"}, chapter.ListBox2.Items.Cast(Of String))
 
@@ -100,8 +97,7 @@ Public Class HeadingsChaptersTests
                  chapter.StartChapterNumberTextBox.Text = "200"
                  chapter.MultipleChapterNumberTextBox.Text = "5"
                  Click(chapter, "GenerationofChaptersListMenuItem_Click")
-                 Dim rows = Query(db, "SELECT CABLE_REFERENCE_BOARD, CHAPTER_NUMBER, PROJECT_FRAMEWORK FROM CHAPTER_TABLE_CABLE ORDER BY ID")
-                 Assert.Equal({"B1|200|FW1", "B3|205|FW1", "B4|210|FW1"}, rows.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+                 Assert.Equal({"B1|200|FW1", "B3|205|FW1", "B4|210|FW1"}, Rows(db, "SELECT CABLE_REFERENCE_BOARD, CHAPTER_NUMBER, PROJECT_FRAMEWORK FROM CHAPTER_TABLE_CABLE ORDER BY ID"))
 
                  Click(chapter, "ExportSelectedListCableBoardMenuItem_Click")
                  Dim file As String = Path.Combine(My.MySettings.Default.User_MYDOCUMENT_FOLDER, "CHAPTER List - SELECTED Cable Reference Board.txt")

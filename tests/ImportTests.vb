@@ -43,9 +43,7 @@ Public Class ImportTests
     Public Sub EplanCable_LoadAnalyzeImport_MarksFaultsAndAddsTheGoodCables()
         OnUi(Sub()
                  Dim main = OpenMainWindow()
-                 Dim db = NewProject(main)
-                 AddFramework("FW1")
-                 SelectFramework(main, "FW1")
+                 Dim db = OpenProject(main)
                  Execute(db, "INSERT INTO TABLE_CABLE (PROJECT_FRAMEWORK, CABLE_REVISION, CABLE_NAME, CABLE_CODE, CABLE_REFERENCE_BOARD) VALUES ('FW1', 'A', 'W1', 'CE.Sys.Cable', 'Q1')")
                  Dim book As String = My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/Eplan.xlsx"
                  Dim ok As String() = {"", "CE.Sys.Cable", "", "", "P", "Q5", "X1", "M1", "U1", "10", "12.5", "11", "", "", "7", "Q5", "B", "", "FW1"}
@@ -148,7 +146,7 @@ Public Class ImportTests
                  For Each e In expected
                      Assert.True(e.Value = count(e.Key), e.Key & ": " & count(e.Key))
                  Next
-                 Assert.Equal("K1 R1 1,K1 R2 2,K2 R2 1", String.Join(",", Query(db, "SELECT CABLE_NAME || ' ' || ROUTE_NAME || ' ' || ROUTE_SEQUENCE FROM TABLE_CABLE_INSTALLATION ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) r(0))))
+                 Assert.Equal({"K1|R1|1", "K1|R2|2", "K2|R2|1"}, Rows(db, "SELECT CABLE_NAME, ROUTE_NAME, ROUTE_SEQUENCE FROM TABLE_CABLE_INSTALLATION ORDER BY ID"))
                  Dim folder As String = Path.GetDirectoryName(xml)
                  Assert.Equal(14, Directory.GetFiles(folder, "Plant - XML LogFILE import [*].txt").Length)
                  Assert.Contains(">>>>> DATA ERROR <<<<<" & Environment.NewLine & "Wire Code: F3G1.5", File.ReadAllText(folder & "/Plant - XML LogFILE import [SYSTEM_WIRE].txt"))

@@ -8,8 +8,7 @@ Public Class PrintDocumentTests
     ' three cables of two codes, their connections and routes; FW1 selected, the report templates in place.
     Private Shared Function PrintProject() As CavplusE
         Dim main = OpenMainWindow()
-        Dim db = NewProject(main)
-        AddFramework("FW1")
+        Dim db = OpenProject(main)
         Execute(db, "INSERT INTO SYSTEM_WIRE (WIRE_CODE, WIRE_DESCRIPTION) VALUES ('W3', 'Three wires'), ('W2', 'Two wires')")
         Execute(db, "INSERT INTO SYSTEM_WIRE_CONNECTION (WIRE_CODE, CONNECTION_NAME) VALUES ('W3', 'L1'), ('W3', 'L2'), ('W3', 'L3'), ('W2', 'L1'), ('W2', 'N')")
         Execute(db, "INSERT INTO SYSTEM_CABLE (CABLE_CODE, CABLE_SECTION, CABLE_TYPE, CABLE_DIAMETER, WIRE_CODE) VALUES ('C3G25', '3x2.5', 'FG16', 11.5, 'W3'), ('C2X15', '2x1.5', 'FROR', 8.2, 'W2')")
@@ -28,7 +27,6 @@ Public Class PrintDocumentTests
         Next
         Execute(db, "INSERT INTO TABLE_ROUTE (PROJECT_FRAMEWORK, ROUTE_REVISION, ROUTE_NAME, ROUTE_CODE, ROUTE_LENGTH, ROUTE_NOISE_LEVEL) VALUES ('FW1', 'A', 'R010', 'TRAY50', 12.3, 'P'), ('FW1', 'A', 'R020', 'TRAY50', 4.5, 'P')")
         Execute(db, "INSERT INTO TABLE_CABLE_INSTALLATION (CABLE_NAME, INSTALLATION_REVISION, ROUTE_NAME, ROUTE_SEQUENCE, PROJECT_FRAMEWORK) VALUES ('QE1-W001', 'A', 'R010', 1, 'FW1'), ('QE1-W001', 'A', 'R020', 2, 'FW1'), ('QE2-W001', 'A', 'R010', 1, 'FW1')")
-        SelectFramework(main, "FW1")
         ' The templates and notes, copied from the program's folder to Config_Report as CavplusLogin.VerifyCeConfigFolder does
         Dim reports As String = My.MySettings.Default.User_MYDOCUMENT_XMLREPORT_FOLDER
         For Each f In Directory.GetFiles(Path.GetDirectoryName(GetType(CavplusE).Assembly.Location), "CEnterprise_Report*.*", SearchOption.AllDirectories)
@@ -47,22 +45,15 @@ Public Class PrintDocumentTests
         Return My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/DOC-FW1-" & name & ext
     End Function
 
-    Private Shared Function PdfText(file As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim text = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-        Return text
-    End Function
-
     ' No error box but the one Mono gives when Process.Start opens a written document ("Access denied").
     Private Shared Sub NoErrors()
         Assert.Empty(Messages.Where(Function(m) m.ToLower().Contains("error") AndAlso Not m.StartsWith("Access denied")))
     End Sub
 
     ' The text of what a preview window's viewer shows, written out as a PDF.
-    Private Shared Function PreviewText(viewer As C1.Win.FlexViewer.C1FlexViewer) As String
+    Private Shared Function PreviewText(preview As Form) As String
         Dim file = Path.GetTempFileName()
-        DirectCast(viewer.DocumentSource, C1.Win.FlexReport.C1FlexReport).RenderToFilter(New C1.Win.C1Document.Export.PdfFilter With {.FileName = file})
+        DirectCast(preview.Controls.OfType(Of C1.Win.FlexViewer.C1FlexViewer).Single().DocumentSource, C1.Win.FlexReport.C1FlexReport).RenderToFilter(New C1.Win.C1Document.Export.PdfFilter With {.FileName = file})
         Return PdfText(file)
     End Function
 
@@ -82,6 +73,17 @@ Public Class PrintDocumentTests
         Return String.Join(vbLf, lines)
     End Function
 
+    ' Previews the document in its window (T) and exports it as PDF and XLS: each shows the text given; no error box came.
+    Private Shared Sub PreviewAndExport(Of T As Form)(form As Form, name As String, preview As String, pdf As String, xls As String)
+        Click(form, "PrintDocument_Click")
+        Assert.Contains(preview, PreviewText(Application.OpenForms.OfType(Of T).Single()))
+        Click(form, "ExportDocumentPDF_Click")
+        Assert.Contains(pdf, PdfText(Document(name, ".pdf")))
+        Click(form, "ExportDocumentXLS_Click")
+        Assert.Contains(xls, XlsText(Document(name, ".xls")))
+        NoErrors()
+    End Sub
+
     <Fact>
     Public Sub TableOfCable_IsCreatedPreviewedAndExported()
         OnUi(Sub()
@@ -92,13 +94,12 @@ Public Class PrintDocumentTests
                  Assert.StartsWith("Printing Database is Empty", Messages.Last())
                  Assert.False(File.Exists(Document("CABLE (Table of Cable)", ".pdf")))
                  Click(form, "CreateDatabase_Click")
-                 Dim rows = Query(printDb, "SELECT CHAPTER_NUMBER, CABLE_NAME, CABLE_CODE, CABLE_LENGTH_TOTAL, CABLE_NOTE, ROUTE_NAME_1, ROUTE_NAME_2 FROM TABLE_CABLE_DOCUMENT ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToList()
-                 Assert.Equal({"1 QE1-W001 C3G25 21 Routing Length R010 R020", "1 QE1-W002 C3G25 40 Preliminary Length  ", "2 QE2-W001 C2X15 15 Routing Length R010 "}, rows)
+                 Assert.Equal({"1|QE1-W001|C3G25|21|Routing Length|R010|R020", "1|QE1-W002|C3G25|40|Preliminary Length||", "2|QE2-W001|C2X15|15|Routing Length|R010|"}, Rows(printDb, "SELECT CHAPTER_NUMBER, CABLE_NAME, CABLE_CODE, CABLE_LENGTH_TOTAL, CABLE_NOTE, ROUTE_NAME_1, ROUTE_NAME_2 FROM TABLE_CABLE_DOCUMENT ORDER BY ID"))
                  Click(form, "PrintDocument_Click")
                  Click(form, "PrintQRCode1_Click")
                  Dim previews = Application.OpenForms.OfType(Of PrintCable).ToList()
                  Assert.Equal(2, previews.Count)
-                 Assert.Contains("QE1-W001", PreviewText(previews(0).C1FlexViewer1))
+                 Assert.Contains("QE1-W001", PreviewText(previews(0)))
                  Click(form, "ExportDocumentPDF_Click")
                  Dim pdf = PdfText(Document("CABLE (Table of Cable)", ".pdf"))
                  Assert.Contains("QE1-W002", pdf)
@@ -116,15 +117,8 @@ Public Class PrintDocumentTests
                  Dim main = PrintProject()
                  Dim form = Opened(Of PrintInterconnectionDatabase)(main, "PrintTIRibbonButton_Click")
                  Click(form, "CreateDatabase_Click")
-                 Dim rows = Query(Document("INTERCONNECTION (Interconnection Table)", ".cavdb"), "SELECT CHAPTER_NUMBER, CABLE_NAME, CONNECTION_NAME, CONNECTION_FROM, CONNECTION_TO FROM TABLE_INTERCONNECTION_DOCUMENT ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToList()
-                 Assert.Equal({"1 QE1-W001 L1 X1:1 M101:U", "1  L2 X1:2 M101:V", "1  L3  ", "1 QE1-W002 L1  ", "1  L2  ", "1  L3  ", "2 QE2-W001 L1 X9:1 LS201:1", "2  N  "}, rows)
-                 Click(form, "PrintDocument_Click")
-                 Assert.Contains("X9:1", PreviewText(Application.OpenForms.OfType(Of PrintInterconnection).Single().C1FlexViewer1))
-                 Click(form, "ExportDocumentPDF_Click")
-                 Assert.Contains("M101:V", PdfText(Document("INTERCONNECTION (Interconnection Table)", ".pdf")))
-                 Click(form, "ExportDocumentXLS_Click")
-                 Assert.Contains("LS201:1", XlsText(Document("INTERCONNECTION (Interconnection Table)", ".xls")))
-                 NoErrors()
+                 Assert.Equal({"1|QE1-W001|L1|X1:1|M101:U", "1||L2|X1:2|M101:V", "1||L3||", "1|QE1-W002|L1||", "1||L2||", "1||L3||", "2|QE2-W001|L1|X9:1|LS201:1", "2||N||"}, Rows(Document("INTERCONNECTION (Interconnection Table)", ".cavdb"), "SELECT CHAPTER_NUMBER, CABLE_NAME, CONNECTION_NAME, CONNECTION_FROM, CONNECTION_TO FROM TABLE_INTERCONNECTION_DOCUMENT ORDER BY ID"))
+                 PreviewAndExport(Of PrintInterconnection)(form, "INTERCONNECTION (Interconnection Table)", "X9:1", "M101:V", "LS201:1")
              End Sub)
     End Sub
 
@@ -134,15 +128,8 @@ Public Class PrintDocumentTests
                  Dim main = PrintProject()
                  Dim form = Opened(Of PrintRouteDatabase)(main, "PrintTRORibbonButton_Click")
                  Click(form, "CreateDatabase_Click")
-                 Dim rows = Query(Document("ROUTE (Table of Route)", ".cavdb"), "SELECT ROUTE_NAME, ROUTE_FILLING, CABLE_NAME FROM TABLE_ROUTE_DOCUMENT ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToList()
-                 Assert.Equal({"R010 39.4 QE1-W001", "  QE2-W001", "R020 23 QE1-W001"}, rows)
-                 Click(form, "PrintDocument_Click")
-                 Assert.Contains("R020", PreviewText(Application.OpenForms.OfType(Of PrintRoute).Single().C1FlexViewer1))
-                 Click(form, "ExportDocumentPDF_Click")
-                 Assert.Contains("QE2-W001", PdfText(Document("ROUTE (Table of Route)", ".pdf")))
-                 Click(form, "ExportDocumentXLS_Click")
-                 Assert.Contains("R010", XlsText(Document("ROUTE (Table of Route)", ".xls")))
-                 NoErrors()
+                 Assert.Equal({"R010|39.4|QE1-W001", "||QE2-W001", "R020|23|QE1-W001"}, Rows(Document("ROUTE (Table of Route)", ".cavdb"), "SELECT ROUTE_NAME, ROUTE_FILLING, CABLE_NAME FROM TABLE_ROUTE_DOCUMENT ORDER BY ID"))
+                 PreviewAndExport(Of PrintRoute)(form, "ROUTE (Table of Route)", "R020", "QE2-W001", "R010")
              End Sub)
     End Sub
 
@@ -152,15 +139,8 @@ Public Class PrintDocumentTests
                  Dim main = PrintProject()
                  Dim form = Opened(Of PrintCableInterconnectionDatabase)(main, "PrintTCIRibbonButton_Click")
                  Click(form, "CreateDatabase_Click")
-                 Dim rows = Query(Document("CABLE_INSTALLATION (Table of Cable & Interconnection)", ".cavdb"), "SELECT CHAPTER_NUMBER, CABLE_NAME, CONNECTION_NAME, CONNECTION_FROM, CONNECTION_TO, CABLE_LENGTH_TOTAL FROM TABLE_CABLE_INTERCONNECTION_DOCUMENT ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)).ToList()
-                 Assert.Equal({"1 QE1-W001 L1 X1:1 M101:U 21", "1  L2 X1:2 M101:V ", "1  L3   ", "1 QE1-W002 L1   0", "1  L2   ", "1  L3   ", "2 QE2-W001 L1 X9:1 LS201:1 15", "2  N   "}, rows)
-                 Click(form, "PrintDocument_Click")
-                 Assert.Contains("X9:1", PreviewText(Application.OpenForms.OfType(Of PrintCableInterconnection).Single().C1FlexViewer1))
-                 Click(form, "ExportDocumentPDF_Click")
-                 Assert.Contains("M101:V", PdfText(Document("CABLE_INSTALLATION (Table of Cable & Interconnection)", ".pdf")))
-                 Click(form, "ExportDocumentXLS_Click")
-                 Assert.Contains("LS201:1", XlsText(Document("CABLE_INSTALLATION (Table of Cable & Interconnection)", ".xls")))
-                 NoErrors()
+                 Assert.Equal({"1|QE1-W001|L1|X1:1|M101:U|21", "1||L2|X1:2|M101:V|", "1||L3|||", "1|QE1-W002|L1|||0", "1||L2|||", "1||L3|||", "2|QE2-W001|L1|X9:1|LS201:1|15", "2||N|||"}, Rows(Document("CABLE_INSTALLATION (Table of Cable & Interconnection)", ".cavdb"), "SELECT CHAPTER_NUMBER, CABLE_NAME, CONNECTION_NAME, CONNECTION_FROM, CONNECTION_TO, CABLE_LENGTH_TOTAL FROM TABLE_CABLE_INTERCONNECTION_DOCUMENT ORDER BY ID"))
+                 PreviewAndExport(Of PrintCableInterconnection)(form, "CABLE_INSTALLATION (Table of Cable & Interconnection)", "X9:1", "M101:V", "LS201:1")
              End Sub)
     End Sub
 

@@ -1,6 +1,4 @@
-Imports System.IO
 Imports CavplusENTERPRISE
-Imports C1.Win.C1TrueDBGrid
 
 ' Project cable jobs: the cable list (J16) and cable sizing (J17).
 Public Class ProjectCableTests
@@ -18,46 +16,18 @@ Public Class ProjectCableTests
         ' Mono writes a user setting never read before a Save as empty; the dock side is read as a number on load.
         My.MySettings.Default.UI_ProjectCable_CablePropertyDock = "4"
         Dim main = OpenMainWindow()
-        db = NewProject(main)
-        AddFramework("FW1")
+        db = OpenProject(main)
         AddCatalog(db)
         For Each c In cables
             Execute(db, "INSERT INTO TABLE_CABLE (PROJECT_FRAMEWORK, CABLE_REVISION, CABLE_NAME, CABLE_CODE, CABLE_REFERENCE_BOARD, CABLE_LENGTH_PRELIMINARY) VALUES ('FW1', 'A', @n, 'C3G25', 'MCC1', 50)", "@n", c)
         Next
-        SelectFramework(main, "FW1")
-        ' The grid layouts the login copies from the program's folder into the user's Config_Grid folder.
-        For Each f In Directory.GetFiles(Path.GetDirectoryName(GetType(ProjectCable).Assembly.Location), "CEnterprise_Grid_*.*")
-            File.Copy(f, My.MySettings.Default.User_MYDOCUMENT_XMLGRID_FOLDER & "/" & Path.GetFileName(f), True)
-        Next
+        CopyGridLayouts()
         Click(main, "ProjectCableButton_Click")
         Return My.MyProject.Forms.ProjectCable
     End Function
 
-    ' Types text into a cell of the current row as a user does (the editor stays open until the cell is left).
-    Private Shared Sub Type(grid As C1TrueDBGrid, field As String, text As String)
-        grid.Col = grid.Columns.IndexOf(field)
-        grid.BeginEdit(True)
-        grid.EditingControl.Text = text
-        grid.NotifyCurrentCellDirty(True)
-        Pump(50)
-    End Sub
-
-    ' Stands on a row the way a click does (the form refreshes the current cable on the grid's MouseClick).
-    Private Shared Sub Pick(pc As ProjectCable, row As Integer)
-        pc.C1TrueDBGrid1.Row = row
-        Pump()
-        GetType(ProjectCable).GetMethod("C1TrueDBGrid1_MouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(pc, {pc.C1TrueDBGrid1, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-        Pump()
-    End Sub
-
-    ' Presses a key in the cable grid (F7, F8 ...) as the grid's KeyDown event does.
-    Private Shared Sub Key(pc As ProjectCable, k As Keys)
-        GetType(ProjectCable).GetMethod("C1TrueDBGrid1_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(pc, {pc.C1TrueDBGrid1, New KeyEventArgs(k)})
-        Pump()
-    End Sub
-
     Private Shared Function Cables(db As String) As String
-        Return String.Join(";", Query(db, "SELECT CABLE_NAME || '|' || CABLE_CODE || '|' || CABLE_REVISION || '|' || CABLE_REFERENCE_BOARD || '|' || IFNULL(CABLE_NOISE_LEVEL, '') FROM TABLE_CABLE ORDER BY ID").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+        Return String.Join(";", Rows(db, "SELECT CABLE_NAME, CABLE_CODE, CABLE_REVISION, CABLE_REFERENCE_BOARD, CABLE_NOISE_LEVEL FROM TABLE_CABLE ORDER BY ID"))
     End Function
 
     <Fact>
@@ -67,12 +37,9 @@ Public Class ProjectCableTests
                  Dim pc = OpenCables(db)
                  Dim g = pc.C1TrueDBGrid1
                  Click(pc, "AddNewButton_Click")
-                 Type(g, "CABLE_NAME", "MCC1-W3001")
-                 Type(g, "CABLE_CODE", "C3G25")
-                 Type(g, "CABLE_TO_BOARD", "M1")
+                 TypeCells(g, "CABLE_NAME", "MCC1-W3001", "CABLE_CODE", "C3G25", "CABLE_TO_BOARD", "M1")
                  Click(pc, "AddNewButton_Click")
-                 Type(g, "CABLE_NAME", "JB7-W2010")
-                 Type(g, "CABLE_TO_BOARD", "M2")
+                 TypeCells(g, "CABLE_NAME", "JB7-W2010", "CABLE_TO_BOARD", "M2")
                  g.Row = 0
                  Pump()
                  ' Revision, reference board, noise level and the default code come from the name.
@@ -82,8 +49,8 @@ Public Class ProjectCableTests
                      Execute(db, "INSERT INTO TABLE_INTERCONNECTION (CABLE_NAME, CONNECTION_REVISION, CONNECTION_FROM) VALUES ('MCC1-W3001', 'A', @t)", "@t", t)
                  Next
                  Click(pc, "ViewAllRibbonButton_Click")
-                 Pick(pc, 0)
-                 Key(pc, Keys.F7)
+                 ClickRow(pc, g, 0)
+                 Click(pc, "C1TrueDBGrid1_KeyDown", New KeyEventArgs(Keys.F7))
                  g.Row = 0
                  Pump()
                  Assert.Contains("MCC1-W3002|CE.Sys.Cable|A|MCC1|3", Cables(db))
@@ -97,9 +64,9 @@ Public Class ProjectCableTests
                  Assert.Contains("JB9-W2010|CE.Sys.Cable", Cables(db))
 
                  Click(pc, "ViewAllRibbonButton_Click")
-                 Pick(pc, 0)
+                 ClickRow(pc, g, 0)
                  Answers.Enqueue(DialogResult.Yes)
-                 Key(pc, Keys.F8)
+                 Click(pc, "C1TrueDBGrid1_KeyDown", New KeyEventArgs(Keys.F8))
                  Assert.Equal("JB9-W2010|CE.Sys.Cable|A|JB7|2;MCC1-W3002|CE.Sys.Cable|A|MCC1|3", Cables(db))
                  Assert.Equal(0L, Query(db, "SELECT COUNT(*) FROM TABLE_INTERCONNECTION").Rows(0)(0))
              End Sub)
@@ -114,16 +81,16 @@ Public Class ProjectCableTests
                  For Each t In {"L1", "L2", "L3"}
                      Execute(db, "INSERT INTO TABLE_INTERCONNECTION (CABLE_NAME, CONNECTION_REVISION, CONNECTION_FROM) VALUES ('MCC1-W3001', 'A', @t)", "@t", t)
                  Next
-                 Pick(pc, 0)
-                 Type(g, "CABLE_CODE", "C2X15")
+                 ClickRow(pc, g, 0)
+                 TypeCells(g, "CABLE_CODE", "C2X15")
                  g.Col = g.Columns.IndexOf("CABLE_NOTE")
                  Pump()
                  Assert.Contains("New Cable code not correct for current interconnection ... | MiraZo error ...", Messages)
                  Assert.Equal("C3G25", CStr(g.Columns("CABLE_CODE").Value))
 
                  ' A cable with no connections takes the two-wire code.
-                 Pick(pc, 1)
-                 Type(g, "CABLE_CODE", "C2X15")
+                 ClickRow(pc, g, 1)
+                 TypeCells(g, "CABLE_CODE", "C2X15")
                  g.Col = g.Columns.IndexOf("CABLE_NOTE")
                  Pump()
                  Assert.Equal("MCC1-W3001|C3G25|A|MCC1|;MCC1-W3002|C2X15|A|MCC1|", Cables(db))
@@ -155,7 +122,7 @@ Public Class ProjectCableTests
                  Dim db As String = Nothing
                  Dim pc = OpenCables(db, "MCC1-W3001")
                  Assert.True(pc.C1DockingTabPage3.Enabled)
-                 Pick(pc, 0)
+                 ClickRow(pc, pc.C1TrueDBGrid1, 0)
                  pc.C1DockingTab1.SelectedIndex = 2
                  SizingInputs(pc, "3P+PE (motor)", "Active Power")
                  For Each b In {"SizeBtnCalculateAmpacity", "SizeBtnCustomDerating", "SizeBtnK2A", "SizeBtnK3A", "SizeBtnCalculateAmpacityDerated",
@@ -200,7 +167,7 @@ Public Class ProjectCableTests
         OnUi(Sub()
                  Dim db As String = Nothing
                  Dim pc = OpenCables(db, "MCC1-W3001")
-                 Pick(pc, 0)
+                 ClickRow(pc, pc.C1TrueDBGrid1, 0)
                  pc.C1DockingTab1.SelectedIndex = 2
                  ' A DC line carries no reactive power.
                  SizingInputs(pc, "DC", "Reactive Power")

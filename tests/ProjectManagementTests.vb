@@ -20,7 +20,7 @@ Public Class ProjectManagementTests
                      g.Row = g.Row + 1
                      Pump()
                  Next
-                 Assert.Equal("FW1 P01 B-01,FW2 P01 B-01", Rows(db, "SELECT PROJECT_FRAMEWORK, PROJECT_WP_SYSTEM_PLANT, PROJECT_AREA FROM PROJECT_DOCUMENT ORDER BY ID"))
+                 Assert.Equal({"FW1|P01|B-01", "FW2|P01|B-01"}, Rows(db, "SELECT PROJECT_FRAMEWORK, PROJECT_WP_SYSTEM_PLANT, PROJECT_AREA FROM PROJECT_DOCUMENT ORDER BY ID"))
 
                  ' View All reloads the rows with their IDs and stamps. A voltage out of 0-999 is refused and
                  ' nothing is written; a right one is saved
@@ -129,7 +129,7 @@ Public Class ProjectManagementTests
                  Assert.Contains(Messages, Function(m) m.StartsWith("Data exported successfully"))
                  Dim local = Directory.GetFiles(folder, "LocalDB_* - Plant.cavdb").Single()
                  ' In the copy only the checked-out framework is open; the project keeps it locked
-                 Assert.Equal("FW1 False,FW2 True", Rows(local, "SELECT PROJECT_FRAMEWORK, PROJECT_LOCAL_LOCKED FROM PROJECT_DOCUMENT ORDER BY ID"))
+                 Assert.Equal({"FW1|False", "FW2|True"}, Rows(local, "SELECT PROJECT_FRAMEWORK, PROJECT_LOCAL_LOCKED FROM PROJECT_DOCUMENT ORDER BY ID"))
                  Assert.Contains(Query(db, "SELECT PROJECT_LOCAL_LOCKED_DATE FROM PROJECT_DOCUMENT WHERE PROJECT_FRAMEWORK = 'FW1'").Rows(0)(0).ToString, local)
 
                  ' Work done in the local copy: a cable of FW1
@@ -148,27 +148,12 @@ Public Class ProjectManagementTests
              End Sub)
     End Sub
 
-    ' The rows of a query, fields joined by spaces and rows by commas.
-    Private Function Rows(dbFile As String, sql As String) As String
-        Return String.Join(",", Query(dbFile, sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
-    End Function
-
-    ' Project Management > Framework, with the grid layout the login lays out for a new user.
+    ' Project Management > Framework, with the grid layouts the login lays out for a new user.
     Private Function OpenProjectManagement(main As CavplusE) As ProjectManagement
-        Dim layout = "CEnterprise_Grid_ProjectManagement.xml"
-        File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/" & layout, My.MySettings.Default.User_MYDOCUMENT_XMLGRID_FOLDER & "/" & layout, True)
+        CopyGridLayouts()
         Click(main, "ProjectDocumentButton_Click")
         Return My.MyProject.Forms.ProjectManagement
     End Function
-
-    ' Types into cells of the current row, one field after the other, as in an open cell editor.
-    Private Sub TypeCells(g As C1.Win.C1TrueDBGrid.C1TrueDBGrid, ParamArray fieldValues As String())
-        For i As Integer = 0 To fieldValues.Length - 2 Step 2
-            g.Col = g.Columns.IndexOf(fieldValues(i))
-            g.BeginEdit(True)
-            g.Columns(fieldValues(i)).Text = fieldValues(i + 1)
-        Next
-    End Sub
 
     ' Runs an action that shows a folder browser, and answers it with the given folder.
     Private Sub AnswerFolderDialog(folder As String, action As Action)

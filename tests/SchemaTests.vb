@@ -9,7 +9,7 @@ Public Class SchemaTests
         Dim folder As String = NewUserFolder()
         OnUi(Sub() CavplusE_db.Db_Management.CreateDB(folder, "p.cavdb"))
         Dim db As String = folder & "/p.cavdb"
-        Dim tables = Query(db, "SELECT name FROM sqlite_master WHERE type='table'").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString).ToList()
+        Dim tables = Rows(db, "SELECT name FROM sqlite_master WHERE type='table'")
         For Each t In {"PROJECT_DOCUMENT", "TABLE_CABLE", "TABLE_INTERCONNECTION", "TABLE_ROUTE", "TABLE_CABLE_INSTALLATION", "SYSTEM_WIRE", "SYSTEM_CABLE", "SYSTEM_ROUTE", "NETWORK_LOCKED", "HEADING_TABLE_CABLE"}
             Assert.Contains(t, tables)
         Next

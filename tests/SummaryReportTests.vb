@@ -11,9 +11,8 @@ Public Class SummaryReportTests
     '   FW1: K1 C1 100 m prel. (+2 +3, on RT1 and RT2, noise 3), K2 C1 50 m (RT1, noise 1), K3 C2 40 m (RT2, noise 6)
     '   FW2: K4 C2 70 m (noise 0)
     '   routes FW1: RT1 R-P 12.5 m, RT2 R-T 30 m, RT3 R-P 7.5 m; FW2: RT4 R-T 20 m
-    Private Shared Function OpenProject(main As CavplusE, Optional [select] As Boolean = True) As String
-        Dim db = NewProject(main)
-        AddFramework("FW1")
+    Private Shared Function OpenPlant(main As CavplusE, Optional [select] As Boolean = True) As String
+        Dim db = OpenProject(main, [select])
         AddFramework("FW2")
         Execute(db, "INSERT INTO SYSTEM_WIRE (WIRE_CODE) VALUES ('W3')")
         Execute(db, "INSERT INTO SYSTEM_WIRE_CONNECTION (WIRE_CODE, CONNECTION_NAME) VALUES ('W3', '1'), ('W3', '2'), ('W3', 'PE')")
@@ -26,16 +25,7 @@ Public Class SummaryReportTests
                 "('FW1', 'A', 'RT1', 'R-P', 12.5, '13'), ('FW1', 'A', 'RT2', 'R-T', 30, '36'), ('FW1', 'A', 'RT3', 'R-P', 7.5, '1'), ('FW2', 'A', 'RT4', 'R-T', 20, '0')")
         Execute(db, "INSERT INTO TABLE_CABLE_INSTALLATION (CABLE_NAME, INSTALLATION_REVISION, ROUTE_NAME, ROUTE_SEQUENCE, PROJECT_FRAMEWORK) VALUES " &
                 "('K1', 'A', 'RT1', 1, 'FW1'), ('K1', 'A', 'RT2', 2, 'FW1'), ('K2', 'A', 'RT1', 1, 'FW1'), ('K3', 'A', 'RT2', 1, 'FW1')")
-        If [select] Then SelectFramework(main, "FW1")
-        Messages.Clear()
         Return db
-    End Function
-
-    Private Shared Function PdfText(file As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim text = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-        Return text
     End Function
 
     ' The first sheet of an .xls read back through NPOI, one "a|b|c" string a row.
@@ -54,7 +44,7 @@ Public Class SummaryReportTests
     Public Sub CableQuantity_GlobalAndFramework_PdfAndCsvByCode()
         OnUi(Sub()
                  Dim main = OpenMainWindow()
-                 OpenProject(main, select:=False)
+                 OpenPlant(main, select:=False)
                  Click(main, "SumCableCodeProject_Click")
                  Assert.Equal({"Select Project Framework for continue ... | Cavplus Enterprise info ..."}, Messages)
                  SelectFramework(main, "FW1")
@@ -80,7 +70,7 @@ Public Class SummaryReportTests
     Public Sub CabletrayQuantity_PdfAndCsvByTrayCode()
         OnUi(Sub()
                  Dim main = OpenMainWindow()
-                 OpenProject(main)
+                 OpenPlant(main)
                  Dim folder = My.MySettings.Default.User_MYDOCUMENT_FOLDER
                  Files.Enqueue(folder & "/tray.pdf")
                  Click(main, "SumCableTrayRibbonButton_Click")
@@ -96,7 +86,7 @@ Public Class SummaryReportTests
     Public Sub CablesLengthMto_WritesJobMacroAndOfferXls()
         OnUi(Sub()
                  Dim main = OpenMainWindow()
-                 OpenProject(main)
+                 OpenPlant(main)
                  Click(main, "XLSReportMTOButton_Click")
                  Dim name = My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/Plant - Framework [FW1] ("
                  ' K1: routes 12.5 + 30, +2 +3 = 47.5 -> 48; K2: 12.5 -> 12 (CInt rounds half to even); K3: 30
@@ -113,7 +103,7 @@ Public Class SummaryReportTests
     Public Sub RoutesFilling_WritesOneRowPerRouteOfTheFramework()
         OnUi(Sub()
                  Dim main = OpenMainWindow()
-                 OpenProject(main)
+                 OpenPlant(main)
                  Click(main, "XLSReportROUTEFillingButton_Click")
                  ' RT1 pipe: (10 + 10) / 100 = 20 %; RT2 tray: (78.5 + 314) * 1.2739 / ((200 * 0.75)^2 * 3.14 / 4) = 2.83 %
                  Assert.Equal({"Framework|Revision|Route Name|Route Code|Route Total Length|Route Noise Level|Route Dimension|Route Type|Route Filling %",
@@ -126,7 +116,7 @@ Public Class SummaryReportTests
     Public Sub QuantityInterconnection_CountsUsedEnds_AndNullsEmptyOnes()
         OnUi(Sub()
                  Dim main = OpenMainWindow()
-                 Dim db = OpenProject(main)
+                 Dim db = OpenPlant(main)
                  Execute(db, "INSERT INTO TABLE_INTERCONNECTION (CABLE_NAME, CONNECTION_REVISION, CONNECTION_FROM, CONNECTION_TO) VALUES ('K1', 'A', '1', '1'), ('K1', 'A', '2', ''), ('K2', 'A', '', 'PE'), ('K3', 'A', 'X1', 'Y1')")
                  Dim file As String = My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/ic.csv"
                  Files.Enqueue(file)
@@ -142,7 +132,7 @@ Public Class SummaryReportTests
     Public Sub Planning_ListsTheCablesOfEveryFramework()
         OnUi(Sub()
                  Dim main = OpenMainWindow()
-                 OpenProject(main)
+                 OpenPlant(main)
                  Dim file As String = My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/plan.csv"
                  Files.Enqueue(file)
                  Click(main, "CSVReportPLANNINGButton_Click")

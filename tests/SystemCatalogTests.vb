@@ -6,37 +6,18 @@ Imports CavplusENTERPRISE
 ' the CSV import (CavplusImport) their Import buttons open.
 Public Class SystemCatalogTests
 
-    ' Main window on a new project with a framework selected (the System Data buttons need the session lock).
-    Private Shared Function OpenProject(main As CavplusE) As String
-        Dim db = NewProject(main)
-        AddFramework("FW1")
-        SelectFramework(main, "FW1")
-        Messages.Clear()
-        Return db
-    End Function
-
-    ' Clicks a row as a user does: the grid moves, then the form's MouseClick handler runs.
-    Private Shared Sub ClickRow(form As Form, grid As C1TrueDBGrid, row As Integer)
-        grid.Row = row
-        Dim m = form.GetType().GetMethod(grid.Name & "_MouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-        m.Invoke(form, New Object() {grid, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+    ' Adds a row with the fields typed (the first names it) and leaves it, clicks it again, types the changes and
+    ' leaves it again: each leaving saves the row.
+    Private Shared Sub AddThenEdit(form As Form, grid As C1TrueDBGrid, added As String(), ParamArray changes As String())
+        Click(form, "AddNewButton_Click")
+        TypeCells(grid, added)
+        grid.Row = 0
+        Pump()
+        ClickRow(form, grid, RowOf(grid, added(0), added(1)))
+        TypeCells(grid, changes)
+        grid.Row = 0
         Pump()
     End Sub
-
-    ' Types a value into a cell of the current row: stand on the cell, open its editor, type.
-    Private Shared Sub TypeInto(grid As C1TrueDBGrid, field As String, text As String)
-        grid.Col = grid.Columns.IndexOf(field)
-        grid.BeginEdit(True)
-        grid.Columns(field).Text = text
-    End Sub
-
-    ' Index of the row whose field holds the value.
-    Private Shared Function RowOf(grid As C1TrueDBGrid, field As String, value As String) As Integer
-        For r As Integer = 0 To grid.Rows.Count - 1
-            If Convert.ToString(grid.Item(r, field)) = value Then Return r
-        Next
-        Return -1
-    End Function
 
     ' Writes a CSV file in the user folder and runs it through a form's Import button and the
     ' import window's Import button. Returns the import window.
@@ -50,11 +31,6 @@ Public Class SystemCatalogTests
         Return window
     End Function
 
-    ' Rows of a query as "a|b c|d" (fields joined by |, rows by a space).
-    Private Shared Function Rows(db As String, sql As String) As String
-        Return String.Join(" ", Query(db, sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
-    End Function
-
     <Fact>
     Public Sub Wire_GridEdits_WriteCodesAndTheirConnections()
         OnUi(Sub()
@@ -63,30 +39,22 @@ Public Class SystemCatalogTests
                  Click(main, "SystemWireButton_Click")
                  Dim sw As SystemWire = My.MyProject.Forms.SystemWire
                  Dim grid = sw.C1TrueDBGrid1, linked = sw.C1TrueDBGrid2
-                 Click(sw, "AddNewButton_Click")
-                 TypeInto(grid, "WIRE_CODE", "W2X")
-                 TypeInto(grid, "WIRE_DESCRIPTION", "two wires")
-                 grid.Row = 0
-                 Pump()
-                 ClickRow(sw, grid, RowOf(grid, "WIRE_CODE", "W2X"))
-                 TypeInto(grid, "WIRE_DESCRIPTION", "two wires, shielded")
-                 grid.Row = 0
-                 Pump()
+                 AddThenEdit(sw, grid, {"WIRE_CODE", "W2X", "WIRE_DESCRIPTION", "two wires"}, "WIRE_DESCRIPTION", "two wires, shielded")
                  ClickRow(sw, grid, RowOf(grid, "WIRE_CODE", "W2X"))
                  Click(sw, "AddNewLinkedButton_Click")
-                 TypeInto(linked, "CONNECTION_NAME", "1")
+                 TypeCells(linked, "CONNECTION_NAME", "1")
                  Click(sw, "AddNewLinkedButton_Click")
                  Click(sw, "AddNewLinkedButton_Click")
-                 TypeInto(linked, "CONNECTION_NAME", "2")
+                 TypeCells(linked, "CONNECTION_NAME", "2")
                  linked.Row = 0
                  Pump()
                  linked.Row = 0
-                 TypeInto(linked, "CONNECTION_NAME", "1A")
+                 TypeCells(linked, "CONNECTION_NAME", "1A")
                  linked.Row = 1
                  Pump()
                  Assert.Empty(Messages.Where(Function(m) m.Contains("error")))
-                 Assert.Equal("CE.Sys.Wire| W2X|two wires, shielded", Rows(db, "SELECT WIRE_CODE, WIRE_DESCRIPTION FROM SYSTEM_WIRE ORDER BY ID"))
-                 Assert.Equal("W2X|1A W2X|2", Rows(db, "SELECT WIRE_CODE, CONNECTION_NAME FROM SYSTEM_WIRE_CONNECTION ORDER BY ID"))
+                 Assert.Equal({"CE.Sys.Wire|", "W2X|two wires, shielded"}, Rows(db, "SELECT WIRE_CODE, WIRE_DESCRIPTION FROM SYSTEM_WIRE ORDER BY ID"))
+                 Assert.Equal({"W2X|1A", "W2X|2"}, Rows(db, "SELECT WIRE_CODE, CONNECTION_NAME FROM SYSTEM_WIRE_CONNECTION ORDER BY ID"))
                  Assert.Equal(2, linked.Rows.Count)
              End Sub)
     End Sub
@@ -100,7 +68,7 @@ Public Class SystemCatalogTests
                  Dim sw As SystemWire = My.MyProject.Forms.SystemWire
                  Import(sw, "ImportWireCodeButton_Click", "wires.csv", "WIRE_CODE;WIRE_DESCRIPTION", "W3;three wires", "W4;four wires", "W5;five wires")
                  Import(sw, "ImportWireCodeButton_Click", "wires2.csv", "WIRE_CODE;WIRE_DESCRIPTION", "W3;three wires, shielded")
-                 Assert.Equal("CE.Sys.Wire| W3|three wires, shielded W4|four wires W5|five wires", Rows(db, "SELECT WIRE_CODE, WIRE_DESCRIPTION FROM SYSTEM_WIRE ORDER BY ID"))
+                 Assert.Equal({"CE.Sys.Wire|", "W3|three wires, shielded", "W4|four wires", "W5|five wires"}, Rows(db, "SELECT WIRE_CODE, WIRE_DESCRIPTION FROM SYSTEM_WIRE ORDER BY ID"))
                  Assert.Equal(4, sw.C1TrueDBGrid1.Rows.Count)
                  ' Wire Conn.: SYSTEM_WIRE_CONNECTION of another SYSTEM_WIRE.db
                  Dim folder As String = My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/Library"
@@ -110,7 +78,7 @@ Public Class SystemCatalogTests
                  Execute(folder & "/SYSTEM_WIRE.db", "INSERT INTO SYSTEM_WIRE_CONNECTION (WIRE_CODE, CONNECTION_NAME) VALUES ('W3', '1'), ('W3', '2'), ('W3', 'PE'), ('W4', '1')")
                  Files.Enqueue(folder & "/SYSTEM_WIRE.db")
                  Click(sw, "ImportWireConnectionButton_Click")
-                 Assert.Equal("W3|1 W3|2 W3|PE W4|1", Rows(db, "SELECT WIRE_CODE, CONNECTION_NAME FROM SYSTEM_WIRE_CONNECTION ORDER BY ID"))
+                 Assert.Equal({"W3|1", "W3|2", "W3|PE", "W4|1"}, Rows(db, "SELECT WIRE_CODE, CONNECTION_NAME FROM SYSTEM_WIRE_CONNECTION ORDER BY ID"))
                  Assert.Contains(Messages, Function(m) m.StartsWith("Import procedure completed successfully." & vbNewLine & "Please reload"))
              End Sub)
     End Sub
@@ -123,19 +91,8 @@ Public Class SystemCatalogTests
                  Click(main, "SystemCableButton_Click")
                  Dim sc As SystemCable = My.MyProject.Forms.SystemCable
                  Dim grid = sc.C1TrueDBGrid1
-                 Click(sc, "AddNewButton_Click")
-                 TypeInto(grid, "CABLE_CODE", "C1")
-                 TypeInto(grid, "CABLE_SECTION", "3G2.5")
-                 TypeInto(grid, "CABLE_TYPE", "FG7OR")
-                 TypeInto(grid, "CABLE_DIAMETER", "12.5")
-                 TypeInto(grid, "WIRE_CODE", "CE.Sys.Wire")
-                 grid.Row = 0
-                 Pump()
-                 ClickRow(sc, grid, RowOf(grid, "CABLE_CODE", "C1"))
-                 TypeInto(grid, "CABLE_DIAMETER", "13")
-                 grid.Row = 0
-                 Pump()
-                 Assert.Equal("C1|3G2.5|FG7OR|13|CE.Sys.Wire", Rows(db, "SELECT CABLE_CODE, CABLE_SECTION, CABLE_TYPE, CABLE_DIAMETER, WIRE_CODE FROM SYSTEM_CABLE WHERE CABLE_CODE = 'C1'"))
+                 AddThenEdit(sc, grid, {"CABLE_CODE", "C1", "CABLE_SECTION", "3G2.5", "CABLE_TYPE", "FG7OR", "CABLE_DIAMETER", "12.5", "WIRE_CODE", "CE.Sys.Wire"}, "CABLE_DIAMETER", "13")
+                 Assert.Equal({"C1|3G2.5|FG7OR|13|CE.Sys.Wire"}, Rows(db, "SELECT CABLE_CODE, CABLE_SECTION, CABLE_TYPE, CABLE_DIAMETER, WIRE_CODE FROM SYSTEM_CABLE WHERE CABLE_CODE = 'C1'"))
                  Dim header = "CABLE_CODE;CABLE_SECTION;CABLE_TYPE;CABLE_DIAMETER;WIRE_CODE;CABLE_DESCRIPTION_1"
                  ' refused while no wire connections are there
                  Import(sc, "ImportButton_Click", "cables.csv", header, "C2;3G1.5;FG7OR;10.2;W3;Power", "C3;7G1.5;FG7OR;14;W3;Control")
@@ -144,7 +101,7 @@ Public Class SystemCatalogTests
                  Execute(db, "INSERT INTO SYSTEM_WIRE_CONNECTION (WIRE_CODE, CONNECTION_NAME) VALUES ('W3', '1'), ('W3', '2'), ('W3', 'PE')")
                  Import(sc, "ImportButton_Click", "cables.csv", header, "C2;3G1.5;FG7OR;10.2;W3;Power", "C3;7G1.5;FG7OR;14;W3;Control")
                  Import(sc, "ImportButton_Click", "cables2.csv", header, "C2;3G1.5;FG7OR;10.4;W3;Power, armoured")
-                 Assert.Equal("C1|13| C2|10.4|Power, armoured C3|14|Control", Rows(db, "SELECT CABLE_CODE, CABLE_DIAMETER, CABLE_DESCRIPTION_1 FROM SYSTEM_CABLE WHERE ID > 1 ORDER BY ID"))
+                 Assert.Equal({"C1|13|", "C2|10.4|Power, armoured", "C3|14|Control"}, Rows(db, "SELECT CABLE_CODE, CABLE_DIAMETER, CABLE_DESCRIPTION_1 FROM SYSTEM_CABLE WHERE ID > 1 ORDER BY ID"))
                  Assert.Equal(4, grid.Rows.Count)
              End Sub)
     End Sub
@@ -157,21 +114,12 @@ Public Class SystemCatalogTests
                  Click(main, "SystemRouteButton_Click")
                  Dim sr As SystemRoute = My.MyProject.Forms.SystemRoute
                  Dim grid = sr.C1TrueDBGrid1
-                 Click(sr, "AddNewButton_Click")
-                 TypeInto(grid, "ROUTE_CODE", "T300")
-                 TypeInto(grid, "ROUTE_DIMENSION", "300")
-                 TypeInto(grid, "ROUTE_TYPE", "T")
-                 grid.Row = 0
-                 Pump()
-                 ClickRow(sr, grid, RowOf(grid, "ROUTE_CODE", "T300"))
-                 TypeInto(grid, "ROUTE_DESCRIPTION_1", "Tray 300")
-                 grid.Row = 0
-                 Pump()
+                 AddThenEdit(sr, grid, {"ROUTE_CODE", "T300", "ROUTE_DIMENSION", "300", "ROUTE_TYPE", "T"}, "ROUTE_DESCRIPTION_1", "Tray 300")
                  Dim header = "ROUTE_CODE;ROUTE_DIMENSION;ROUTE_TYPE;ROUTE_DESCRIPTION_1"
                  Import(sr, "ImportButton_Click", "routes.csv", header, "T500;500;T;Tray 500", "C50;50;C;Conduit 50")
                  Import(sr, "ImportButton_Click", "routes2.csv", header, "C50;63;C;Conduit 63")
                  Assert.Empty(Messages.Where(Function(m) m.Contains("error")))
-                 Assert.Equal("T300|300|T|Tray 300 T500|500|T|Tray 500 C50|63|C|Conduit 63", Rows(db, "SELECT ROUTE_CODE, ROUTE_DIMENSION, ROUTE_TYPE, ROUTE_DESCRIPTION_1 FROM SYSTEM_ROUTE WHERE ID > 1 ORDER BY ID"))
+                 Assert.Equal({"T300|300|T|Tray 300", "T500|500|T|Tray 500", "C50|63|C|Conduit 63"}, Rows(db, "SELECT ROUTE_CODE, ROUTE_DIMENSION, ROUTE_TYPE, ROUTE_DESCRIPTION_1 FROM SYSTEM_ROUTE WHERE ID > 1 ORDER BY ID"))
                  Assert.Equal(4, grid.Rows.Count)
              End Sub)
     End Sub
@@ -187,7 +135,7 @@ Public Class SystemCatalogTests
                  Dim window = Import(sr, "ImportButton_Click", "routes.csv", header, "T500;500;T", "T600;600;TRAY", "C50;50;C")
                  Assert.Contains(Messages, Function(m) m.Contains("CHECK constraint failed"))
                  Assert.DoesNotContain(Messages, Function(m) m.StartsWith("Import procedure completed"))
-                 Assert.Equal("T500", Rows(db, "SELECT ROUTE_CODE FROM SYSTEM_ROUTE WHERE ID > 1 ORDER BY ID"))
+                 Assert.Equal({"T500"}, Rows(db, "SELECT ROUTE_CODE FROM SYSTEM_ROUTE WHERE ID > 1 ORDER BY ID"))
                  ' the corrected file, chosen with New in the same window
                  Dim fixedFile As String = My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/routes fixed.csv"
                  File.WriteAllLines(fixedFile, {header, "T600;600;T", "C50;50;C"})
@@ -195,7 +143,7 @@ Public Class SystemCatalogTests
                  Click(window, "FileButton_Click")
                  Click(window, "ImportButton_Click")
                  Assert.Contains(Messages, Function(m) m.StartsWith("Import procedure completed"))
-                 Assert.Equal("T500 T600 C50", Rows(db, "SELECT ROUTE_CODE FROM SYSTEM_ROUTE WHERE ID > 1 ORDER BY ID"))
+                 Assert.Equal({"T500", "T600", "C50"}, Rows(db, "SELECT ROUTE_CODE FROM SYSTEM_ROUTE WHERE ID > 1 ORDER BY ID"))
                  ' "Exit with import Error" unticked: the bad row is reported and the rows after it imported
                  Files.Enqueue(My.MySettings.Default.User_MYDOCUMENT_FOLDER & "/routes.csv")
                  Click(sr, "ImportButton_Click")
@@ -206,7 +154,7 @@ Public Class SystemCatalogTests
                  Click(window, "ImportButton_Click")
                  Assert.Contains(Messages, Function(m) m.Contains("CHECK constraint failed"))
                  Assert.Contains(Messages, Function(m) m.StartsWith("Import procedure completed"))
-                 Assert.Equal("T500 T600 C50 C63", Rows(db, "SELECT ROUTE_CODE FROM SYSTEM_ROUTE WHERE ID > 1 ORDER BY ID"))
+                 Assert.Equal({"T500", "T600", "C50", "C63"}, Rows(db, "SELECT ROUTE_CODE FROM SYSTEM_ROUTE WHERE ID > 1 ORDER BY ID"))
              End Sub)
     End Sub
 

@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Threading
 Imports System.Data.SQLite
+Imports C1.Win.C1TrueDBGrid
 Imports CavplusENTERPRISE
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -160,6 +161,22 @@ Public Module TestSupport
         Return folder & "/" & name
     End Function
 
+    ' A new project with framework FW1 (AddFramework) and, unless told, FW1 selected; the messages so far are dropped.
+    Public Function OpenProject(main As CavplusE, Optional [select] As Boolean = True) As String
+        Dim db = NewProject(main)
+        AddFramework("FW1")
+        If [select] Then SelectFramework(main, "FW1")
+        Messages.Clear()
+        Return db
+    End Function
+
+    ' The grid layouts the login copies from the program's folder into Config_Grid (OpenMainWindow signs in after it).
+    Public Sub CopyGridLayouts()
+        For Each f In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "CEnterprise_Grid_*.*")
+            File.Copy(f, Path.Combine(My.MySettings.Default.User_MYDOCUMENT_XMLGRID_FOLDER, Path.GetFileName(f)), True)
+        Next
+    End Sub
+
     ' Test data: a framework row in PROJECT_DOCUMENT and, when asked, a heading row (revision and document code) in
     ' each HEADING_TABLE_*.
     Public Sub AddFramework(framework As String, Optional withHeadings As Boolean = True, Optional language As String = "E")
@@ -175,10 +192,7 @@ Public Module TestSupport
     Public Function SelectFramework(main As CavplusE, framework As String) As ProjectManagement
         Click(main, "ProjectDocumentButton_Click")
         Dim pm As ProjectManagement = My.MyProject.Forms.ProjectManagement
-        Dim grid = pm.C1TrueDBGrid1
-        For r As Integer = 0 To grid.Splits(0).Rows.Count - 1
-            If CStr(grid.Item(r, "PROJECT_FRAMEWORK")) = framework Then grid.Row = r : Exit For
-        Next
+        pm.C1TrueDBGrid1.Row = RowOf(pm.C1TrueDBGrid1, "PROJECT_FRAMEWORK", framework)
         Pump()
         Click(pm, "SelectFrameworkButton_Click")
         Return pm
@@ -198,13 +212,39 @@ Public Module TestSupport
         End Using
     End Sub
 
-    ' Runs a private or Friend handler of a form the way its control's event would.
-    Public Sub Click(target As Object, handler As String)
+    ' Runs a private or Friend handler of a form the way its control's event would, with the event data given
+    ' (or empty data of the kind the handler takes).
+    Public Sub Click(target As Object, handler As String, Optional e As EventArgs = Nothing)
         Dim m = target.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
         If m Is Nothing Then Throw New MissingMethodException(target.GetType().Name, handler)
-        m.Invoke(target, New Object() {target, EventArgs.Empty})
+        m.Invoke(target, New Object() {target, If(e, Activator.CreateInstance(m.GetParameters()(1).ParameterType))})
         Pump()
     End Sub
+
+    ' Clicks a row of a form's grid as a user does: the grid moves, then the form's MouseClick handler for it runs.
+    Public Sub ClickRow(form As Form, grid As C1TrueDBGrid, row As Integer)
+        grid.Row = row
+        Pump()
+        Click(form, grid.Name & "_MouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+    End Sub
+
+    ' Types into cells of the current row, one field after the other: stand on the cell, open its editor, type.
+    Public Sub TypeCells(grid As C1TrueDBGrid, ParamArray fieldValues As String())
+        For i As Integer = 0 To fieldValues.Length - 2 Step 2
+            grid.Col = grid.Columns.IndexOf(fieldValues(i))
+            grid.BeginEdit(True)
+            grid.Columns(fieldValues(i)).Text = fieldValues(i + 1)
+        Next
+        Pump(50)
+    End Sub
+
+    ' Index of the grid row whose field holds the value (-1 when none does).
+    Public Function RowOf(grid As C1TrueDBGrid, field As String, value As String) As Integer
+        For r As Integer = 0 To grid.Rows.Count - 1
+            If Convert.ToString(grid.Item(r, field)) = value Then Return r
+        Next
+        Return -1
+    End Function
 
     ' Rows of a query on an SQLite file.
     Public Function Query(dbFile As String, sql As String) As DataTable
@@ -216,6 +256,19 @@ Public Module TestSupport
             End Using
             Return t
         End Using
+    End Function
+
+    ' Rows of a query on an SQLite file, one "a|b|c" string a row.
+    Public Function Rows(dbFile As String, sql As String) As String()
+        Return Query(dbFile, sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray()
+    End Function
+
+    ' The text of a PDF file, laid out as on its pages (pdftotext).
+    Public Function PdfText(file As String) As String
+        Dim p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim text = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return text
     End Function
 
 End Module

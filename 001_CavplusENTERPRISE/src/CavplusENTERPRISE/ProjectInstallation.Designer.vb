@@ -47,7 +47,6 @@ Partial Class ProjectInstallation
         Me.RibbonLabel2 = New C1.Win.Ribbon.RibbonLabel()
         Me.RibbonLabel1 = New C1.Win.Ribbon.RibbonLabel()
         Me.RibbonButton1 = New C1.Win.Ribbon.RibbonButton()
-        Me.InstallationInfo = New C1.Win.Ribbon.RibbonLabel()
         Me.C1StatusBar1 = New C1.Win.Ribbon.C1StatusBar()
         CType(Me.BindingSource1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.C1TrueDBGrid1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -268,14 +267,8 @@ Partial Class ProjectInstallation
         Me.RibbonButton1.Name = "RibbonButton1"
         Me.RibbonButton1.Text = "Current CELL"
         '
-        'InstallationInfo
-        '
-        Me.InstallationInfo.Name = "InstallationInfo"
-        Me.InstallationInfo.Text = "Installation Info"
-        '
         'C1StatusBar1
         '
-        Me.C1StatusBar1.LeftPaneItems.Add(Me.InstallationInfo)
         Me.C1StatusBar1.Location = New System.Drawing.Point(0, 511)
         Me.C1StatusBar1.Name = "C1StatusBar1"
         Me.C1StatusBar1.RightPaneItems.Add(Me.RibbonButton1)
@@ -333,7 +326,6 @@ Partial Class ProjectInstallation
     Friend WithEvents RibbonLabel2 As C1.Win.Ribbon.RibbonLabel
     Friend WithEvents RibbonLabel1 As C1.Win.Ribbon.RibbonLabel
     Friend WithEvents RibbonButton1 As C1.Win.Ribbon.RibbonButton
-    Friend WithEvents InstallationInfo As C1.Win.Ribbon.RibbonLabel
     Friend WithEvents C1StatusBar1 As C1.Win.Ribbon.C1StatusBar
 End Class
 End Namespace

@@ -14,9 +14,6 @@ Public Class ProjectInstallation
     Dim CE_VerifyNewRow As Boolean = False
     Dim CE_CheckFirstRow As Integer = 0
     Dim CE_CheckTimestamp As Date = Nothing
-    Dim CE_NextRouteRow As Integer = -1
-    Dim CE_NextRouteNew As Boolean = False
-    Dim CE_NextRouteCable As String = Nothing
 
     Dim CESqlite_Dataset As DataSet
     Dim CESqlite_DataAdapter As SQLiteDataAdapter
@@ -215,10 +212,7 @@ Public Class ProjectInstallation
             End If
 
             ' A new record is inserted by BeforeUpdate when the row is left.
-            If CE_VerifyNewRow = True Then
-                MoveToNextRoute_Request()
-                Exit Sub
-            End If
+            If CE_VerifyNewRow = True Then Exit Sub
 
             ' Concurrency management verify if the last timestamp is equal to the database one.
             If Rec_Timestamp.Text.ToString <> CheckTimeStamp(Rec_ID.Text).ToString Then
@@ -253,7 +247,20 @@ Public Class ProjectInstallation
 
             If Information.IsNothing(linkOpen) = False Then linkOpen.Close()
 
-            MoveToNextRoute_Request()
+            ' With Config > Move To Next Route on, a saved route sends the current cell to the
+            ' route of the next row once the grid has finished this move. The reload first shows
+            ' the stored route and ends the row's pending change, so the move writes nothing more.
+            If My.Settings.UI_ProjectInstallation_MoveToNextRoute = True AndAlso C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField = "ROUTE_NAME" Then
+                Dim NextRow As Integer = C1TrueDBGrid1.Row + 1
+                Me.BeginInvoke(New MethodInvoker(Sub()
+                                                     CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
+                                                     Load_DataBASE()
+                                                     C1TrueDBGrid1.FirstRow = CE_CheckFirstRow
+                                                     C1TrueDBGrid1.Row = NextRow
+                                                     C1TrueDBGrid1.Col = C1TrueDBGrid1.Columns.IndexOf("ROUTE_NAME")
+                                                     Aggiorna_Dati_Griglia()
+                                                 End Sub))
+            End If
 
         Catch ex As Exception
             MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
@@ -263,58 +270,6 @@ Public Class ProjectInstallation
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             e.Cancel = True
-        Finally
-            Me.Cursor = Cursors.Default
-        End Try
-    End Sub
-    ''' <summary>
-    ''' With the Config toggle "Move To Next Route" on, a value entered in ROUTE_NAME sends the
-    ''' current cell to the ROUTE_NAME of the next row. After the last row that is a new row of the
-    ''' same cable (its sequence number is given when it is inserted).
-    ''' </summary>
-    Private Sub MoveToNextRoute_Request()
-        If My.Settings.UI_ProjectInstallation_MoveToNextRoute = False Then Exit Sub
-        If C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField <> "ROUTE_NAME" Then Exit Sub
-        CE_NextRouteRow = C1TrueDBGrid1.Row + 1
-        CE_NextRouteNew = (CE_NextRouteRow >= C1TrueDBGrid1.Splits(0).Rows.Count - 1)
-        CE_NextRouteCable = C1TrueDBGrid1.Columns("CABLE_NAME").Text
-        ' Posted twice, so the move comes after the grid has left the cell and after the reload
-        ' that follows a saved row.
-        Me.BeginInvoke(New MethodInvoker(AddressOf MoveToNextRoute_Post))
-    End Sub
-    Private Sub MoveToNextRoute_Post()
-        Me.BeginInvoke(New MethodInvoker(AddressOf MoveToNextRoute))
-    End Sub
-    Private Sub MoveToNextRoute()
-        Try
-            Dim NextRow As Integer = CE_NextRouteRow
-            CE_NextRouteRow = -1
-            If NextRow < 0 Then Exit Sub
-            ' A new row just filled is inserted by leaving it; if the insert fails the cell stays.
-            If CE_VerifyNewRow = True Then
-                C1TrueDBGrid1.MoveFirst()
-                If CE_VerifyNewRow = True Then Exit Sub
-            End If
-            ' Reloaded so the row just left shows the stored values and no pending change is left
-            ' behind.
-            CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
-            Load_DataBASE()
-            C1TrueDBGrid1.FirstRow = CE_CheckFirstRow
-            If CE_NextRouteNew = True Then
-                C1TrueDBGrid1.MoveLast()
-                C1TrueDBGrid1.Row = C1TrueDBGrid1.Row + 1
-                C1TrueDBGrid1.Col = C1TrueDBGrid1.Columns.IndexOf("ROUTE_NAME")
-                C1TrueDBGrid1.Columns("CABLE_NAME").Value = CE_NextRouteCable
-            Else
-                C1TrueDBGrid1.Row = NextRow
-                C1TrueDBGrid1.Col = C1TrueDBGrid1.Columns.IndexOf("ROUTE_NAME")
-            End If
-            C1TrueDBGrid1.Select()
-            Aggiorna_Dati_Griglia()
-        Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
-            Clipboard.Clear()
-            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -334,18 +289,8 @@ Public Class ProjectInstallation
                     C1TrueDBGrid1.DataChanged = False
                 End If
             Else
-                ' A new row left without a route (such as the one the next-route move opened) is
-                ' dropped rather than inserted.
-                If String.IsNullOrEmpty(C1TrueDBGrid1.Columns("ROUTE_NAME").Text.ToString) Then
-                    C1TrueDBGrid1.DataChanged = False
-                    CE_VerifyNewRow = False
-                    Exit Sub
-                End If
-                ' Revision and route sequence are required: an empty revision takes the current
-                ' one, an empty sequence the next free number of the cable.
-                If String.IsNullOrEmpty(C1TrueDBGrid1.Columns("INSTALLATION_REVISION").Text.ToString) Then
-                    C1TrueDBGrid1.Columns("INSTALLATION_REVISION").Value = My.Settings.REV_Installation
-                End If
+                ' ROUTE_SEQUENCE is required (NOT NULL, no default): an empty one takes the next
+                ' free number of the cable.
                 If String.IsNullOrEmpty(C1TrueDBGrid1.Columns("ROUTE_SEQUENCE").Text.ToString) Then
                     C1TrueDBGrid1.Columns("ROUTE_SEQUENCE").Value = Next_RouteSequence(C1TrueDBGrid1.Columns("CABLE_NAME").Text.ToString)
                 End If
@@ -392,8 +337,8 @@ Public Class ProjectInstallation
     End Sub
     Private Sub C1TrueDBGrid1_AfterUpdate(sender As Object, e As EventArgs) Handles C1TrueDBGrid1.AfterUpdate
         Try
-            ' On the add-new row, or while a new row is being filled, there is nothing to reload.
-            If C1TrueDBGrid1.Row = (C1TrueDBGrid1.Splits(0).Rows.Count - 1) Or CE_VerifyNewRow = True Then
+            ' On the add-new row there is nothing to reload.
+            If C1TrueDBGrid1.Row = (C1TrueDBGrid1.Splits(0).Rows.Count - 1) Then
                 Exit Sub
             End If
 
@@ -490,9 +435,6 @@ Public Class ProjectInstallation
             RibbonButton1.Text = C1TrueDBGrid1(C1TrueDBGrid1.Row, C1TrueDBGrid1.Col).ToString
             RibbonLabel1.Text = "Row " & (C1TrueDBGrid1.Row + 1)
             RibbonLabel2.Text = "Col " & (C1TrueDBGrid1.Col + 1)
-            InstallationInfo.Text = "[Cable: " & C1TrueDBGrid1.Columns("CABLE_NAME").Text & "] - " &
-                                    "[Route: " & C1TrueDBGrid1.Columns("ROUTE_NAME").Text & "] - " &
-                                    "[Sequence: " & C1TrueDBGrid1.Columns("ROUTE_SEQUENCE").Text & "]"
 
             CE_CheckTimestamp = System.DateTime.UtcNow
 
