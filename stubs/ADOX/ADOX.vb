@@ -45,16 +45,15 @@ Namespace ADOX
     End Class
 
     Public Class Tables
-        Implements IEnumerable(Of Table)
+        Inherits List(Of Table)
 
         Private ReadOnly Catalog As Catalog
-        Private ReadOnly List As New List(Of Table)
 
         Friend Sub New(ByVal Catalog As Catalog)
             Me.Catalog = Catalog
             Dim Schema As DataTable = Catalog.ActiveConnection.OleDb.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
             For Each Row As DataRow In Schema.Rows
-                List.Add(New Table With {.Name = CStr(Row("TABLE_NAME")), .ParentCatalog = Catalog, .InDatabase = True})
+                Add(New Table With {.Name = CStr(Row("TABLE_NAME")), .ParentCatalog = Catalog, .InDatabase = True})
             Next
         End Sub
 
@@ -72,16 +71,8 @@ Namespace ADOX
                 Catalog.Execute("CREATE " & If(Index.Unique, "UNIQUE ", "") & "INDEX [" & Index.Name & "] ON [" & Item.Name & "] (" & Index.Columns.SqlList() & ")")
             Next
             Item.ParentCatalog = Catalog
-            List.Add(Item)
+            Add(Item)
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator(Of Table) Implements IEnumerable(Of Table).GetEnumerator
-            Return List.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return List.GetEnumerator()
-        End Function
 
     End Class
 
@@ -109,17 +100,15 @@ Namespace ADOX
     End Class
 
     Public Class Columns
-        Implements IEnumerable(Of Column)
-
-        Private ReadOnly List As New List(Of Column)
+        Inherits List(Of Column)
 
         Public Sub Append(ByVal Name As String, Optional ByVal Type As DataTypeEnum = DataTypeEnum.adVarWChar, Optional ByVal DefinedSize As Integer = 0)
-            List.Add(New Column With {.Name = Name, .Type = Type, .DefinedSize = DefinedSize})
+            Add(New Column With {.Name = Name, .Type = Type, .DefinedSize = DefinedSize})
         End Sub
 
-        Default Public ReadOnly Property Item(ByVal Name As String) As Column
+        Default Public Overloads ReadOnly Property Item(ByVal Name As String) As Column
             Get
-                Return List.Find(Function(c) String.Equals(c.Name, Name, StringComparison.OrdinalIgnoreCase))
+                Return Find(Function(c) String.Equals(c.Name, Name, StringComparison.OrdinalIgnoreCase))
             End Get
         End Property
 
@@ -138,20 +127,12 @@ Namespace ADOX
                 Dim Col As New Column With {.Name = CStr(Row("COLUMN_NAME")), .Type = CType(Type, DataTypeEnum)}
                 If Not IsDBNull(Row("CHARACTER_MAXIMUM_LENGTH")) Then Col.DefinedSize = CInt(Row("CHARACTER_MAXIMUM_LENGTH"))
                 Col.Properties("Nullable").Value = CBool(Row("IS_NULLABLE"))
-                List.Add(Col)
+                Add(Col)
             Next
         End Sub
 
         Friend Function SqlList() As String
-            Return String.Join(", ", List.ConvertAll(Function(c) "[" & c.Name & "]"))
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator(Of Column) Implements IEnumerable(Of Column).GetEnumerator
-            Return List.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return List.GetEnumerator()
+            Return String.Join(", ", ConvertAll(Function(c) "[" & c.Name & "]"))
         End Function
 
     End Class
@@ -176,10 +157,8 @@ Namespace ADOX
                     Return "BIT"
                 Case DataTypeEnum.adVarWChar
                     Return If(DefinedSize > 0, "TEXT(" & DefinedSize & ")", "TEXT")
-                Case DataTypeEnum.adLongVarWChar
+                Case Else ' adLongVarWChar
                     Return "MEMO"
-                Case Else
-                    Throw New NotSupportedException("ADOX column type " & [Type].ToString)
             End Select
         End Function
 

@@ -8,7 +8,6 @@ Namespace C1.Win.C1Command
 
     <Flags>
     Public Enum ButtonLookFlags
-        [Default] = 0
         Text = 1
         Image = 2
     End Enum
@@ -19,20 +18,14 @@ Namespace C1.Win.C1Command
     End Enum
 
     Public Enum TabSizeModeEnum
-        [Default] = 0
         FitToLongestText = 1
     End Enum
 
     Public Enum DockingStyle
-        [Default] = 0
-        Left = 1
         Right = 2
-        Top = 3
-        Bottom = 4
     End Enum
 
     Public Enum TabStyleEnum
-        [Default] = 0
         Office2003 = 1
     End Enum
 
@@ -109,11 +102,7 @@ Namespace C1.Win.C1Command
             End Set
         End Property
 
-        Public Property ButtonLook As ButtonLookFlags
-            Get
-                Return If(Button.DisplayStyle = ToolStripItemDisplayStyle.Text, ButtonLookFlags.Text,
-                          If(Button.DisplayStyle = ToolStripItemDisplayStyle.Image, ButtonLookFlags.Image, ButtonLookFlags.Text Or ButtonLookFlags.Image))
-            End Get
+        Public WriteOnly Property ButtonLook As ButtonLookFlags
             Set(value As ButtonLookFlags)
                 Button.DisplayStyle = If(value = ButtonLookFlags.Text, ToolStripItemDisplayStyle.Text,
                                          If(value = ButtonLookFlags.Image, ToolStripItemDisplayStyle.Image, ToolStripItemDisplayStyle.ImageAndText))
@@ -141,11 +130,6 @@ Namespace C1.Win.C1Command
         Protected Overrides Sub InsertItem(index As Integer, item As C1CommandLink)
             MyBase.InsertItem(index, item)
             owner.Items.Insert(index, item.Button)
-        End Sub
-
-        Protected Overrides Sub RemoveItem(index As Integer)
-            owner.Items.Remove(Me(index).Button)
-            MyBase.RemoveItem(index)
         End Sub
     End Class
 

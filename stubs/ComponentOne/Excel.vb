@@ -5,6 +5,7 @@
 Imports System.ComponentModel
 Imports System.Globalization
 Imports System.IO
+Imports System.Text.RegularExpressions
 Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
 Imports NPOI.XSSF.UserModel
@@ -28,34 +29,19 @@ Namespace C1.C1Excel
     Public Class C1XLBook
         Inherits Component
 
-        Private ReadOnly _sheets As XLSheetCollection
-        Private _defaultFont As Font = New Font("Arial", 10)
-
         Public Sub New()
-            _sheets = New XLSheetCollection(Me)
             Clear()
         End Sub
 
-        Public ReadOnly Property Sheets As XLSheetCollection
-            Get
-                Return _sheets
-            End Get
-        End Property
+        Public ReadOnly Property Sheets As New XLSheetCollection()
 
-        Public Property DefaultFont As Font
-            Get
-                Return _defaultFont
-            End Get
-            Set(value As Font)
-                _defaultFont = value
-            End Set
-        End Property
+        Public Property DefaultFont As Font = New Font("Arial", 10)
 
         ''' <summary>Leaves one empty sheet, "Sheet1", selected.</summary>
         Public Sub Clear()
-            _sheets.Items.Clear()
-            _sheets.Items.Add(New XLSheet(Me, "Sheet1"))
-            _sheets.SelectedIndex = 0
+            Sheets.Clear()
+            Sheets.Add(New XLSheet(Me, "Sheet1"))
+            Sheets.SelectedIndex = 0
         End Sub
 
         Public Shared Function PixelsToTwips(pixels As Double) As Integer
@@ -84,7 +70,7 @@ Namespace C1.C1Excel
             Dim wb As IWorkbook
             If IsXlsx(fileName) Then wb = New XSSFWorkbook() Else wb = New HSSFWorkbook()
             Dim styles As New Dictionary(Of Object, ICellStyle)
-            For Each xs As XLSheet In _sheets
+            For Each xs As XLSheet In Sheets
                 Dim sh As ISheet = wb.CreateSheet(xs.Name)
                 sh.DefaultRowHeight = CShort(xs.DefaultRowHeight)
                 For c As Integer = 0 To xs.Columns.Count - 1
@@ -118,7 +104,7 @@ Namespace C1.C1Excel
                 Next
             Next
             If wb.NumberOfSheets > 0 Then
-                Dim sel As Integer = Math.Max(0, Math.Min(_sheets.SelectedIndex, wb.NumberOfSheets - 1))
+                Dim sel As Integer = Math.Max(0, Math.Min(Sheets.SelectedIndex, wb.NumberOfSheets - 1))
                 wb.SetActiveSheet(sel)
                 wb.SetSelectedTab(sel)
             End If
@@ -203,16 +189,16 @@ Namespace C1.C1Excel
             Using fs As New FileStream(fileName, FileMode.Open, FileAccess.Read)
                 wb = WorkbookFactory.Create(fs)
             End Using
-            _sheets.Items.Clear()
+            Sheets.Clear()
             Dim styles As New Dictionary(Of Short, XLStyle)
             If wb.NumberOfFonts > 0 Then
                 Dim f0 As IFont = wb.GetFontAt(0)
-                _defaultFont = New Font(f0.FontName, CSng(f0.FontHeightInPoints))
+                DefaultFont = New Font(f0.FontName, CSng(f0.FontHeightInPoints))
             End If
             For i As Integer = 0 To wb.NumberOfSheets - 1
                 Dim sh As ISheet = wb.GetSheetAt(i)
                 Dim xs As New XLSheet(Me, sh.SheetName)
-                _sheets.Items.Add(xs)
+                Sheets.Add(xs)
                 xs.DefaultRowHeight = sh.DefaultRowHeight
                 xs.DefaultColumnWidth = ColumnUnitsToTwips(sh.DefaultColumnWidth * 256)
                 Dim lastCol As Integer = -1
@@ -238,8 +224,8 @@ Namespace C1.C1Excel
                     If IsSetStyle(wb, cs) Then col.Style = GetXLStyle(wb, cs, styles)
                 Next
             Next
-            If _sheets.Items.Count = 0 Then _sheets.Items.Add(New XLSheet(Me, "Sheet1"))
-            _sheets.SelectedIndex = Math.Min(wb.ActiveSheetIndex, _sheets.Count - 1)
+            If Sheets.Count = 0 Then Sheets.Add(New XLSheet(Me, "Sheet1"))
+            Sheets.SelectedIndex = Math.Min(wb.ActiveSheetIndex, Sheets.Count - 1)
             wb.Close()
         End Sub
 
@@ -311,44 +297,11 @@ Namespace C1.C1Excel
 
     End Class
 
-    ''' <summary>The sheets of a book: Sheets(i), Sheets("name"), For Each, and the selected (active) sheet.</summary>
+    ''' <summary>The sheets of a book and the selected (active) one.</summary>
     Public Class XLSheetCollection
-        Implements IEnumerable(Of XLSheet)
-
-        Friend ReadOnly Items As New List(Of XLSheet)
-        Private ReadOnly _book As C1XLBook
-
-        Friend Sub New(book As C1XLBook)
-            _book = book
-        End Sub
-
-        Default Public ReadOnly Property Item(index As Integer) As XLSheet
-            Get
-                Return Items(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(name As String) As XLSheet
-            Get
-                Return Items.Find(Function(s) String.Equals(s.Name, name, StringComparison.OrdinalIgnoreCase))
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
+        Inherits List(Of XLSheet)
 
         Public Property SelectedIndex As Integer
-
-        Public Function GetEnumerator() As IEnumerator(Of XLSheet) Implements IEnumerable(Of XLSheet).GetEnumerator
-            Return Items.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Items.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>
@@ -358,12 +311,9 @@ Namespace C1.C1Excel
     Public Class XLSheet
 
         Private ReadOnly _cells As New Dictionary(Of Long, XLCell)
-        Private ReadOnly _book As C1XLBook
-        Private ReadOnly _rows As New XLRowCollection()
-        Private ReadOnly _columns As New XLColumnCollection()
 
         Friend Sub New(book As C1XLBook, sheetName As String)
-            _book = book
+            Me.Book = book
             Name = sheetName
             DefaultRowHeight = 255
             DefaultColumnWidth = 960
@@ -372,10 +322,6 @@ Namespace C1.C1Excel
         Public Property Name As String
 
         Public ReadOnly Property Book As C1XLBook
-            Get
-                Return _book
-            End Get
-        End Property
 
         ''' <summary>Default row height in twips.</summary>
         Public Property DefaultRowHeight As Integer
@@ -383,17 +329,8 @@ Namespace C1.C1Excel
         ''' <summary>Default column width in twips.</summary>
         Public Property DefaultColumnWidth As Integer
 
-        Public ReadOnly Property Rows As XLRowCollection
-            Get
-                Return _rows
-            End Get
-        End Property
-
-        Public ReadOnly Property Columns As XLColumnCollection
-            Get
-                Return _columns
-            End Get
-        End Property
+        Public ReadOnly Property Rows As New XLItems(Of XLRow)()
+        Public ReadOnly Property Columns As New XLItems(Of XLColumn)()
 
         Private Function Key(row As Integer, col As Integer) As Long
             Return CLng(row) * 65536L + col
@@ -405,8 +342,8 @@ Namespace C1.C1Excel
                 If Not _cells.TryGetValue(Key(row, col), cell) Then
                     cell = New XLCell()
                     _cells.Add(Key(row, col), cell)
-                    _rows.EnsureCount(row + 1)
-                    _columns.EnsureCount(col + 1)
+                    Rows.EnsureCount(row + 1)
+                    Columns.EnsureCount(col + 1)
                 End If
                 Return cell
             End Get
@@ -438,41 +375,17 @@ Namespace C1.C1Excel
         Public Property Style As XLStyle
     End Class
 
-    Public Class XLRowCollection
-        Private ReadOnly _items As New List(Of XLRow)
+    ''' <summary>The rows or columns of a sheet: Item(i) creates those up to i when they do not exist yet.</summary>
+    Public Class XLItems(Of T As New)
+        Private ReadOnly _items As New List(Of T)
 
         Friend Sub EnsureCount(n As Integer)
             While _items.Count < n
-                _items.Add(New XLRow())
+                _items.Add(New T())
             End While
         End Sub
 
-        ''' <summary>Rows(i) creates the rows up to i when they do not exist yet.</summary>
-        Default Public ReadOnly Property Item(index As Integer) As XLRow
-            Get
-                EnsureCount(index + 1)
-                Return _items(index)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-    End Class
-
-    Public Class XLColumnCollection
-        Private ReadOnly _items As New List(Of XLColumn)
-
-        Friend Sub EnsureCount(n As Integer)
-            While _items.Count < n
-                _items.Add(New XLColumn())
-            End While
-        End Sub
-
-        ''' <summary>Columns(i) creates the columns up to i when they do not exist yet.</summary>
-        Default Public ReadOnly Property Item(index As Integer) As XLColumn
+        Default Public ReadOnly Property Item(index As Integer) As T
             Get
                 EnsureCount(index + 1)
                 Return _items(index)
@@ -492,17 +405,11 @@ Namespace C1.C1Excel
     ''' </summary>
     Public Class XLStyle
 
-        Private ReadOnly _book As C1XLBook
-
         Public Sub New(book As C1XLBook)
-            _book = book
+            Me.Book = book
         End Sub
 
         Friend ReadOnly Property Book As C1XLBook
-            Get
-                Return _book
-            End Get
-        End Property
 
         Public Property Font As Font
         Public Property ForeColor As Color = Color.Transparent
@@ -513,110 +420,22 @@ Namespace C1.C1Excel
         Public Property WordWrap As Boolean
         Public Property Rotation As Integer
 
-        ''' <summary>Turns an Excel number format into a .NET custom format string ("General" gives "").</summary>
+        ''' <summary>Turns an Excel number format into a .NET custom format ("General" gives ""): colour and
+        ''' locale codes go, "_x" and "*x" become a space; in dates months become M (but minutes, after hours
+        ''' or before seconds, stay m), hours H and AM/PM tt.</summary>
         Public Shared Function FormatXLToDotNet(fmt As String) As String
             If String.IsNullOrEmpty(fmt) OrElse String.Equals(fmt, "General", StringComparison.OrdinalIgnoreCase) Then Return ""
-            Dim isDate As Boolean = False
-            Dim inQuote As Boolean = False
-            For Each ch As Char In fmt
-                If ch = """"c Then inQuote = Not inQuote
-                If Not inQuote AndAlso "dDyYhHsS".IndexOf(ch) >= 0 Then isDate = True
-            Next
-            Dim sb As New Text.StringBuilder()
-            Dim i As Integer = 0
-            inQuote = False
-            Dim lastWasHour As Boolean = False
-            While i < fmt.Length
-                Dim ch As Char = fmt(i)
-                If ch = """"c Then
-                    inQuote = Not inQuote
-                    sb.Append(ch)
-                ElseIf inQuote Then
-                    sb.Append(ch)
-                ElseIf ch = "["c Then
-                    ' colour or locale codes such as [Red] or [$-409]: not kept
-                    Dim close As Integer = fmt.IndexOf("]"c, i)
-                    If close < 0 Then Exit While
-                    i = close
-                ElseIf ch = "_"c OrElse ch = "*"c Then
-                    ' "_x" leaves room for x, "*x" repeats x: both become one space
-                    sb.Append(" "c)
-                    i += 1
-                ElseIf isDate AndAlso (ch = "m"c OrElse ch = "M"c) Then
-                    Dim n As Integer = 0
-                    While i + n < fmt.Length AndAlso Char.ToLowerInvariant(fmt(i + n)) = "m"c
-                        n += 1
-                    End While
-                    Dim rest As String = fmt.Substring(i + n).TrimStart(" "c, ":"c)
-                    Dim minutes As Boolean = n <= 2 AndAlso (lastWasHour OrElse rest.StartsWith("s", StringComparison.OrdinalIgnoreCase))
-                    sb.Append(If(minutes, "m"c, "M"c), n)
-                    i += n - 1
-                    lastWasHour = False
-                ElseIf isDate AndAlso (ch = "h"c OrElse ch = "H"c) Then
-                    sb.Append("H"c)
-                    lastWasHour = True
-                ElseIf isDate AndAlso (ch = "d"c OrElse ch = "D"c) Then
-                    sb.Append("d"c)
-                ElseIf isDate AndAlso (ch = "y"c OrElse ch = "Y"c) Then
-                    sb.Append("y"c)
-                ElseIf isDate AndAlso (ch = "s"c OrElse ch = "S"c) Then
-                    sb.Append("s"c)
-                    lastWasHour = False
-                ElseIf isDate AndAlso String.Compare(fmt, i, "AM/PM", 0, 5, StringComparison.OrdinalIgnoreCase) = 0 Then
-                    sb.Append("tt")
-                    i += 4
-                Else
-                    sb.Append(ch)
-                End If
-                i += 1
-            End While
-            Return sb.ToString()
+            fmt = Regex.Replace(Regex.Replace(fmt, "\[[^\]]*\]", ""), "[_*].", " ")
+            If Not Regex.IsMatch(fmt, "[dyhs]", RegexOptions.IgnoreCase) Then Return fmt
+            fmt = Regex.Replace(fmt, "AM/PM", "tt", RegexOptions.IgnoreCase)
+            fmt = Regex.Replace(fmt, "(?<!h[^dmy]*|m)m{1,2}(?![^dmy]*s|m)|m{3,}", Function(m) m.Value.ToUpper(), RegexOptions.IgnoreCase)
+            Return Regex.Replace(fmt, "[hH]", "H").Replace("D", "d").Replace("Y", "y").Replace("S", "s")
         End Function
 
-        ''' <summary>Turns a .NET format string (standard or custom) into an Excel number format.</summary>
+        ''' <summary>Turns a .NET custom format into an Excel number format: months M and hours H become m and h.</summary>
         Public Shared Function FormatDotNetToXL(fmt As String) As String
             If String.IsNullOrEmpty(fmt) Then Return ""
-            If fmt.Length <= 3 AndAlso Char.IsLetter(fmt(0)) AndAlso (fmt.Length = 1 OrElse IsNumeric(fmt.Substring(1))) Then
-                Dim n As Integer = If(fmt.Length > 1, CInt(fmt.Substring(1)), -1)
-                Dim dec As String = If(n > 0, "." & New String("0"c, n), "")
-                Select Case Char.ToUpperInvariant(fmt(0))
-                    Case "N"c : Return "#,##0" & If(n < 0, ".00", dec)
-                    Case "F"c : Return "0" & If(n < 0, ".00", dec)
-                    Case "C"c : Return "#,##0" & If(n < 0, ".00", dec)
-                    Case "P"c : Return "0" & If(n < 0, ".00", dec) & "%"
-                    Case "E"c : Return "0" & If(n < 0, ".000000", dec) & "E+00"
-                    Case "D"c
-                        If fmt = "d" Then Return "dd/mm/yyyy"
-                        Return If(n > 0, New String("0"c, n), "0")
-                    Case "G"c : Return ""
-                    Case "T"c : Return "hh:mm:ss"
-                End Select
-            End If
-            Dim sb As New Text.StringBuilder()
-            Dim inQuote As Boolean = False
-            Dim i As Integer = 0
-            While i < fmt.Length
-                Dim ch As Char = fmt(i)
-                If ch = """"c OrElse ch = "'"c Then
-                    inQuote = Not inQuote
-                    sb.Append(""""c)
-                ElseIf inQuote Then
-                    sb.Append(ch)
-                ElseIf ch = "M"c Then
-                    sb.Append("m"c)
-                ElseIf ch = "H"c Then
-                    sb.Append("h"c)
-                ElseIf ch = "t"c Then
-                    While i + 1 < fmt.Length AndAlso fmt(i + 1) = "t"c
-                        i += 1
-                    End While
-                    sb.Append("AM/PM")
-                Else
-                    sb.Append(ch)
-                End If
-                i += 1
-            End While
-            Return sb.ToString()
+            Return fmt.Replace("M"c, "m"c).Replace("H"c, "h"c).Replace("tt", "AM/PM")
         End Function
     End Class
 

@@ -22,14 +22,11 @@ Namespace C1.Win.C1FlexGrid
     End Enum
 
     Public Enum TextDirectionEnum
-        Normal = 0
         Up = 1
         Down = 2
     End Enum
 
     Public Enum VisualStyle
-        Custom = 0
-        System = 1
         Office2007Blue = 2
     End Enum
 
@@ -57,7 +54,7 @@ Namespace C1.Win.C1FlexGrid
             s.Alignment = Alignment(TextAlign)
         End Sub
 
-        Private Shared Function Alignment(a As TextAlignEnum) As DataGridViewContentAlignment
+        Friend Shared Function Alignment(a As TextAlignEnum) As DataGridViewContentAlignment
             Select Case a
                 Case TextAlignEnum.LeftTop, TextAlignEnum.GeneralTop : Return DataGridViewContentAlignment.TopLeft
                 Case TextAlignEnum.LeftBottom, TextAlignEnum.GeneralBottom : Return DataGridViewContentAlignment.BottomLeft
@@ -84,7 +81,9 @@ Namespace C1.Win.C1FlexGrid
         End Sub
         Public Property Style As CellStyle
             Get
-                Return m_grid.GetCellStyle(m_row, m_col)
+                Dim st As CellStyle = Nothing
+                m_grid.CellStyles.TryGetValue(CLng(m_row) << 32 Or m_col, st)
+                Return st
             End Get
             Set(value As CellStyle)
                 m_grid.SetCellStyle(m_row, m_col, value)
@@ -92,84 +91,48 @@ Namespace C1.Win.C1FlexGrid
         End Property
     End Class
 
+    ''' <summary>A scrolling row (index 1 and up): the program sets its size, visibility and look.</summary>
     Public Class Row
-        Private ReadOnly m_grid As C1FlexGrid
-        Private ReadOnly m_index As Integer
-        Private m_style As CellStyle
-        Friend Sub New(grid As C1FlexGrid, index As Integer)
-            m_grid = grid
-            m_index = index
+        Private ReadOnly m_row As DataGridViewRow
+        Friend Sub New(row As DataGridViewRow)
+            m_row = row
         End Sub
-        Private ReadOnly Property GridRow As DataGridViewRow
-            Get
-                Return m_grid.GridRows(m_index - 1)
-            End Get
-        End Property
-        Public Property Height As Integer
-            Get
-                Return If(m_index = 0, m_grid.ColumnHeadersHeight, GridRow.Height)
-            End Get
+        Public WriteOnly Property Height As Integer
             Set(value As Integer)
-                If value <= 0 Then Exit Property
-                If m_index = 0 Then m_grid.ColumnHeadersHeight = Math.Max(value, 4) Else GridRow.Height = Math.Max(value, 3)
+                If value > 0 Then m_row.Height = Math.Max(value, 3)
             End Set
         End Property
-        Public Property Visible As Boolean
-            Get
-                Return If(m_index = 0, m_grid.ColumnHeadersVisible, GridRow.Visible)
-            End Get
+        Public WriteOnly Property Visible As Boolean
             Set(value As Boolean)
-                If m_index = 0 Then m_grid.ColumnHeadersVisible = value Else GridRow.Visible = value
+                m_row.Visible = value
             End Set
         End Property
-        Public Property Style As CellStyle
-            Get
-                Return m_style
-            End Get
+        Public WriteOnly Property Style As CellStyle
             Set(value As CellStyle)
-                m_style = value
-                If value IsNot Nothing AndAlso m_index > 0 Then value.ApplyTo(GridRow.DefaultCellStyle)
+                value.ApplyTo(m_row.DefaultCellStyle)
             End Set
         End Property
     End Class
 
+    ''' <summary>A scrolling column (index 1 and up): the program sets its size, visibility and look.</summary>
     Public Class Column
-        Private ReadOnly m_grid As C1FlexGrid
-        Private ReadOnly m_index As Integer
-        Private m_style As CellStyle
-        Friend Sub New(grid As C1FlexGrid, index As Integer)
-            m_grid = grid
-            m_index = index
+        Private ReadOnly m_col As DataGridViewColumn
+        Friend Sub New(col As DataGridViewColumn)
+            m_col = col
         End Sub
-        Private ReadOnly Property GridColumn As DataGridViewColumn
-            Get
-                Return m_grid.GridColumns(m_index - 1)
-            End Get
-        End Property
-        Public Property Width As Integer
-            Get
-                Return If(m_index = 0, m_grid.RowHeadersWidth, GridColumn.Width)
-            End Get
+        Public WriteOnly Property Width As Integer
             Set(value As Integer)
-                If value <= 0 Then Exit Property
-                If m_index = 0 Then m_grid.RowHeadersWidth = Math.Max(value, 4) Else GridColumn.Width = Math.Max(value, 2)
+                If value > 0 Then m_col.Width = Math.Max(value, 2)
             End Set
         End Property
-        Public Property Visible As Boolean
-            Get
-                Return If(m_index = 0, m_grid.RowHeadersVisible, GridColumn.Visible)
-            End Get
+        Public WriteOnly Property Visible As Boolean
             Set(value As Boolean)
-                If m_index = 0 Then m_grid.RowHeadersVisible = value Else GridColumn.Visible = value
+                m_col.Visible = value
             End Set
         End Property
-        Public Property Style As CellStyle
-            Get
-                Return m_style
-            End Get
+        Public WriteOnly Property Style As CellStyle
             Set(value As CellStyle)
-                m_style = value
-                If value IsNot Nothing AndAlso m_index > 0 Then value.ApplyTo(GridColumn.DefaultCellStyle)
+                value.ApplyTo(m_col.DefaultCellStyle)
             End Set
         End Property
     End Class
@@ -180,7 +143,7 @@ Namespace C1.Win.C1FlexGrid
         Private ReadOnly m_rows As RowCollection
         Private ReadOnly m_cols As ColumnCollection
         Private ReadOnly m_styles As CellStyleCollection
-        Private ReadOnly m_cellStyles As New Dictionary(Of Long, CellStyle)
+        Friend ReadOnly CellStyles As New Dictionary(Of Long, CellStyle)   ' by CLng(row) << 32 Or col
         Private m_rowCount As Integer = 1
 
         Public Sub New()
@@ -245,15 +208,12 @@ Namespace C1.Win.C1FlexGrid
         Default Public Shadows Property Item(row As Integer, col As Integer) As Object
             Get
                 If row < 0 OrElse col < 0 Then Return Nothing
-                If row = 0 AndAlso col = 0 Then Return TopLeftHeaderCell.Value
                 If row = 0 Then Return MyBase.Columns(col - 1).HeaderCell.Value
                 If col = 0 Then Return MyBase.Rows(row - 1).HeaderCell.Value
                 Return MyBase.Rows(row - 1).Cells(col - 1).Value
             End Get
             Set(value As Object)
-                If row = 0 AndAlso col = 0 Then
-                    TopLeftHeaderCell.Value = value
-                ElseIf row = 0 Then
+                If row = 0 Then
                     MyBase.Columns(col - 1).HeaderText = Convert.ToString(value)
                 ElseIf col = 0 Then
                     MyBase.Rows(row - 1).HeaderCell.Value = Convert.ToString(value)
@@ -267,28 +227,13 @@ Namespace C1.Win.C1FlexGrid
             Return New CellRange(Me, row, col)
         End Function
 
+        ''' <summary>Gives a scrolling cell the look of a style (the fixed cells keep theirs).</summary>
         Public Sub SetCellStyle(row As Integer, col As Integer, style As CellStyle)
             If row < 1 OrElse col < 1 Then Exit Sub
-            Dim key = CLng(row) << 32 Or col
-            If style Is Nothing Then
-                m_cellStyles.Remove(key)
-                MyBase.Rows(row - 1).Cells(col - 1).Style = Nothing
-                Exit Sub
-            End If
-            m_cellStyles(key) = style
+            CellStyles(CLng(row) << 32 Or col) = style
             Dim s As New DataGridViewCellStyle()
             style.ApplyTo(s)
             MyBase.Rows(row - 1).Cells(col - 1).Style = s
-        End Sub
-
-        Public Function GetCellStyle(row As Integer, col As Integer) As CellStyle
-            Dim st As CellStyle = Nothing
-            m_cellStyles.TryGetValue(CLng(row) << 32 Or col, st)
-            Return st
-        End Function
-
-        Public Sub AutoSizeCols()
-            AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         End Sub
 
         Friend Sub SetRowCount(n As Integer)
@@ -310,7 +255,6 @@ Namespace C1.Win.C1FlexGrid
 
         Public Class RowCollection
             Private ReadOnly m_grid As C1FlexGrid
-            Private m_default As Integer = 19
             Friend Sub New(grid As C1FlexGrid)
                 m_grid = grid
             End Sub
@@ -327,22 +271,18 @@ Namespace C1.Win.C1FlexGrid
                     Return 1
                 End Get
             End Property
-            Public Property DefaultSize As Integer
-                Get
-                    Return m_default
-                End Get
+            Public WriteOnly Property DefaultSize As Integer
                 Set(value As Integer)
                     If value <= 0 Then Exit Property
-                    m_default = Math.Max(value, 3)
-                    m_grid.RowTemplate.Height = m_default
+                    m_grid.RowTemplate.Height = Math.Max(value, 3)
                     For Each r As DataGridViewRow In m_grid.GridRows
-                        r.Height = m_default
+                        r.Height = m_grid.RowTemplate.Height
                     Next
                 End Set
             End Property
             Default Public ReadOnly Property Item(index As Integer) As Row
                 Get
-                    Return New Row(m_grid, index)
+                    Return New Row(m_grid.GridRows(index - 1))
                 End Get
             End Property
         End Class
@@ -380,18 +320,16 @@ Namespace C1.Win.C1FlexGrid
             End Property
             Default Public ReadOnly Property Item(index As Integer) As Column
                 Get
-                    Return New Column(m_grid, index)
+                    Return New Column(m_grid.GridColumns(index - 1))
                 End Get
             End Property
         End Class
 
         Public Class CellStyleCollection
-            Private ReadOnly m_grid As C1FlexGrid
             Private ReadOnly m_styles As New Dictionary(Of String, CellStyle)(StringComparer.OrdinalIgnoreCase)
-            Private ReadOnly m_fixed As New FixedStyle()
+            Private ReadOnly m_fixed As FixedStyle
             Friend Sub New(grid As C1FlexGrid)
-                m_grid = grid
-                m_fixed.Grid = grid
+                m_fixed = New FixedStyle(grid)
             End Sub
             ''' <summary>The named style, or Nothing.</summary>
             Default Public ReadOnly Property Item(name As String) As CellStyle
@@ -415,19 +353,14 @@ Namespace C1.Win.C1FlexGrid
         End Class
 
         Public Class FixedStyle
-            Friend Grid As C1FlexGrid
-            Private m_align As TextAlignEnum = TextAlignEnum.LeftCenter
-            Public Property TextAlign As TextAlignEnum
-                Get
-                    Return m_align
-                End Get
+            Private ReadOnly m_grid As C1FlexGrid
+            Friend Sub New(grid As C1FlexGrid)
+                m_grid = grid
+            End Sub
+            Public WriteOnly Property TextAlign As TextAlignEnum
                 Set(value As TextAlignEnum)
-                    m_align = value
-                    Dim s As New CellStyle("Fixed") With {.TextAlign = value}
-                    Dim a As New DataGridViewCellStyle()
-                    s.ApplyTo(a)
-                    Grid.ColumnHeadersDefaultCellStyle.Alignment = a.Alignment
-                    Grid.RowHeadersDefaultCellStyle.Alignment = a.Alignment
+                    m_grid.ColumnHeadersDefaultCellStyle.Alignment = CellStyle.Alignment(value)
+                    m_grid.RowHeadersDefaultCellStyle.Alignment = CellStyle.Alignment(value)
                 End Set
             End Property
         End Class

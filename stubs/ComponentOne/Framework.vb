@@ -3,24 +3,18 @@ Namespace C1.Framework
 
     ''' <summary>An icon of a ribbon item: the image shown, with the size it was drawn for.</summary>
     Public Class C1BitmapIcon
-        Public Property Name As String
         Public Property Size As Size
-        Public Property TransparentColor As Color
         Public Property Image As Image
 
+        ''' <summary>The name and the transparent colour are not used (the image is drawn as it is).</summary>
         Public Sub New(name As String, size As Size, transparentColor As Color, image As Image)
-            Me.Name = name
             Me.Size = size
-            Me.TransparentColor = transparentColor
             Me.Image = image
         End Sub
     End Class
 
     ''' <summary>Which dimensions a container sizes by itself (layout hint only).</summary>
     Public Enum AutoSizeElement
-        None = 0
-        Width = 1
-        Height = 2
         Both = 3
     End Enum
 

@@ -1,5 +1,6 @@
 ' Stand-in for ComponentOne InputPanel (not available from any registry): only the members the program calls, written from its callers.
-' The panel is a FlowLayoutPanel: its items flow left to right, a line ends after an item whose Break is Row,
+' The panel is a FlowLayoutPanel: its items flow left to right, a line ends after an item whose Break is Row
+' (read when the panel ends its initialization),
 ' and a group header takes a whole line and hides the items under it while Collapsed.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
@@ -18,11 +19,6 @@ Namespace C1.Win.C1InputPanel
 
     Friend Module InputTips
         Friend ReadOnly Tip As New ToolTip()
-
-        ''' <summary>Tells the panel holding the item to lay its lines out again.</summary>
-        Friend Sub Relayout(item As Control)
-            TryCast(item.Parent, C1InputPanel)?.UpdateItems()
-        End Sub
     End Module
 
     Public Class InputOption
@@ -38,22 +34,12 @@ Namespace C1.Win.C1InputPanel
         Inherits Label
         Implements IInputItem
 
-        Private breakValue As BreakType = BreakType.Row
-
         Public Sub New()
             AutoSize = True
             Margin = New Padding(3, 6, 3, 3)
         End Sub
 
-        Public Property Break As BreakType Implements IInputItem.Break
-            Get
-                Return breakValue
-            End Get
-            Set(value As BreakType)
-                breakValue = value
-                Relayout(Me)
-            End Set
-        End Property
+        Public Property Break As BreakType = BreakType.Row Implements IInputItem.Break
 
         ''' <summary>A set width fixes the label's width (it no longer sizes to its text).</summary>
         Public Shadows Property Width As Integer
@@ -71,17 +57,7 @@ Namespace C1.Win.C1InputPanel
         Inherits TextBox
         Implements IInputItem
 
-        Private breakValue As BreakType = BreakType.Row
-
-        Public Property Break As BreakType Implements IInputItem.Break
-            Get
-                Return breakValue
-            End Get
-            Set(value As BreakType)
-                breakValue = value
-                Relayout(Me)
-            End Set
-        End Property
+        Public Property Break As BreakType = BreakType.Row Implements IInputItem.Break
     End Class
 
     ''' <summary>A number box whose Text may also be blank; Text and Value stay in step.</summary>
@@ -89,8 +65,6 @@ Namespace C1.Win.C1InputPanel
         Inherits NumericUpDown
         Implements IInputItem
 
-        Private breakValue As BreakType = BreakType.Row
-        Private tipText As String
         Private showing As Boolean
 
         Public Sub New()
@@ -98,25 +72,16 @@ Namespace C1.Win.C1InputPanel
             Minimum = Decimal.MinValue
         End Sub
 
-        Public Property Break As BreakType Implements IInputItem.Break
-            Get
-                Return breakValue
-            End Get
-            Set(value As BreakType)
-                breakValue = value
-                Relayout(Me)
-            End Set
-        End Property
+        Public Property Break As BreakType = BreakType.Row Implements IInputItem.Break
 
         ''' <summary>Display format (kept; the box shows DecimalPlaces digits).</summary>
         Public Property Format As String
 
         Public Property ToolTipText As String
             Get
-                Return tipText
+                Return Tip.GetToolTip(Me)
             End Get
             Set(value As String)
-                tipText = value
                 Tip.SetToolTip(Me, value)
             End Set
         End Property
@@ -164,29 +129,18 @@ Namespace C1.Win.C1InputPanel
         Inherits Button
         Implements IInputItem
 
-        Private breakValue As BreakType = BreakType.Row
-        Private tipText As String
 
         Public Sub New()
             AutoSize = True
         End Sub
 
-        Public Property Break As BreakType Implements IInputItem.Break
-            Get
-                Return breakValue
-            End Get
-            Set(value As BreakType)
-                breakValue = value
-                Relayout(Me)
-            End Set
-        End Property
+        Public Property Break As BreakType = BreakType.Row Implements IInputItem.Break
 
         Public Property ToolTipText As String
             Get
-                Return tipText
+                Return Tip.GetToolTip(Me)
             End Get
             Set(value As String)
-                tipText = value
                 Tip.SetToolTip(Me, value)
             End Set
         End Property
@@ -224,22 +178,6 @@ Namespace C1.Win.C1InputPanel
             owner.Items.Add(item)
         End Sub
 
-        Public Sub Clear()
-            owner.Items.Clear()
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return owner.Items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As Object
-            Get
-                Return owner.Items(index)
-            End Get
-        End Property
-
         ''' <summary>True when one option shows exactly this text.</summary>
         Public Function ContainsText(text As String) As Boolean
             For Each o In owner.Items
@@ -253,23 +191,13 @@ Namespace C1.Win.C1InputPanel
         Inherits ComboBox
         Implements IInputItem
 
-        Private breakValue As BreakType = BreakType.Row
-
         Public ReadOnly Property Items As InputOptionCollection
 
         Public Sub New()
             Items = New InputOptionCollection(Me)
         End Sub
 
-        Public Property Break As BreakType Implements IInputItem.Break
-            Get
-                Return breakValue
-            End Get
-            Set(value As BreakType)
-                breakValue = value
-                Relayout(Me)
-            End Set
-        End Property
+        Public Property Break As BreakType = BreakType.Row Implements IInputItem.Break
 
         ''' <summary>Kept only: the options show their Text.</summary>
         Public Shadows Property DisplayMember As String
@@ -280,17 +208,7 @@ Namespace C1.Win.C1InputPanel
         Inherits DateTimePicker
         Implements IInputItem
 
-        Private breakValue As BreakType = BreakType.Row
-
-        Public Property Break As BreakType Implements IInputItem.Break
-            Get
-                Return breakValue
-            End Get
-            Set(value As BreakType)
-                breakValue = value
-                Relayout(Me)
-            End Set
-        End Property
+        Public Property Break As BreakType = BreakType.Row Implements IInputItem.Break
 
         ''' <summary>A date text sets the date; blank or unreadable text leaves it.</summary>
         Public Overrides Property Text As String
@@ -329,7 +247,7 @@ Namespace C1.Win.C1InputPanel
             Set(value As Boolean)
                 collapsedValue = value
                 Invalidate()
-                Relayout(Me)
+                TryCast(Parent, C1InputPanel)?.UpdateItems()
             End Set
         End Property
 
@@ -364,36 +282,19 @@ Namespace C1.Win.C1InputPanel
 
     ''' <summary>The items of a panel in order (they are its controls).</summary>
     Public Class InputComponentCollection
+        Inherits Collection(Of Control)
+
         Private ReadOnly owner As C1InputPanel
-        Private ReadOnly list As New List(Of Control)
 
         Friend Sub New(owner As C1InputPanel)
             Me.owner = owner
         End Sub
 
-        Public Sub Add(item As Control)
-            list.Add(item)
+        Protected Overrides Sub InsertItem(index As Integer, item As Control)
+            MyBase.InsertItem(index, item)
             owner.Controls.Add(item)
             owner.UpdateItems()
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As Control
-            Get
-                Return list(index)
-            End Get
-        End Property
-
-        Friend ReadOnly Property All As List(Of Control)
-            Get
-                Return list
-            End Get
-        End Property
     End Class
 
     Public Class C1InputPanel
@@ -411,7 +312,7 @@ Namespace C1.Win.C1InputPanel
 
         ''' <summary>Sets the line ends and hides the items of collapsed groups.</summary>
         Friend Sub UpdateItems()
-            Dim all = Items.All
+            Dim all = Items
             Dim hidden As Boolean = False
             For i As Integer = 0 To all.Count - 1
                 Dim item = all(i)
@@ -430,7 +331,7 @@ Namespace C1.Win.C1InputPanel
         ''' <summary>Headers span the panel's width.</summary>
         Protected Overrides Sub OnLayout(e As LayoutEventArgs)
             Dim lineWidth = Math.Max(50, ClientSize.Width - SystemInformation.VerticalScrollBarWidth - 8)
-            For Each item In Items.All
+            For Each item In Items
                 If TypeOf item Is InputGroupHeader AndAlso item.Width <> lineWidth Then item.Width = lineWidth
             Next
             MyBase.OnLayout(e)

@@ -6,7 +6,6 @@ Namespace C1.Win.C1List
 
     Public Enum LineStyleEnum
         None = 0
-        [Single] = 1
     End Enum
 
     Public Enum CellTipEnum
@@ -16,7 +15,6 @@ Namespace C1.Win.C1List
     End Enum
 
     Public Enum DataModeEnum
-        Normal = 0
         AddItem = 1
     End Enum
 
@@ -38,7 +36,6 @@ Namespace C1.Win.C1List
 
         Public ReadOnly Property Col As Integer
         Public ReadOnly Property Row As Integer
-        Public Property Value As Object
 
         Public Sub New(col As Integer, row As Integer)
             Me.Col = col
@@ -58,7 +55,6 @@ Namespace C1.Win.C1List
 
     Public Class C1ListRowDivider
         Public Property Style As LineStyleEnum
-        Public Property Color As Color
     End Class
 
     ''' <summary>One column of the list: its text and value on any row, or on the selected row.</summary>
@@ -104,12 +100,6 @@ Namespace C1.Win.C1List
         Friend Sub New(list As C1List)
             Me.list = list
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return list.GridColumns.Count
-            End Get
-        End Property
 
         Default Public ReadOnly Property Item(index As Integer) As C1ListColumn
             Get
@@ -205,9 +195,6 @@ Namespace C1.Win.C1List
             End Get
             Set(value As Integer)
                 RowTemplate.Height = value
-                For Each r As DataGridViewRow In Rows
-                    r.Height = value
-                Next
             End Set
         End Property
 
@@ -246,14 +233,9 @@ Namespace C1.Win.C1List
             Next
         End Sub
 
-        ''' <summary>Adds a row: the text split on AddItemSeparator, one piece per column (extra pieces dropped).</summary>
+        ''' <summary>Adds a row: the text split on AddItemSeparator, one piece per column of AddItemTitles (extra pieces dropped).</summary>
         Public Sub AddItem(item As String)
-            Dim pieces = If(item, "").Split(AddItemSeparator)
-            If MyBase.Columns.Count = 0 Then
-                For i As Integer = 0 To pieces.Length - 1
-                    MyBase.Columns.Add("Column" & i, "")
-                Next
-            End If
+            Dim pieces = item.Split(AddItemSeparator)
             Dim values(MyBase.Columns.Count - 1) As Object
             For i As Integer = 0 To Math.Min(pieces.Length, values.Length) - 1
                 values(i) = pieces(i)

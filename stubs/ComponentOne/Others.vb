@@ -35,10 +35,6 @@ Namespace C1.Win.TreeView
             Return owner.Items.Add(New C1CheckListItem(value))
         End Function
 
-        Public Sub Clear()
-            owner.Items.Clear()
-        End Sub
-
         Public ReadOnly Property Count As Integer
             Get
                 Return owner.Items.Count

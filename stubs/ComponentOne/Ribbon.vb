@@ -60,7 +60,7 @@ Namespace C1.Win.Ribbon
         End Function
     End Class
 
-    ''' <summary>An ordered list of ribbon items; whoever shows them is told of every change.</summary>
+    ''' <summary>An ordered list of ribbon items; whoever shows them is told of every item added.</summary>
     Public Class RibbonItemCollection
         Inherits Collection(Of ToolStripItem)
 
@@ -68,21 +68,6 @@ Namespace C1.Win.Ribbon
 
         Protected Overrides Sub InsertItem(index As Integer, item As ToolStripItem)
             MyBase.InsertItem(index, item)
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Sub
-
-        Protected Overrides Sub RemoveItem(index As Integer)
-            MyBase.RemoveItem(index)
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Sub
-
-        Protected Overrides Sub SetItem(index As Integer, item As ToolStripItem)
-            MyBase.SetItem(index, item)
-            RaiseEvent Changed(Me, EventArgs.Empty)
-        End Sub
-
-        Protected Overrides Sub ClearItems()
-            MyBase.ClearItems()
             RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
     End Class
@@ -108,10 +93,6 @@ Namespace C1.Win.Ribbon
         Public Overrides Function GetPreferredSize(constrainingSize As Size) As Size
             If TypeOf Owner Is RibbonGroup Then Return RibbonGroup.LargeItemSize(Me)
             Return MyBase.GetPreferredSize(constrainingSize)
-        End Function
-
-        Public Overrides Function ToString() As String
-            Return Text
         End Function
     End Class
 
@@ -388,8 +369,6 @@ Namespace C1.Win.Ribbon
         Private ReadOnly tabControl As New TabControl With {.Dock = DockStyle.Fill}
         Private appMenu As RibbonApplicationMenu
         Private configBar As RibbonConfigToolBar
-        Private minimizedValue As Boolean
-        Private fullHeight As Integer
 
         Public Event RibbonEvent As EventHandler(Of RibbonEventArgs)
 
@@ -444,23 +423,6 @@ Namespace C1.Win.Ribbon
         Public Property QatHolder As RibbonQat
         Public Property TopToolBarHolder As RibbonTopToolBar
         Public Property BottomToolBarHolder As RibbonBottomToolBar
-
-        ''' <summary>When True only the tab headers are shown, not the groups.</summary>
-        Public Property Minimized As Boolean
-            Get
-                Return minimizedValue
-            End Get
-            Set(value As Boolean)
-                If value = minimizedValue Then Return
-                If value Then
-                    fullHeight = Height
-                    Height = bar.Height + tabControl.ItemSize.Height + 6
-                Else
-                    Height = fullHeight
-                End If
-                minimizedValue = value
-            End Set
-        End Property
 
         Private Sub RefreshBar()
             If appMenu IsNot Nothing Then

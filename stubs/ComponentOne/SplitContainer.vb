@@ -14,7 +14,6 @@ Namespace C1.Win.C1SplitContainer
     Public Enum PanelTextAlign
         Left = 0
         Center = 1
-        Right = 2
     End Enum
 
     ''' <summary>Colour scheme of the tooltips (cosmetic).</summary>
@@ -34,29 +33,9 @@ Namespace C1.Win.C1SplitContainer
     Public Class C1SplitterPanel
         Inherits Panel
 
-        Private dockValue As PanelDockStyle = PanelDockStyle.Top
-        Private textAlignValue As PanelTextAlign = PanelTextAlign.Left
-
         ''' <summary>Left: the panel sits beside the previous ones; Top: below them.</summary>
-        Public Shadows Property Dock As PanelDockStyle
-            Get
-                Return dockValue
-            End Get
-            Set(value As PanelDockStyle)
-                dockValue = value
-                Parent?.PerformLayout()
-            End Set
-        End Property
-
+        Public Shadows Property Dock As PanelDockStyle = PanelDockStyle.Top
         Public Property HeaderTextAlign As PanelTextAlign
-            Get
-                Return textAlignValue
-            End Get
-            Set(value As PanelTextAlign)
-                textAlignValue = value
-                Parent?.Invalidate()
-            End Set
-        End Property
 
         Public Property SizeRatio As Double
         Public Property MinWidth As Integer
@@ -91,12 +70,6 @@ Namespace C1.Win.C1SplitContainer
             owner.Controls.Add(item)
             owner.PerformLayout()
         End Sub
-
-        Protected Overrides Sub RemoveItem(index As Integer)
-            owner.Controls.Remove(Me(index))
-            MyBase.RemoveItem(index)
-            owner.PerformLayout()
-        End Sub
     End Class
 
     Public Class C1SplitContainer
@@ -104,8 +77,6 @@ Namespace C1.Win.C1SplitContainer
         Implements ISupportInitialize
 
         Private ReadOnly headers As New Dictionary(Of C1SplitterPanel, Rectangle)
-        Private splitterWidthValue As Integer = 1
-        Private headerHeightValue As Integer = 21
         Private laying As Boolean
 
         Public ReadOnly Property Panels As C1SplitterPanelCollection
@@ -122,25 +93,8 @@ Namespace C1.Win.C1SplitContainer
         Public Property ToolTipGradient As ToolTipGradient
         Public Property UseParentVisualStyle As Boolean = True
 
-        Public Property SplitterWidth As Integer
-            Get
-                Return splitterWidthValue
-            End Get
-            Set(value As Integer)
-                splitterWidthValue = value
-                PerformLayout()
-            End Set
-        End Property
-
-        Public Property HeaderHeight As Integer
-            Get
-                Return headerHeightValue
-            End Get
-            Set(value As Integer)
-                headerHeightValue = value
-                PerformLayout()
-            End Set
-        End Property
+        Public Property SplitterWidth As Integer = 1
+        Public Property HeaderHeight As Integer = 21
 
         Protected Overrides Sub OnLayout(e As LayoutEventArgs)
             MyBase.OnLayout(e)
@@ -152,16 +106,16 @@ Namespace C1.Win.C1SplitContainer
                 Dim x = area.Left, y = area.Top
                 For i As Integer = 0 To Panels.Count - 1
                     Dim p = Panels(i)
-                    Dim header = If(String.IsNullOrEmpty(p.Text), 0, headerHeightValue)
+                    Dim header = If(String.IsNullOrEmpty(p.Text), 0, HeaderHeight)
                     Dim body As Rectangle
                     If i = Panels.Count - 1 Then
                         body = New Rectangle(x, y + header, area.Right - x, area.Bottom - y - header)
                     ElseIf p.Dock = PanelDockStyle.Left Then
                         body = New Rectangle(x, y + header, p.Width, area.Bottom - y - header)
-                        x += p.Width + splitterWidthValue
+                        x += p.Width + SplitterWidth
                     Else
                         body = New Rectangle(x, y + header, area.Right - x, p.Height)
-                        y += header + p.Height + splitterWidthValue
+                        y += header + p.Height + SplitterWidth
                     End If
                     body.Width = Math.Max(body.Width, 0)
                     body.Height = Math.Max(body.Height, 0)
@@ -178,11 +132,8 @@ Namespace C1.Win.C1SplitContainer
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             For Each pair In headers
-                Dim flags = TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis
-                Select Case pair.Key.HeaderTextAlign
-                    Case PanelTextAlign.Center : flags = flags Or TextFormatFlags.HorizontalCenter
-                    Case PanelTextAlign.Right : flags = flags Or TextFormatFlags.Right
-                End Select
+                Dim flags = TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or
+                    If(pair.Key.HeaderTextAlign = PanelTextAlign.Center, TextFormatFlags.HorizontalCenter, TextFormatFlags.Left)
                 Using back As New SolidBrush(If(CollapsingAreaColor.IsEmpty, SystemColors.ControlLight, CollapsingAreaColor))
                     e.Graphics.FillRectangle(back, pair.Value)
                 End Using

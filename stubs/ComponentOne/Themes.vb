@@ -14,10 +14,6 @@ Namespace C1.Win.C1Themes
             Me.BackColor = backColor
             Me.ForeColor = foreColor
         End Sub
-
-        Public Overrides Function ToString() As String
-            Return Name
-        End Function
     End Class
 
     ''' <summary>Lists the themes and applies one to a form and its controls.</summary>

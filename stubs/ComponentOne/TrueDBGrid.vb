@@ -13,42 +13,29 @@ Namespace C1.Win.C1TrueDBGrid
 
     Public Enum PresentationEnum
         Normal = 0
-        RadioButton = 1
         ComboBox = 2
-        SortedComboBox = 3
         CheckBox = 4
         DropDown = 5
     End Enum
 
     Public Enum MultiSelectEnum
         None = 0
-        Simple = 1
-        Extended = 2
     End Enum
 
     Public Enum TabActionEnum
-        ControlNavigation = 0
-        ColumnNavigation = 1
         GridNavigation = 2
     End Enum
 
     Public Enum MarqueeEnum
         DottedCellBorder = 0
-        SolidCellBorder = 1
-        HighlightCell = 2
-        HighlightRow = 3
         HighlightRowRaiseCell = 4
-        NoMarquee = 5
-        FloatingEditor = 6
     End Enum
 
     Public Enum LineStyleEnum
-        None = 0
         [Single] = 1
     End Enum
 
     Public Enum RowSizingEnum
-        None = 0
         AllRows = 1
         IndividualRows = 2
     End Enum
@@ -68,14 +55,9 @@ Namespace C1.Win.C1TrueDBGrid
     ''' <summary>One entry of a column's value list (Value is what the combo offers).</summary>
     Public Class ValueItem
         Public Property Value As String
-        Public Property DisplayValue As String
         Public Sub New(value As String, displayValue As String)
             Me.Value = value
-            Me.DisplayValue = displayValue
         End Sub
-        Public Overrides Function ToString() As String
-            Return Value
-        End Function
     End Class
 
     ''' <summary>Print settings; stored only (the program never prints the grid).</summary>
@@ -102,31 +84,16 @@ Namespace C1.Win.C1TrueDBGrid
 
     Public Class ColEventArgs
         Inherits EventArgs
-        Public Property ColIndex As Integer
-        Public Sub New(colIndex As Integer)
-            Me.ColIndex = colIndex
-        End Sub
     End Class
 
     Public Class BeforeColEditEventArgs
         Inherits EventArgs
-        Public Property ColIndex As Integer
-        Public Property Cancel As Boolean
-        Public Sub New(colIndex As Integer)
-            Me.ColIndex = colIndex
-        End Sub
     End Class
 
     Public Class FetchCellTipsEventArgs
         Inherits EventArgs
-        Public Property ColIndex As Integer
-        Public Property Row As Integer
         Public Property CellTip As String
         Public Property TipStyle As New Style()
-        Public Sub New(colIndex As Integer, row As Integer)
-            Me.ColIndex = colIndex
-            Me.Row = row
-        End Sub
     End Class
 
     Public Class C1TrueDBGrid
@@ -150,10 +117,8 @@ Namespace C1.Win.C1TrueDBGrid
         Private m_cellChanged As Boolean    ' the open cell edit changed the value
         Private m_newRow As DataRowView     ' the add-new row, while the user stands on it
         Private m_newRowStarted As Boolean  ' OnAddNew was raised for it
-        Private m_allowAddNew As Boolean
         Private m_filterBar As Boolean
         Private m_filter As String = ""
-        Private m_multiSelect As MultiSelectEnum
 
         Public Sub New()
             AutoGenerateColumns = False
@@ -189,14 +154,6 @@ Namespace C1.Win.C1TrueDBGrid
         Private m_cellTips As CellTipEnum
 
         Public Shadows Property MultiSelect As MultiSelectEnum
-            Get
-                Return m_multiSelect
-            End Get
-            Set(value As MultiSelectEnum)
-                m_multiSelect = value
-                MyBase.MultiSelect = (value <> MultiSelectEnum.None)
-            End Set
-        End Property
 
         Public Property RowHeight As Integer
             Get
@@ -211,13 +168,6 @@ Namespace C1.Win.C1TrueDBGrid
 
 #Region "Permissions"
         Public Property AllowAddNew As Boolean
-            Get
-                Return m_allowAddNew
-            End Get
-            Set(value As Boolean)
-                m_allowAddNew = value
-            End Set
-        End Property
 
         Public Property AllowUpdate As Boolean
             Get
@@ -250,22 +200,23 @@ Namespace C1.Win.C1TrueDBGrid
 
 #Region "Binding"
         ''' <summary>
-        ''' Binds to the source. A BindingSource already exposes its table, so the member is then
-        ''' ignored. Columns with the same field name keep their layout across reloads.
+        ''' Binds to the form's BindingSource, which already exposes its table (the member is
+        ''' ignored). Columns with the same field name keep their layout across reloads.
         ''' </summary>
         Public Sub SetDataBinding(dataSource As Object, dataMember As String, holdFields As Boolean)
+            Quietly(Sub()
+                        If MyBase.DataSource IsNot dataSource Then Me.DataSource = dataSource
+                        EnsureColumns()
+                        m_filter = ""
+                        ApplyFilter()
+                    End Sub)
+        End Sub
+
+        ''' <summary>Runs work while the grid moves the current cell itself (no row/cell events).</summary>
+        Private Sub Quietly(work As Action)
             m_quiet += 1
             Try
-                ResetRowState()
-                If TypeOf dataSource Is BindingSource Then
-                    If MyBase.DataSource IsNot dataSource Then Me.DataSource = dataSource
-                Else
-                    Me.DataSource = dataSource
-                    MyBase.DataMember = If(dataMember, "")
-                End If
-                EnsureColumns()
-                m_filter = ""
-                ApplyFilter()
+                work()
             Finally
                 m_quiet -= 1
             End Try
@@ -298,28 +249,20 @@ Namespace C1.Win.C1TrueDBGrid
                     Exit Sub
             End Select
             Dim cm = DirectCast(sender, CurrencyManager)
-            m_quiet += 1
-            Try
-                ResetRowState()
-                If cm.Count > 0 AndAlso cm.Position >= cm.Count Then
-                    ' The Position setter would first end the edit of the vanished item.
-                    Dim f = GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                    If f IsNot Nothing Then f.SetValue(cm, cm.Count - 1)
-                End If
-            Finally
-                m_quiet -= 1
-            End Try
+            ResetRowState()
+            If cm.Count > 0 AndAlso cm.Position >= cm.Count Then
+                ' The Position setter would first end the edit of the vanished item.
+                Dim f = GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                If f IsNot Nothing Then f.SetValue(cm, cm.Count - 1)
+            End If
         End Sub
 
         Protected Overrides Sub OnDataSourceChanged(e As EventArgs)
-            m_quiet += 1
-            Try
-                ResetRowState()
-                MyBase.OnDataSourceChanged(e)
-                EnsureColumns()
-            Finally
-                m_quiet -= 1
-            End Try
+            Quietly(Sub()
+                        ResetRowState()
+                        MyBase.OnDataSourceChanged(e)
+                        EnsureColumns()
+                    End Sub)
         End Sub
 
         Private Sub ResetRowState()
@@ -337,18 +280,9 @@ Namespace C1.Win.C1TrueDBGrid
 
         ''' <summary>Makes one column per field of the bound list; existing ones are kept.</summary>
         Private Sub EnsureColumns()
-            If MyBase.DataSource Is Nothing Then Exit Sub
-            Dim props As System.ComponentModel.PropertyDescriptorCollection
-            Try
-                Dim src As Object = MyBase.DataSource
-                If TypeOf src Is DataSet AndAlso MyBase.DataMember <> "" Then src = DirectCast(src, DataSet).Tables(MyBase.DataMember)
-                If TypeOf src Is System.ComponentModel.IListSource AndAlso Not TypeOf src Is DataSet Then src = DirectCast(src, System.ComponentModel.IListSource).GetList()
-                Dim typed = TryCast(src, System.ComponentModel.ITypedList)
-                If typed Is Nothing Then Exit Sub
-                props = typed.GetItemProperties(Nothing)
-            Catch
-                Exit Sub
-            End Try
+            Dim bs = BoundSource
+            If bs Is Nothing Then Exit Sub
+            Dim props = bs.GetItemProperties(Nothing)
             If props Is Nothing OrElse props.Count = 0 Then Exit Sub
             Dim names As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             For Each p As System.ComponentModel.PropertyDescriptor In props
@@ -382,9 +316,16 @@ Namespace C1.Win.C1TrueDBGrid
                 If String.Equals(c.DataPropertyName, name, StringComparison.OrdinalIgnoreCase) Then Return c
             Next
             For Each c As DataGridViewColumn In MyBase.Columns
-                If String.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(c.HeaderText, name, StringComparison.OrdinalIgnoreCase) Then Return c
+                If String.Equals(c.HeaderText, name, StringComparison.OrdinalIgnoreCase) Then Return c
             Next
             Return Nothing
+        End Function
+
+        ''' <summary>The column of that field or caption; a name the grid lacks is an error.</summary>
+        Friend Function ColumnNamed(name As String) As DataGridViewColumn
+            Dim c = FindColumn(name)
+            If c Is Nothing Then Throw New ArgumentException("No column named " & name)
+            Return c
         End Function
 
         Friend Sub ApplyLocks()
@@ -409,7 +350,7 @@ Namespace C1.Win.C1TrueDBGrid
             Set(value As Integer)
                 If value < 0 Then Exit Property
                 If value >= MyBase.Rows.Count Then
-                    If m_allowAddNew Then StartNewRow()
+                    If AllowAddNew Then StartNewRow()
                     Exit Property
                 End If
                 MoveTo(value, Col)
@@ -423,15 +364,6 @@ Namespace C1.Win.C1TrueDBGrid
             Set(value As Integer)
                 If value < 0 OrElse value >= MyBase.Columns.Count OrElse MyBase.Rows.Count = 0 Then Exit Property
                 MoveTo(Row, value)
-            End Set
-        End Property
-
-        Public Property Bookmark As Integer
-            Get
-                Return Row
-            End Get
-            Set(value As Integer)
-                Row = value
             End Set
         End Property
 
@@ -481,22 +413,17 @@ Namespace C1.Win.C1TrueDBGrid
             Dim bs = BoundSource
             If bs Is Nothing OrElse MyBase.Columns.Count = 0 Then Exit Sub
             If CurrentCell IsNot Nothing AndAlso Not LeaveCell(True) Then Exit Sub
-            m_quiet += 1
-            Try
-                Dim c = Col
-                Dim item = TryCast(bs.AddNew(), DataRowView)
-                m_newRow = item
-                m_newRowStarted = False
-                m_rowDirty = False
-                m_editFlag = False
-                Dim r = MyBase.Rows.Count - 1
-                For i As Integer = 0 To MyBase.Rows.Count - 1
-                    If MyBase.Rows(i).DataBoundItem Is item Then r = i
-                Next
-                If r >= 0 Then MoveTo(r, c)
-            Finally
-                m_quiet -= 1
-            End Try
+            Quietly(Sub()
+                        Dim c = Col
+                        Dim item = TryCast(bs.AddNew(), DataRowView)
+                        ResetRowState()
+                        m_newRow = item
+                        Dim r = MyBase.Rows.Count - 1
+                        For i As Integer = 0 To MyBase.Rows.Count - 1
+                            If MyBase.Rows(i).DataBoundItem Is item Then r = i
+                        Next
+                        If r >= 0 Then MoveTo(r, c)
+                    End Sub)
         End Sub
 
         ''' <summary>Raises OnAddNew once, when the new row gets its first edit.</summary>
@@ -545,7 +472,7 @@ Namespace C1.Win.C1TrueDBGrid
             If drv Is Nothing Then Return True
             If Not m_rowDirty Then
                 If drv Is m_newRow Then drv.CancelEdit()
-                m_newRow = Nothing
+                ResetRowState()
                 Return True
             End If
             Dim e As New CancelEventArgs()
@@ -561,9 +488,7 @@ Namespace C1.Win.C1TrueDBGrid
                     Return False
                 End Try
             End If
-            m_rowDirty = False
-            m_newRow = Nothing
-            m_newRowStarted = False
+            ResetRowState()
             ' Raised once the move is over: the forms reload (rebind) inside AfterUpdate.
             If IsHandleCreated Then
                 BeginInvoke(New MethodInvoker(AddressOf RaiseAfterUpdate))
@@ -585,46 +510,33 @@ Namespace C1.Win.C1TrueDBGrid
                 Return IsCurrentCellInEditMode OrElse m_editFlag
             End Get
             Set(value As Boolean)
-                If value Then
-                    m_editFlag = True
-                Else
-                    m_editFlag = False
-                    If IsCurrentCellInEditMode Then
-                        MyBase.CancelEdit()
-                        MyBase.EndEdit()
-                    End If
-                End If
+                m_editFlag = value
+                If Not value Then DiscardCellEdit()
             End Set
         End Property
 
+        ''' <summary>Closes an open cell editor, dropping what was typed.</summary>
+        Private Sub DiscardCellEdit()
+            If IsCurrentCellInEditMode Then
+                MyBase.CancelEdit()
+                MyBase.EndEdit()
+            End If
+        End Sub
+
         ''' <summary>Setting False discards the pending edit of the current row.</summary>
-        Public Property DataChanged As Boolean
-            Get
-                Return m_rowDirty OrElse (IsCurrentCellInEditMode AndAlso IsCurrentCellDirty)
-            End Get
+        Public WriteOnly Property DataChanged As Boolean
             Set(value As Boolean)
-                If value Then
-                    m_rowDirty = True
-                    Exit Property
-                End If
-                If IsCurrentCellInEditMode Then
-                    MyBase.CancelEdit()
-                    MyBase.EndEdit()
-                End If
+                m_rowDirty = value
+                If value Then Exit Property
+                DiscardCellEdit()
                 Dim drv = CurrentRowView()
                 If drv IsNot Nothing AndAlso drv IsNot m_newRow Then drv.CancelEdit()
-                m_rowDirty = False
                 If CurrentCellAddress.Y >= 0 Then InvalidateRow(CurrentCellAddress.Y)
             End Set
         End Property
 
         Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
-            Dim a As New BeforeColEditEventArgs(e.ColumnIndex)
-            RaiseEvent BeforeColEdit(Me, a)
-            If a.Cancel Then
-                e.Cancel = True
-                Exit Sub
-            End If
+            RaiseEvent BeforeColEdit(Me, New BeforeColEditEventArgs())
             Dim drv = CurrentRowView()
             If drv IsNot Nothing Then drv.BeginEdit()
             m_cellChanged = False
@@ -657,13 +569,13 @@ Namespace C1.Win.C1TrueDBGrid
             If m_cellChanged Then m_editFlag = True
             m_cellChanged = False
             MyBase.OnCellEndEdit(e)
-            RaiseEvent AfterColEdit(Me, New ColEventArgs(e.ColumnIndex))
+            RaiseEvent AfterColEdit(Me, New ColEventArgs())
         End Sub
 
         Protected Overrides Sub OnCellToolTipTextNeeded(e As DataGridViewCellToolTipTextNeededEventArgs)
             MyBase.OnCellToolTipTextNeeded(e)
             If m_cellTips = CellTipEnum.None OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
-            Dim a As New FetchCellTipsEventArgs(e.ColumnIndex, e.RowIndex)
+            Dim a As New FetchCellTipsEventArgs()
             RaiseEvent FetchCellTips(Me, a)
             If a.CellTip IsNot Nothing Then e.ToolTipText = a.CellTip
         End Sub
@@ -682,23 +594,17 @@ Namespace C1.Win.C1TrueDBGrid
             If row < 0 OrElse row >= MyBase.Rows.Count Then Exit Sub
             Dim drv = TryCast(MyBase.Rows(row).DataBoundItem, DataRowView)
             If drv Is Nothing Then Exit Sub
-            m_quiet += 1
-            Try
-                If IsCurrentCellInEditMode Then MyBase.CancelEdit() : MyBase.EndEdit()
-                If drv Is CurrentRowView() Then
-                    m_rowDirty = False
-                    m_editFlag = False
-                End If
-                If drv Is m_newRow Then
-                    m_newRow = Nothing
-                    drv.CancelEdit()
-                Else
-                    If drv.IsEdit Then drv.CancelEdit()
-                    drv.Delete()
-                End If
-            Finally
-                m_quiet -= 1
-            End Try
+            Quietly(Sub()
+                        DiscardCellEdit()
+                        If drv Is CurrentRowView() Then ResetRowState()
+                        If drv Is m_newRow Then
+                            m_newRow = Nothing
+                            drv.CancelEdit()
+                        Else
+                            If drv.IsEdit Then drv.CancelEdit()
+                            drv.Delete()
+                        End If
+                    End Sub)
         End Sub
 
         ''' <summary>Value of any cell (row in view order, column by index or field name).</summary>
@@ -712,8 +618,7 @@ Namespace C1.Win.C1TrueDBGrid
         Default Public Shadows ReadOnly Property Item(row As Integer, colName As String) As Object
             Get
                 Dim c = FindColumn(colName)
-                If c Is Nothing OrElse row < 0 OrElse row >= MyBase.Rows.Count Then Return String.Empty
-                Return CellValue(row, c)
+                Return If(c Is Nothing, String.Empty, Item(row, c.Index))
             End Get
         End Property
 
@@ -743,7 +648,7 @@ Namespace C1.Win.C1TrueDBGrid
         ''' <summary>Rows in the view, plus the add-new row when AllowAddNew (an untouched new row is that row).</summary>
         Friend ReadOnly Property ViewRowCount As Integer
             Get
-                Return MyBase.Rows.Count + If(m_allowAddNew AndAlso (m_newRow Is Nothing OrElse m_newRowStarted), 1, 0)
+                Return MyBase.Rows.Count + If(AllowAddNew AndAlso (m_newRow Is Nothing OrElse m_newRowStarted), 1, 0)
             End Get
         End Property
 
@@ -770,9 +675,7 @@ Namespace C1.Win.C1TrueDBGrid
             End Property
             Default Public ReadOnly Property Item(name As String) As GridColumn
                 Get
-                    Dim c = m_grid.FindColumn(name)
-                    If c Is Nothing Then Throw New ArgumentException("No column named " & name)
-                    Return GridColumn.Of(m_grid, c)
+                    Return GridColumn.Of(m_grid, m_grid.ColumnNamed(name))
                 End Get
             End Property
             Public Function IndexOf(name As String) As Integer
@@ -807,10 +710,6 @@ Namespace C1.Win.C1TrueDBGrid
                 Return w
             End Function
 
-            Friend Sub SetColumn(c As DataGridViewColumn)
-                Column = c
-            End Sub
-
             Friend ReadOnly Property Grid As C1TrueDBGrid
                 Get
                     Return m_grid
@@ -823,13 +722,10 @@ Namespace C1.Win.C1TrueDBGrid
                 End Get
             End Property
 
-            Public Property Caption As String
+            Public ReadOnly Property Caption As String
                 Get
                     Return Column.HeaderText
                 End Get
-                Set(value As String)
-                    Column.HeaderText = value
-                End Set
             End Property
 
             Private ReadOnly Property IsEditing As Boolean
@@ -859,11 +755,8 @@ Namespace C1.Win.C1TrueDBGrid
             ''' <summary>Displayed text in the current row.</summary>
             Public Property Text As String
                 Get
-                    If IsEditing Then Return EditedText()
-                    Dim r = m_grid.CurrentCellAddress.Y
-                    If r < 0 OrElse r >= m_grid.Rows.Count Then Return ""
-                    Dim v = m_grid.CellValue(r, Column)
-                    If v Is Nothing OrElse IsDBNull(v) Then Return ""
+                    Dim v = Value
+                    If IsDBNull(v) Then Return ""
                     Return Convert.ToString(v)
                 End Get
                 Set(value As String)
@@ -928,7 +821,7 @@ Namespace C1.Win.C1TrueDBGrid
 
             ''' <summary>A combo presentation with values gets a combo editor.</summary>
             Friend Sub Refresh()
-                Dim wantCombo = m_set AndAlso (m_presentation = PresentationEnum.ComboBox OrElse m_presentation = PresentationEnum.SortedComboBox) AndAlso Values.Count > 0
+                Dim wantCombo = m_set AndAlso m_presentation = PresentationEnum.ComboBox AndAlso Values.Count > 0
                 m_col.Grid.UseComboEditor(m_col, wantCombo)
             End Sub
         End Class
@@ -996,9 +889,7 @@ Namespace C1.Win.C1TrueDBGrid
             End Property
             Default Public ReadOnly Property Item(name As String) As DisplayColumn
                 Get
-                    Dim c = m_grid.FindColumn(name)
-                    If c Is Nothing Then Throw New ArgumentException("No column named " & name)
-                    Return New DisplayColumn(m_grid, c)
+                    Return New DisplayColumn(m_grid, m_grid.ColumnNamed(name))
                 End Get
             End Property
         End Class
@@ -1023,14 +914,6 @@ Namespace C1.Win.C1TrueDBGrid
                 Set(value As Boolean)
                     m_col.Visible = value
                     m_grid.LayoutFilterBoxes()
-                End Set
-            End Property
-            Public Property Width As Integer
-                Get
-                    Return m_col.Width
-                End Get
-                Set(value As Integer)
-                    m_col.Width = value
                 End Set
             End Property
             Public Property Locked As Boolean
@@ -1063,17 +946,14 @@ Namespace C1.Win.C1TrueDBGrid
             Dim cur = CurrentCellAddress
             Dim idx = old.Index
             Dim disp = old.DisplayIndex
-            m_quiet += 1
-            Try
-                If IsCurrentCellInEditMode Then MyBase.EndEdit()
-                MyBase.Columns.RemoveAt(idx)
-                MyBase.Columns.Insert(idx, cb)
-                cb.DisplayIndex = disp
-                w.SetColumn(cb)
-                If cur.Y >= 0 AndAlso cur.Y < MyBase.Rows.Count AndAlso cur.X >= 0 Then CurrentCell = MyBase.Rows(cur.Y).Cells(cur.X)
-            Finally
-                m_quiet -= 1
-            End Try
+            Quietly(Sub()
+                        If IsCurrentCellInEditMode Then MyBase.EndEdit()
+                        MyBase.Columns.RemoveAt(idx)
+                        MyBase.Columns.Insert(idx, cb)
+                        cb.DisplayIndex = disp
+                        w.Column = cb
+                        If cur.Y >= 0 AndAlso cur.Y < MyBase.Rows.Count AndAlso cur.X >= 0 Then CurrentCell = MyBase.Rows(cur.Y).Cells(cur.X)
+                    End Sub)
             LayoutFilterBoxes()
         End Sub
 
@@ -1188,21 +1068,16 @@ Namespace C1.Win.C1TrueDBGrid
             Dim expr = String.Join(" AND ", parts)
             Dim bs = BoundSource
             If bs Is Nothing OrElse expr = m_filter Then Exit Sub
-            m_quiet += 1
-            Try
-                If IsCurrentCellInEditMode Then MyBase.EndEdit()
-                ' The view refreshes only with no current cell standing on a vanishing row.
-                Dim c = Col
-                CurrentCell = Nothing
-                bs.Filter = If(expr = "", Nothing, expr)
-                m_filter = expr
-                m_newRow = Nothing
-                m_rowDirty = False
-                m_editFlag = False
-                If MyBase.Rows.Count > 0 Then MoveTo(0, c)
-            Finally
-                m_quiet -= 1
-            End Try
+            Quietly(Sub()
+                        If IsCurrentCellInEditMode Then MyBase.EndEdit()
+                        ' The view refreshes only with no current cell standing on a vanishing row.
+                        Dim c = Col
+                        CurrentCell = Nothing
+                        bs.Filter = If(expr = "", Nothing, expr)
+                        m_filter = expr
+                        ResetRowState()
+                        If MyBase.Rows.Count > 0 Then MoveTo(0, c)
+                    End Sub)
         End Sub
 
         Protected Overrides Sub OnColumnWidthChanged(e As DataGridViewColumnEventArgs)
@@ -1263,36 +1138,33 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Sub ApplyLayout()
             If m_layout.Count = 0 Then Exit Sub
-            m_quiet += 1
-            Try
-                ' Columns(i) follows the file's column sequence (the program reads columns by index).
-                Dim inFile As New List(Of DataGridViewColumn)
-                For Each c As DataGridViewColumn In MyBase.Columns
-                    If m_layout.ContainsKey(c.DataPropertyName) Then inFile.Add(c)
-                Next
-                inFile.Sort(Function(a, b) m_layout(a.DataPropertyName).Sequence.CompareTo(m_layout(b.DataPropertyName).Sequence))
-                For k As Integer = 0 To inFile.Count - 1
-                    If inFile(k).Index <> k Then
-                        MyBase.Columns.Remove(inFile(k))
-                        MyBase.Columns.Insert(k, inFile(k))
-                    End If
-                Next
-                Dim ordered As New List(Of KeyValuePair(Of Integer, DataGridViewColumn))
-                For Each c As DataGridViewColumn In MyBase.Columns
-                    Dim l As ColumnLayout = Nothing
-                    If Not m_layout.TryGetValue(c.DataPropertyName, l) Then Continue For
-                    If l.Width > 0 Then c.Width = l.Width
-                    c.Visible = l.Visible
-                    If l.Caption IsNot Nothing Then c.HeaderText = l.Caption
-                    If l.Order >= 0 Then ordered.Add(New KeyValuePair(Of Integer, DataGridViewColumn)(l.Order, c))
-                Next
-                ordered.Sort(Function(a, b) a.Key.CompareTo(b.Key))
-                For Each kv In ordered
-                    If kv.Key < MyBase.Columns.Count Then kv.Value.DisplayIndex = kv.Key
-                Next
-            Finally
-                m_quiet -= 1
-            End Try
+            Quietly(Sub()
+                        ' Columns(i) follows the file's column sequence (the program reads columns by index).
+                        Dim inFile As New List(Of DataGridViewColumn)
+                        For Each c As DataGridViewColumn In MyBase.Columns
+                            If m_layout.ContainsKey(c.DataPropertyName) Then inFile.Add(c)
+                        Next
+                        inFile.Sort(Function(a, b) m_layout(a.DataPropertyName).Sequence.CompareTo(m_layout(b.DataPropertyName).Sequence))
+                        For k As Integer = 0 To inFile.Count - 1
+                            If inFile(k).Index <> k Then
+                                MyBase.Columns.Remove(inFile(k))
+                                MyBase.Columns.Insert(k, inFile(k))
+                            End If
+                        Next
+                        Dim ordered As New List(Of KeyValuePair(Of Integer, DataGridViewColumn))
+                        For Each c As DataGridViewColumn In MyBase.Columns
+                            Dim l As ColumnLayout = Nothing
+                            If Not m_layout.TryGetValue(c.DataPropertyName, l) Then Continue For
+                            If l.Width > 0 Then c.Width = l.Width
+                            c.Visible = l.Visible
+                            If l.Caption IsNot Nothing Then c.HeaderText = l.Caption
+                            If l.Order >= 0 Then ordered.Add(New KeyValuePair(Of Integer, DataGridViewColumn)(l.Order, c))
+                        Next
+                        ordered.Sort(Function(a, b) a.Key.CompareTo(b.Key))
+                        For Each kv In ordered
+                            If kv.Key < MyBase.Columns.Count Then kv.Value.DisplayIndex = kv.Key
+                        Next
+                    End Sub)
             LayoutFilterBoxes()
         End Sub
 
@@ -1321,18 +1193,14 @@ Namespace C1.Win.C1TrueDBGrid
                 dlg.Filter = "CSV file (*.csv)|*.csv|All files (*.*)|*.*"
                 dlg.DefaultExt = "csv"
                 If dlg.ShowDialog(FindForm()) <> DialogResult.OK Then Exit Sub
-                ExportCsv(dlg.FileName)
-            End Using
-        End Sub
-
-        Friend Sub ExportCsv(fileName As String)
-            Dim cols = VisibleColumns()
-            Using w As New StreamWriter(fileName, False, System.Text.Encoding.UTF8)
-                w.WriteLine(String.Join(",", cols.ConvertAll(Function(x) CsvField(x.HeaderText))))
-                For r As Integer = 0 To MyBase.Rows.Count - 1
-                    Dim rr = r
-                    w.WriteLine(String.Join(",", cols.ConvertAll(Function(x) CsvField(Convert.ToString(CellValue(rr, x))))))
-                Next
+                Dim cols = VisibleColumns()
+                Using w As New StreamWriter(dlg.FileName, False, System.Text.Encoding.UTF8)
+                    w.WriteLine(String.Join(",", cols.ConvertAll(Function(x) CsvField(x.HeaderText))))
+                    For r As Integer = 0 To MyBase.Rows.Count - 1
+                        Dim rr = r
+                        w.WriteLine(String.Join(",", cols.ConvertAll(Function(x) CsvField(Convert.ToString(CellValue(rr, x))))))
+                    Next
+                End Using
             End Using
         End Sub
 
@@ -1391,15 +1259,10 @@ Namespace C1.Win.C1TrueDBGrid
         Public Property Style As Style
         Public Property UseCompatibleTextRendering As Boolean
         Public Property ValueMember As String
-        Public Property DisplayMember As String
 
+        ''' <summary>Binds to the form's BindingSource (the member is ignored, as on the grid).</summary>
         Public Sub SetDataBinding(dataSource As Object, dataMember As String, holdFields As Boolean)
-            If TypeOf dataSource Is BindingSource Then
-                If MyBase.DataSource IsNot dataSource Then MyBase.DataSource = dataSource
-            Else
-                MyBase.DataSource = dataSource
-                MyBase.DataMember = If(dataMember, "")
-            End If
+            If MyBase.DataSource IsNot dataSource Then MyBase.DataSource = dataSource
         End Sub
 
         Protected Overrides Sub SetVisibleCore(value As Boolean)
