@@ -97,6 +97,22 @@ Public Class ProjectCableTests
              End Sub)
     End Sub
 
+    ' Closing the Cable window saves the columns it showed; the next opening shows the same captions with no error box.
+    <Fact>
+    Public Sub CableWindow_ReopenedShowsTheLayoutItSaved()
+        OnUi(Sub()
+                 Dim db As String = Nothing
+                 Dim pc = OpenCables(db, "MCC1-W3001")
+                 Dim main = pc.MdiParent
+                 pc.Close()
+                 Pump()
+                 Click(main, "ProjectCableButton_Click")
+                 Dim g = My.MyProject.Forms.ProjectCable.C1TrueDBGrid1
+                 Assert.Empty(Messages)
+                 Assert.Equal({"Initial Len.", "Final Len.", "JET"}, {"CABLE_LENGTH_INITIAL", "CABLE_LENGTH_FINAL", "CABLE_JET"}.Select(Function(f) g.Columns(f).Caption))
+             End Sub)
+    End Sub
+
     ' Fills the sizing inputs of a 30 kW, 400 V three-phase load on one-core copper cables in a tray.
     Private Shared Sub SizingInputs(pc As ProjectCable, system As String, powerType As String)
         Click(pc, "SizeBtnNewCalculation_Click")

@@ -752,11 +752,12 @@ Namespace C1.Win.C1TrueDBGrid
                 End Set
             End Property
 
-            ''' <summary>Displayed text in the current row.</summary>
+            ''' <summary>Displayed text in the current row; a date as the provider reads it back.</summary>
             Public Property Text As String
                 Get
                     Dim v = Value
                     If IsDBNull(v) Then Return ""
+                    If TypeOf v Is Date Then Return CDate(v).ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
                     Return Convert.ToString(v)
                 End Get
                 Set(value As String)
@@ -1172,6 +1173,20 @@ Namespace C1.Win.C1TrueDBGrid
         Public Sub SaveLayout(fileName As String)
             Dim dir = Path.GetDirectoryName(fileName)
             If Not String.IsNullOrEmpty(dir) AndAlso Not Directory.Exists(dir) Then Directory.CreateDirectory(dir)
+            Dim doc = If(m_closedLayout, LayoutDocument())
+            doc.Save(fileName)
+        End Sub
+
+        ' Mono disposes an MDI child before raising its FormClosed, where the forms save their
+        ' layout; the disposed grid has no columns left, so their layout is taken just before.
+        Private m_closedLayout As XmlDocument
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing AndAlso m_closedLayout Is Nothing Then m_closedLayout = LayoutDocument()
+            MyBase.Dispose(disposing)
+        End Sub
+
+        Private Function LayoutDocument() As XmlDocument
             Dim doc As New XmlDocument()
             Dim root = doc.CreateElement("GridLayout")
             doc.AppendChild(root)
@@ -1184,8 +1199,8 @@ Namespace C1.Win.C1TrueDBGrid
                 n.SetAttribute("Order", c.DisplayIndex.ToString())
                 root.AppendChild(n)
             Next
-            doc.Save(fileName)
-        End Sub
+            Return doc
+        End Function
 
         ''' <summary>Asks for a file and writes the visible columns of the rows in view as CSV.</summary>
         Public Sub ExportTo()
