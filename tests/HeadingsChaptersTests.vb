@@ -36,6 +36,33 @@ Public Class HeadingsChaptersTests
              End Sub)
     End Sub
 
+    ' A revision date typed into a heading row (the edit ended with Enter) and into a new row is stored as a date
+    ' that the heading window reads back when it opens again.
+    <Fact>
+    Public Sub Headings_RevisionDate_IsReadBackWhenTheWindowOpensAgain()
+        OnUi(Sub()
+                 Dim main = OpenMainWindow()
+                 Dim db = OpenProject(main)
+                 Click(main, "HeadingCableButton_Click")
+                 Dim g = main.MdiChildren.OfType(Of ProjectRevision).Last().C1TrueDBGrid1
+                 g.Row = 0
+                 TypeCells(g, "REVISION_DATE", "2024-05-01")
+                 g.EndEdit()
+                 g.Col = g.Columns.IndexOf("REVISION_NUMBER")
+                 Pump()
+                 Dim heading = main.MdiChildren.OfType(Of ProjectRevision).Last()
+                 Click(heading, "AddNewButton_Click")
+                 TypeCells(g, "REVISION_NUMBER", "B", "REVISION_DESCRIPTION", "Second issue", "REVISION_DATE", "2024-06-02")
+                 Click(heading, "AddNewButton_Click")
+                 Click(heading, "ExitButton_Click")
+                 Click(main, "HeadingCableButton_Click")
+                 Assert.Empty(Messages)
+                 Assert.Equal(2, main.MdiChildren.OfType(Of ProjectRevision).Last().C1TrueDBGrid1.Rows.Count)
+                 Assert.Equal({"A|2024-05-01 00:00:00", "B|2024-06-02 00:00:00"}, Rows(db, "SELECT REVISION_NUMBER, CAST(REVISION_DATE AS TEXT) FROM HEADING_TABLE_CABLE ORDER BY ID"))
+                 Assert.StartsWith("Rev: B", main.RevisionLabel.Text)
+             End Sub)
+    End Sub
+
     ' J11: two drawings added in the grid; an edit of a row someone else changed meanwhile is refused.
     <Fact>
     Public Sub ReferenceDrawings_TwoRows_StaleEditRefused()

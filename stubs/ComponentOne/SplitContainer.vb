@@ -1,6 +1,6 @@
 ' Stand-in for ComponentOne SplitContainer (not available from any registry): only the members the program calls, written from its callers.
-' Panels are laid out in the order added: a Left panel takes its Width side by side, any other panel its Height
-' stacked downwards, and the last panel fills what is left. A panel with Text gets a header strip above it.
+' Panels are laid out in the order added: a Left panel takes its width (SizeRatio, KeepRelativeSize, MinWidth) side
+' by side, any other panel its Height stacked downwards, and the last panel fills what is left. A panel with Text gets a header strip above it.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 
@@ -77,6 +77,7 @@ Namespace C1.Win.C1SplitContainer
         Implements ISupportInitialize
 
         Private ReadOnly headers As New Dictionary(Of C1SplitterPanel, Rectangle)
+        Private ReadOnly designWidths As New Dictionary(Of C1SplitterPanel, Integer)
         Private laying As Boolean
 
         Public ReadOnly Property Panels As C1SplitterPanelCollection
@@ -111,8 +112,8 @@ Namespace C1.Win.C1SplitContainer
                     If i = Panels.Count - 1 Then
                         body = New Rectangle(x, y + header, area.Right - x, area.Bottom - y - header)
                     ElseIf p.Dock = PanelDockStyle.Left Then
-                        body = New Rectangle(x, y + header, p.Width, area.Bottom - y - header)
-                        x += p.Width + SplitterWidth
+                        body = New Rectangle(x, y + header, LeftWidth(i, area.Right - x), area.Bottom - y - header)
+                        x += body.Width + SplitterWidth
                     Else
                         body = New Rectangle(x, y + header, area.Right - x, p.Height)
                         y += header + p.Height + SplitterWidth
@@ -127,6 +128,22 @@ Namespace C1.Win.C1SplitContainer
             End Try
             Invalidate()
         End Sub
+
+        ''' <summary>
+        ''' Width of a Left panel in the space left to it: its SizeRatio (percent of that space) while it keeps its
+        ''' relative size, else the width the designer gave it; at most what leaves each later panel its MinWidth,
+        ''' at least its own MinWidth.
+        ''' </summary>
+        Private Function LeftWidth(i As Integer, space As Integer) As Integer
+            Dim p = Panels(i)
+            Dim w As Integer = 0
+            If Not designWidths.TryGetValue(p, w) Then w = p.Width
+            If p.KeepRelativeSize AndAlso p.SizeRatio > 0 Then w = CInt(space * p.SizeRatio / 100)
+            For j As Integer = i + 1 To Panels.Count - 1
+                space -= Panels(j).MinWidth + SplitterWidth
+            Next
+            Return Math.Max(Math.Min(w, space), p.MinWidth)
+        End Function
 
         ''' <summary>Draws the splitter background and each panel's header caption.</summary>
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -145,6 +162,9 @@ Namespace C1.Win.C1SplitContainer
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            For Each p In Panels
+                designWidths(p) = p.Width
+            Next
             PerformLayout()
         End Sub
     End Class
