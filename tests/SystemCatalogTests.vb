@@ -59,6 +59,26 @@ Public Class SystemCatalogTests
              End Sub)
     End Sub
 
+    ' Foreign keys are on: a wire code renamed in the grid takes its connections along (ON UPDATE CASCADE).
+    <Fact>
+    Public Sub Wire_RenamedCode_TakesItsConnectionsAlong()
+        OnUi(Sub()
+                 Dim main = OpenMainWindow()
+                 Dim db = OpenProject(main)
+                 Execute(db, "INSERT INTO SYSTEM_WIRE (WIRE_CODE, WIRE_DESCRIPTION) VALUES ('W3G2.5', 'three wires')")
+                 Execute(db, "INSERT INTO SYSTEM_WIRE_CONNECTION (WIRE_CODE, CONNECTION_NAME) VALUES ('W3G2.5', 'L1'), ('W3G2.5', 'L2'), ('W3G2.5', 'PE')")
+                 Click(main, "SystemWireButton_Click")
+                 Dim sw As SystemWire = My.MyProject.Forms.SystemWire
+                 Dim grid = sw.C1TrueDBGrid1
+                 ClickRow(sw, grid, RowOf(grid, "WIRE_CODE", "W3G2.5"))
+                 TypeCells(grid, "WIRE_CODE", "W3G2.5S")
+                 grid.Row = 0
+                 Pump()
+                 Assert.Empty(Messages)
+                 Assert.Equal({"W3G2.5S|L1", "W3G2.5S|L2", "W3G2.5S|PE"}, Rows(db, "SELECT WIRE_CODE, CONNECTION_NAME FROM SYSTEM_WIRE_CONNECTION ORDER BY ID"))
+             End Sub)
+    End Sub
+
     <Fact>
     Public Sub Wire_ImportsCodesFromCsv_AndCopiesConnectionsFromAnotherWireDb()
         OnUi(Sub()
