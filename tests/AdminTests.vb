@@ -74,6 +74,29 @@ Public Class AdminTests
              End Sub)
     End Sub
 
+    ' View All lists the USERS table again, and a cell edited after it is saved.
+    <Fact>
+    Public Sub UsersManagement_ViewAllListsTheUsers_AndKeepsAnEdit()
+        OnUi(Sub()
+                 Dim main = OpenMainWindow()
+                 Dim usersDb As String = My.MySettings.Default.User_MYDOCUMENT_DBUSERS_FOLDER & "/CE.Users.db"
+                 Files.Enqueue(usersDb)
+                 Click(main, "UsersManagementButton_Click")
+                 Dim um = Application.OpenForms.OfType(Of CavplusUsersManagement)().Last()
+                 Dim grid = um.C1TrueDBGrid1
+                 Click(um, "ViewAllToolStripMenuItem_Click")
+                 Assert.Empty(Messages)
+                 Assert.Equal(Query(usersDb, "SELECT COUNT(*) FROM USERS").Rows(0)(0), CLng(grid.Rows.Count))
+                 grid.Row = 0
+                 Pump()
+                 TypeCells(grid, "EMAIL", "admin@plant.example")
+                 grid.Row = 1
+                 Pump()
+                 Assert.Empty(Messages)
+                 Assert.Equal("admin@plant.example", Query(usersDb, "SELECT EMAIL FROM USERS ORDER BY ID").Rows(0)(0))
+             End Sub)
+    End Sub
+
     <Fact>
     Public Sub CryptoTools_UsersDbAndStringRoundTrip()
         OnUi(Sub()

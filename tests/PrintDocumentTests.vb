@@ -144,6 +144,19 @@ Public Class PrintDocumentTests
              End Sub)
     End Sub
 
+    ' Reference Board mode matches the chapters on each cable's reference board.
+    <Fact>
+    Public Sub TableOfCableAndInterconnection_ReferenceBoardMode_FillsTheDocument()
+        OnUi(Sub()
+                 Dim main = PrintProject()
+                 Dim form = Opened(Of PrintCableInterconnectionDatabase)(main, "PrintTCIRibbonButton_Click")
+                 form.IntTYPERadioButton0.Checked = True
+                 Click(form, "CreateDatabase_Click")
+                 NoErrors()
+                 Assert.Equal({"1|QE1-W001|L1", "1||L2", "1||L3", "1|QE1-W002|L1", "1||L2", "1||L3", "2|QE2-W001|L1", "2||N"}, Rows(Document("CABLE_INSTALLATION (Table of Cable & Interconnection)", ".cavdb"), "SELECT CHAPTER_NUMBER, CABLE_NAME, CONNECTION_NAME FROM TABLE_CABLE_INTERCONNECTION_DOCUMENT ORDER BY ID"))
+             End Sub)
+    End Sub
+
     <Fact>
     Public Sub CableQuantity_IsTotalledByCode()
         OnUi(Sub()
@@ -158,13 +171,18 @@ Public Class PrintDocumentTests
                  Assert.Contains("C3G25;FG16;3x2.5;11.5;2;61;", csv)
                  Assert.Contains("C2X15;FROR;2x1.5;8.2;1;15;", csv)
                  Assert.Contains("C3G25", PdfText(folder & "/Qt.pdf"))
-                 ' E3D lengths as typed into the print grid
-                 Execute(Document("CABLE (Table of Cable)", ".cavdb"), "UPDATE TABLE_CABLE_DOCUMENT SET CABLE_LENGTH_3D = length(CABLE_NAME) * 2")
+                 ' The document made again with the cables' E3D lengths (21.2 + 33.6 and 18)
+                 form.Close()
+                 Answers.Enqueue(DialogResult.Yes)
+                 form = Opened(Of PrintCableDatabase)(main, "PrintTCRibbonButton_Click")
+                 form.CableLengthfromE3D.Checked = True
+                 Click(form, "CreateDatabase_Click")
                  Files.Enqueue(folder & "/Qt3D.pdf")
                  Click(form, "ExportQtCodeE3D_Click")
                  Pump(1000)
                  Dim csv3D = File.ReadAllLines(folder & "/Qt3D.csv")
-                 Assert.Contains("C3G25;FG16;3x2.5;11.5;2;32;", csv3D)
+                 Assert.Contains("C3G25;FG16;3x2.5;11.5;2;54.8;", csv3D)
+                 Assert.Contains("C2X15;FROR;2x1.5;8.2;1;18;", csv3D)
                  Assert.Contains("C2X15", PdfText(folder & "/Qt3D.pdf"))
                  NoErrors()
              End Sub)

@@ -123,7 +123,7 @@ Public Class SummaryReportTests
                  Click(main, "CSVReportQTInterconnectionButton_Click")
                  Assert.Equal("Report interconnection successfully saved ... | Cavplus Enterprise info ...", Messages.Single())
                  Assert.Equal({"Cable code;Noise Level;Section;Max. number Of possible interconnections;Total interconnection FROM board;Total interconnection To board",
-                               "C1;1;3G2.5;3;2;2", "C1;3;3G2.5;3;2;2", "C2;0;7G1.5;3;1;1", "C2;6;7G1.5;3;1;1"}, IO.File.ReadAllLines(file))
+                               "C1;1;3G2.5;3;0;1", "C1;3;3G2.5;3;2;1", "C2;0;7G1.5;3;0;0", "C2;6;7G1.5;3;1;1"}, IO.File.ReadAllLines(file))
                  Assert.Equal(2L, Query(db, "SELECT COUNT(*) FROM TABLE_INTERCONNECTION WHERE CONNECTION_FROM IS NULL OR CONNECTION_TO IS NULL").Rows(0)(0))
              End Sub)
     End Sub

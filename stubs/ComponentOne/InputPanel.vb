@@ -70,6 +70,7 @@ Namespace C1.Win.C1InputPanel
         Public Sub New()
             Maximum = Decimal.MaxValue
             Minimum = Decimal.MinValue
+            MyBase.Text = ""
         End Sub
 
         Public Property Break As BreakType = BreakType.Row Implements IInputItem.Break
@@ -104,6 +105,11 @@ Namespace C1.Win.C1InputPanel
                 End If
             End Set
         End Property
+
+        ''' <summary>A blank box stays blank until a number is typed or set: the designer's Minimum is not a value.</summary>
+        Protected Overrides Sub UpdateEditText()
+            If showing OrElse MyBase.Text <> "" Then MyBase.UpdateEditText()
+        End Sub
 
         ''' <summary>The number shown (0 while blank); setting it clamps to Minimum/Maximum and shows it.</summary>
         Public Shadows Property Value As Decimal

@@ -35,6 +35,7 @@ Partial Public Class CavplusE
             My.Settings.REV_Connection = Nothing
             My.Settings.REV_Route = Nothing
             My.Settings.REV_Reel = Nothing
+            My.Settings.REV_Installation = Nothing
             Me.Text = "Cavplus Enterprise"
 
         Catch ex As Exception

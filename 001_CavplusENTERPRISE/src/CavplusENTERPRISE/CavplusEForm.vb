@@ -304,19 +304,20 @@ Partial Public Class CavplusE
 
                         ' COUNT of CONNECTION_FROM and CONNECTION_TO counts only the non-NULL ends
                         ' left after the blank-to-NULL updates above. HAVING keeps just the
-                        ' requested code, so at most one row comes back. Cables are matched to
-                        ' interconnections by CABLE_NAME.
+                        ' requested code and noise level, so at most one row comes back. Cables are
+                        ' matched to interconnections by CABLE_NAME.
                         Dim MySQLCavoStr_B_ As String = "SELECT DISTINCT TABLE_CABLE.CABLE_CODE, Count(TABLE_INTERCONNECTION.CONNECTION_FROM) AS ConteggioDiCONNECTION_FROM, Count(TABLE_INTERCONNECTION.CONNECTION_TO) AS ConteggioDiCONNECTION_TO
-                                                   FROM TABLE_CABLE INNER JOIN TABLE_INTERCONNECTION ON TABLE_CABLE.CABLE_NAME = TABLE_INTERCONNECTION.CABLE_NAME GROUP BY TABLE_CABLE.CABLE_CODE 
-                                                   HAVING (((TABLE_CABLE.CABLE_CODE)=@CableCode));"
+                                                   FROM TABLE_CABLE INNER JOIN TABLE_INTERCONNECTION ON TABLE_CABLE.CABLE_NAME = TABLE_INTERCONNECTION.CABLE_NAME GROUP BY TABLE_CABLE.CABLE_CODE, TABLE_CABLE.CABLE_NOISE_LEVEL 
+                                                   HAVING (((TABLE_CABLE.CABLE_CODE)=@CableCode) AND ((TABLE_CABLE.CABLE_NOISE_LEVEL) IS @NoiseLevel));"
                         Dim TOTALINTERCONNECTIONfrom As Double = 0
                         Dim TOTALINTERCONNECTIONto As Double = 0
 
                         Dim Dati_SQL_B_ As New DataSet
                         Dim DataAdapter_B_ As New SQLiteDataAdapter(MySQLCavoStr_B_, Connessione_SQLITE_B_)
-                        ' The code is passed as a parameter, so quotes or other characters in it
-                        ' cannot change the query.
+                        ' The code and noise level are passed as parameters, so quotes or other
+                        ' characters in them cannot change the query.
                         DataAdapter_B_.SelectCommand.Parameters.AddWithValue("@CableCode", Dati_SQL_.Tables("REPORT_INTERCONNESSIONI").Rows(i)("CABLE_CODE").ToString)
+                        DataAdapter_B_.SelectCommand.Parameters.AddWithValue("@NoiseLevel", Dati_SQL_.Tables("REPORT_INTERCONNESSIONI").Rows(i)("CABLE_NOISE_LEVEL"))
                         Dim Command_Builder_B_ As SQLiteCommandBuilder = New SQLiteCommandBuilder(DataAdapter_B_)
                         DataAdapter_B_.Fill(Dati_SQL_B_, "Tmp_Data")
 

@@ -276,7 +276,7 @@ Public Class CavplusLogin
                 If Not IsNothing(connection) Then connection.Close()
 
                 MsgBox("Password saved successfully ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
-                My.Settings.User_PASS = NewPasswordVerify.Text
+                My.Settings.User_PASS = Crypto_Management.Encrypt(NewPasswordVerify.Text, My.Settings.CavplusE_CryptoKEY)
 
                 CavplusE.Width = My.Computer.Screen.WorkingArea.Size.Width
                 CavplusE.Height = My.Computer.Screen.WorkingArea.Size.Height

@@ -147,8 +147,8 @@ Public Class CavplusUsersManagement
     Private Sub ViewAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ViewAllToolStripMenuItem.Click
         Try
             Me.Cursor = Cursors.WaitCursor
-            Dim CE_QRYString As String = "SELECT * FROM PROJECT_DOCUMENT; "
-            CE_TableName = "PROJECT_DOCUMENT"
+            Dim CE_QRYString As String = "SELECT * FROM USERS; "
+            CE_TableName = "USERS"
             Load_DataBASE(CE_QRYString, CE_TableName)
             Aggiorna_Dati_Griglia()
             Me.Cursor = Cursors.Default
@@ -409,7 +409,7 @@ Public Class CavplusUsersManagement
         Try
             Me.Cursor = Cursors.WaitCursor
             Dim CE_QRYString As String = QueryComboBox.Text
-            CE_TableName = "PROJECT_DOCUMENT"
+            CE_TableName = "USERS"
             Load_DataBASE(CE_QRYString, CE_TableName)
             Aggiorna_Dati_Griglia()
             Me.Cursor = Cursors.Default

@@ -25,10 +25,10 @@ Partial Public Class PrintCableInterconnectionDatabase
 
             If IntTYPERadioButton0.Checked = True Then
 
-                ' This fills TABLE_INTERCONNECTION_DOCUMENT, matching chapters on
+                ' This fills TABLE_CABLE_INTERCONNECTION_DOCUMENT, matching chapters on
                 ' CABLE_REFERENCE_BOARD rather than on the from board, and carries no noise level
                 ' or lengths.
-                sql_cmd = "INSERT INTO TABLE_INTERCONNECTION_DOCUMENT ( PROJECT_FRAMEWORK, CHAPTER_NUMBER, CABLE_NAME, CABLE_CODE, " +
+                sql_cmd = "INSERT INTO TABLE_CABLE_INTERCONNECTION_DOCUMENT ( PROJECT_FRAMEWORK, CHAPTER_NUMBER, CABLE_NAME, CABLE_CODE, " +
                                  "CABLE_SECTION, CABLE_TYPE, CABLE_DIAMETER, CONNECTION_NAME, CABLE_REFERENCE_BOARD, " +
                                  "CABLE_FROM_BOARD, CABLE_FROM_TERMINAL, CABLE_TO_BOARD, CABLE_TO_TERMINAL, " +
                                  "CONNECTION_NOTE, CABLE_JET, CABLE_ELET_DIAG_PAGE )" + vbCrLf +

@@ -195,7 +195,7 @@ Partial Public Class ProjectConnection
             j = 0
             ' Pasting starts at the current row and is cut off at the last row the wire count
             ' allows.
-            If C1TrueDBGrid1.Row + (ConnectionExport.Count - 1) > My.Settings.PRJ_CurrentCableCodeWireNumber - 1 Then
+            If C1TrueDBGrid1.Row + (ConnectionExportFrom.Count - 1) > My.Settings.PRJ_CurrentCableCodeWireNumber - 1 Then
                 Lastrow = My.Settings.PRJ_CurrentCableCodeWireNumber - 1
             Else
                 Lastrow = C1TrueDBGrid1.Row + (ConnectionExportFrom.Count - 1)
@@ -252,7 +252,7 @@ Partial Public Class ProjectConnection
 
             start = C1TrueDBGrid1.Row
             j = 0
-            If C1TrueDBGrid1.Row + (ConnectionExport.Count - 1) > My.Settings.PRJ_CurrentCableCodeWireNumber - 1 Then
+            If C1TrueDBGrid1.Row + (ConnectionExportTo.Count - 1) > My.Settings.PRJ_CurrentCableCodeWireNumber - 1 Then
                 Lastrow = My.Settings.PRJ_CurrentCableCodeWireNumber - 1
             Else
                 Lastrow = C1TrueDBGrid1.Row + (ConnectionExportTo.Count - 1)
