@@ -91,6 +91,7 @@ Partial Class CavplusAboutBox
         Me.LabelCopyright.TabIndex = 0
         Me.LabelCopyright.Text = "Copyright"
         Me.LabelCopyright.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LabelCopyright.UseMnemonic = False
         '
         'LabelCompanyName
         '
@@ -103,6 +104,7 @@ Partial Class CavplusAboutBox
         Me.LabelCompanyName.TabIndex = 0
         Me.LabelCompanyName.Text = "Company Name"
         Me.LabelCompanyName.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LabelCompanyName.UseMnemonic = False
         '
         'TextBoxDescription
         '
