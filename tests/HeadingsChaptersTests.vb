@@ -44,13 +44,13 @@ Public Class HeadingsChaptersTests
                  Dim main = OpenMainWindow()
                  Dim db = OpenProject(main)
                  Click(main, "HeadingCableButton_Click")
-                 Dim g = main.MdiChildren.OfType(Of ProjectRevision).Last().C1TrueDBGrid1
+                 Dim heading = main.MdiChildren.OfType(Of ProjectRevision).Last()
+                 Dim g = heading.C1TrueDBGrid1
                  g.Row = 0
                  TypeCells(g, "REVISION_DATE", "2024-05-01")
                  g.EndEdit()
                  g.Col = g.Columns.IndexOf("REVISION_NUMBER")
                  Pump()
-                 Dim heading = main.MdiChildren.OfType(Of ProjectRevision).Last()
                  Click(heading, "AddNewButton_Click")
                  TypeCells(g, "REVISION_NUMBER", "B", "REVISION_DESCRIPTION", "Second issue", "REVISION_DATE", "2024-06-02")
                  Click(heading, "AddNewButton_Click")

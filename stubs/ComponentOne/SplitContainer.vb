@@ -1,6 +1,7 @@
 ' Stand-in for ComponentOne SplitContainer (not available from any registry): only the members the program calls, written from its callers.
 ' Panels are laid out in the order added: a Left panel takes its width (SizeRatio, KeepRelativeSize, MinWidth) side
-' by side, any other panel its Height stacked downwards, and the last panel fills what is left. A panel with Text gets a header strip above it.
+' by side, any other panel its Height stacked downwards, and the last panel fills what is left. A panel with Text
+' gets a header strip above it.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 
