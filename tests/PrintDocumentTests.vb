@@ -122,6 +122,25 @@ Public Class PrintDocumentTests
              End Sub)
     End Sub
 
+    ' Recreating the filled print database (Yes) refills it from the project, with no box but the question.
+    <Fact>
+    Public Sub InterconnectionTable_RecreatedTakesTheProjectsRows()
+        OnUi(Sub()
+                 Dim main = PrintProject()
+                 Dim form = Opened(Of PrintInterconnectionDatabase)(main, "PrintTIRibbonButton_Click")
+                 Click(form, "CreateDatabase_Click")
+                 form.Close()
+                 Execute(My.MySettings.Default.CavplusE_PrjDB_Path & "/" & My.MySettings.Default.CavplusE_PrjDB_Name, "UPDATE TABLE_INTERCONNECTION SET CONNECTION_TO = 'M101:W' WHERE CONNECTION_TO = 'M101:V'")
+                 Messages.Clear()
+                 Answers.Enqueue(DialogResult.Yes)
+                 form = Opened(Of PrintInterconnectionDatabase)(main, "PrintTIRibbonButton_Click")
+                 Assert.StartsWith("The print database exists already.", Messages.Single())
+                 Click(form, "CreateDatabase_Click")
+                 Assert.Equal({"1|QE1-W001|L1|X1:1|M101:U", "1||L2|X1:2|M101:W", "1||L3||", "1|QE1-W002|L1||", "1||L2||", "1||L3||", "2|QE2-W001|L1|X9:1|LS201:1", "2||N||"}, Rows(Document("INTERCONNECTION (Interconnection Table)", ".cavdb"), "SELECT CHAPTER_NUMBER, CABLE_NAME, CONNECTION_NAME, CONNECTION_FROM, CONNECTION_TO FROM TABLE_INTERCONNECTION_DOCUMENT ORDER BY ID"))
+                 Assert.Single(Messages)
+             End Sub)
+    End Sub
+
     <Fact>
     Public Sub TableOfRoute_IsCreatedPreviewedAndExported()
         OnUi(Sub()

@@ -2032,7 +2032,7 @@ Public Class Db_Management
             newProject_Db_Command.CommandText = "CREATE TABLE [HEADING_TABLE_CABLE_INSTALLATION](
                                         [ID] Integer PRIMARY KEY ASC AUTOINCREMENT Not NULL UNIQUE, 
                                         [ID_TIMESTAMP] TIMESTAMP Default CURRENT_TIMESTAMP, 
-                                        [PROJECT_FRAMEWORK] VARCHAR(50) Not NULL, 
+                                        [PROJECT_FRAMEWORK] VARCHAR(50) Not NULL REFERENCES [PROJECT_DOCUMENT]([PROJECT_FRAMEWORK]) ON UPDATE CASCADE, 
                                         [REVISION_NUMBER] VARCHAR(2) Not NULL, 
                                         [REVISION_DESCRIPTION] VARCHAR(250) Not NULL, 
                                         [REVISION_DATE] Date Default NULL, 
@@ -2579,7 +2579,7 @@ Public Class Db_Management
                                         [CABLE_DESCRIPTION_1] VARCHAR(25),
                                         [CABLE_DESCRIPTION_2] VARCHAR(25), 
                                         [CABLE_DESCRIPTION_3] VARCHAR(25),
-                                        [WIRE_CODE] VARCHAR(15) Not NULL, 
+                                        [WIRE_CODE] VARCHAR(15) Not NULL REFERENCES [SYSTEM_WIRE]([WIRE_CODE]), 
                                         [GROUP_CABLE] VARCHAR(50),
                                         [GROUP_FAVOURITE] VARCHAR(250), 
                                         [WP_CABLE_TYPE] VARCHAR(250),

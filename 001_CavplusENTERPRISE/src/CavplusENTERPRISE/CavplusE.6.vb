@@ -143,7 +143,7 @@ Partial Public Class CavplusE
                 'ESEGUE L'ATTACH DI DETTAGLIO TABELLE A DATABASE STAMPA
                 Dim DB_conn As New SQLiteConnection(
                     "Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & Tmp_DOCUMENT_CODE_SOLVANEX &
-                    " (Table of Cable).cavdb" & ";New=False; Version=3;")
+                    " (Table of Cable).cavdb" & ";New=False; Foreign Keys=False; Version=3;")
                 DB_conn.Open()
                 Dim DB_Comm As SQLiteCommand = DB_conn.CreateCommand()
                 ' The parameter is added once and reused by every statement below that names

@@ -113,9 +113,9 @@ Partial Public Class CavplusE
       If Is_Exist = True Then
         ' The print database is the main database of this connection, and the project snapshot is
         ' attached as PRINT_DB. Unqualified table names resolve to main first, so every DELETE and
-        ' INSERT target below hits the print database. This connection string has no foreign keys
-        ' option, so SQLite leaves foreign key checks off here.
-        Dim CavplusE_ConstraintConnection As New SQLiteConnection("Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & DOCUMENT_CODE_SOLVANEX & " " & "(Interconnection Table)" & ".cavdb" & ";New=False; Version=3;")
+        ' INSERT target below hits the print database. This connection string turns foreign key
+        ' checks off (Foreign Keys=False).
+        Dim CavplusE_ConstraintConnection As New SQLiteConnection("Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & DOCUMENT_CODE_SOLVANEX & " " & "(Interconnection Table)" & ".cavdb" & ";New=False; Foreign Keys=False; Version=3;")
         CavplusE_ConstraintConnection.Open()
 
         '----------------------

@@ -110,7 +110,7 @@ Partial Public Class CavplusE
 
             If Conversion_Esito Then
 
-                Dim Conn_PrintTRo As New SQLiteConnection("Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & MyDocumentName & " (Table of Route).cavdb;New=False; Version=3;")
+                Dim Conn_PrintTRo As New SQLiteConnection("Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & MyDocumentName & " (Table of Route).cavdb;New=False; Foreign Keys=False; Version=3;")
 
                 Conn_PrintTRo.Open()
 
@@ -219,8 +219,8 @@ Partial Public Class CavplusE
 
             Me.Cursor = Cursors.WaitCursor
 
-            ' Unlike the copy connection, this one enables foreign keys. SQLite leaves them off by
-            ' default, so the delete and insert order above is not checked against foreign keys.
+            ' Unlike the copy connection, this one enables foreign keys. The copy connection turns them
+            ' off, so the delete and insert order above is not checked against foreign keys.
             My.Settings.CavplusE_PrintDB_StrConn = "Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & MyDocumentName & " (Table of Route).cavdb;New=False; foreign keys=true;Version=3;"
 
             Dim PrintTROTableName As String = "TABLE_ROUTE_DOCUMENT"

@@ -116,7 +116,7 @@ Partial Public Class CavplusE
                     If bCreateDB = True Then
                         ' New=False opens the file created above or the existing one. At this
                         ' point the file exists on both paths.
-                        Dim connectDbPrint As SQLiteConnection = New SQLiteConnection("Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & mySQLresult & " (Table of Cable & Interconnection).cavdb" & ";New=False; Version=3;")
+                        Dim connectDbPrint As SQLiteConnection = New SQLiteConnection("Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & mySQLresult & " (Table of Cable & Interconnection).cavdb" & ";New=False; Foreign Keys=False; Version=3;")
                         connectDbPrint.Open()
                         Dim Tmp_cmd As SQLiteCommand = connectDbPrint.CreateCommand
                         ' The parameter is added once and stays on the command. Every statement
