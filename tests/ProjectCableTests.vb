@@ -202,4 +202,25 @@ Public Class ProjectCableTests
              End Sub)
     End Sub
 
+    ' A whole soil thermal resistivity typed into its box, and the focus moved on, finds its K1.
+    <Fact>
+    Public Sub Sizing_WholeSoilResistivityTyped_FindsK1()
+        OnUi(Sub()
+                 Dim db As String = Nothing
+                 Dim pc = OpenCables(db, "MCC1-W3001")
+                 ClickRow(pc, pc.C1TrueDBGrid1, 0)
+                 pc.C1DockingTab1.SelectedIndex = 2
+                 Click(pc, "SizeBtnNewCalculation_Click")
+                 ' This laying opens the group that holds the soil box.
+                 pc.SizeValLaying.Text = "CableTray IP4X (T)"
+                 pc.SizeValSoilThermalResistivity.Focus()
+                 pc.SizeValSoilThermalResistivity.Controls.OfType(Of TextBox).Single().Text = "2"
+                 pc.SizeBtnK1.Focus()
+                 Pump()
+                 Click(pc, "SizeBtnK1_Click")
+                 Assert.Equal("1.05", pc.SizeValK1.Text)
+                 Assert.Empty(Messages)
+             End Sub)
+    End Sub
+
 End Class

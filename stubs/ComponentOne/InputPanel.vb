@@ -75,7 +75,7 @@ Namespace C1.Win.C1InputPanel
 
         Public Property Break As BreakType = BreakType.Row Implements IInputItem.Break
 
-        ''' <summary>Display format (kept; the box shows DecimalPlaces digits).</summary>
+        ''' <summary>Display format (kept; the box shows the number in its own spelling, at most DecimalPlaces digits).</summary>
         Public Property Format As String
 
         Public Property ToolTipText As String
@@ -95,7 +95,7 @@ Namespace C1.Win.C1InputPanel
             Set(value As String)
                 Dim number As Decimal
                 If showing Then
-                    MyBase.Text = value
+                    MyBase.Text = Decimal.Parse(value).ToString("0.############################")
                 ElseIf String.IsNullOrEmpty(value) Then
                     MyBase.Text = ""
                 ElseIf Decimal.TryParse(value, number) Then
