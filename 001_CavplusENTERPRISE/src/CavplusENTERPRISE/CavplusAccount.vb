@@ -39,7 +39,7 @@ Public Class CavplusAccount
 
             My.Settings.LorsaNor_StrConn = ("Data Source=" & My.Settings.User_MYDOCUMENT_DBUSERS_FOLDER & "\CE.Users.db; New=False; foreign keys=True;Version=3;")
             ' Create connections... 
-            Dim CESqlite_Connection As SQLiteConnection = New SQLiteConnection(My.Settings.LorsaNor_StrConn)
+            Using CESqlite_Connection As SQLiteConnection = New SQLiteConnection(My.Settings.LorsaNor_StrConn)
             CESqlite_Connection.Open()
 
             Dim CESqlite_LoadTableQuery As String = "SELECT * FROM USERS WHERE USERNAME LIKE @USERNAME;"
@@ -74,6 +74,7 @@ Public Class CavplusAccount
 
             CESqlite_Connection.Close()
             CESqlite_Connection.Dispose()
+            End Using
 
             NEW_PASSWORDlabel.Visible = False
             NEW_PASSWORD.Visible = False
@@ -93,9 +94,14 @@ Public Class CavplusAccount
     Private Sub UpdateAccount_Click(sender As Object, e As EventArgs) Handles UpdateAccount.Click
         Try
 
-            Dim SQLiteConn As New SQLiteConnection(My.Settings.LorsaNor_StrConn)
+            If NEW_PASSWORD.Visible AndAlso PASSWORD.Text <> NEW_PASSWORD.Text Then
+                MsgBox("New Password and confirmation do not match ...", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
+                Exit Sub
+            End If
+
+            Using SQLiteConn As New SQLiteConnection(My.Settings.LorsaNor_StrConn)
             SQLiteConn.Open()
-            Dim SQLiteCmd As SQLiteCommand = SQLiteConn.CreateCommand
+            Using SQLiteCmd As SQLiteCommand = SQLiteConn.CreateCommand
             Dim localTime As DateTime = DateTime.UtcNow
             Dim timestamp As String = localTime.ToString("yyyy-MM-dd HH:mm:ss.fff")
 
@@ -123,6 +129,8 @@ Public Class CavplusAccount
             Else
                 SQLiteConn.Close()
             End If
+            End Using
+            End Using
 
             If PASSWORD.Text = NEW_PASSWORD.Text Then
                 MsgBox("Account info saved successfully with new Password ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
