@@ -181,7 +181,7 @@ Partial Public Class CavplusE
                     '
                     Dim SQLite_DBProjectConnection As New SQLiteConnection
                     ' The connection is opened only for the single query and is closed once every
-                    ' row has been read.
+                    ' row has been read, or as soon as reading fails.
                     SQLite_DBProjectConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
                     SQLite_DBProjectConnection.Open()
                     '
@@ -224,13 +224,14 @@ Partial Public Class CavplusE
                     Dim Cable_MTO_Number_NL7 As Double = 0
                     Dim Cable_MTO_Number_NL8 As Double = 0
                     '
+                    Try
                     Dim DataSet_SELECT_CABLE_MTO As New DataSet
-                    Dim SQLite_DBSelect_Command As New SQLiteCommand(SQLSelect_CABLE_MTO, SQLite_DBProjectConnection)
+                    Using SQLite_DBSelect_Command As New SQLiteCommand(SQLSelect_CABLE_MTO, SQLite_DBProjectConnection)
                     ' The framework is bound as a parameter, not concatenated into the SQL text,
                     ' so quotes or brackets in its name do not change the query.
                     SQLite_DBSelect_Command.Parameters.AddWithValue("@PROJECT_FRAMEWORK", My.Settings.CavplusE_PrjDB_Framework)
-                    Dim SQLite_DBSelect_DataAdapter As New SQLiteDataAdapter(SQLite_DBSelect_Command)
-                    Dim SQLite_DBSelect_Builder As New SQLiteCommandBuilder(SQLite_DBSelect_DataAdapter)
+                    Using SQLite_DBSelect_DataAdapter As New SQLiteDataAdapter(SQLite_DBSelect_Command)
+                    Using SQLite_DBSelect_Builder As New SQLiteCommandBuilder(SQLite_DBSelect_DataAdapter)
                     ' An empty result leaves only the header row. All category and per-level
                     ' totals then stay 0.
                     SQLite_DBSelect_DataAdapter.Fill(DataSet_SELECT_CABLE_MTO, "CABLE_CODE_MTO")
@@ -344,11 +345,16 @@ Partial Public Class CavplusE
                         Next
                         '
                     End If
+                    End Using
+                    End Using
+                    End Using
                     '
+                    Finally
                     SQLite_DBProjectConnection.Close()
                     ' Every total is already held in local variables, so the connection is no
                     ' longer needed for the two summary sheets.
                     SQLite_DBProjectConnection.Dispose()
+                    End Try
                     '
                     ' AUTOSIZE ColumnAutoSize !!
                     '
@@ -486,25 +492,25 @@ Partial Public Class CavplusE
                     __XLSheet(__iX, 0).Value = "Average Length (m)"
                     __XLSheet(__iX, 0).Style = myXLStyle_Bold8
                     ' The average is rounded up to whole metres. For example, 250 m over 3 cables
-                    ' gives 83.33, written as 84. When a level has no cables, this is 0/0 on
-                    ' Doubles, which yields NaN instead of raising an exception.
-                    __XLSheet(__iX, 1).Value = Ceiling(Cable_MTO_Length_NL0 / Cable_MTO_Number_NL0)
+                    ' gives 83.33, written as 84. When a level has no cables, the divisor is
+                    ' taken as 1, so the average is written as 0.
+                    __XLSheet(__iX, 1).Value = Ceiling(Cable_MTO_Length_NL0 / Max(Cable_MTO_Number_NL0, 1))
                     __XLSheet(__iX, 1).Style = myXLStyle_Normal8
-                    __XLSheet(__iX, 2).Value = Ceiling(Cable_MTO_Length_NL1 / Cable_MTO_Number_NL1)
+                    __XLSheet(__iX, 2).Value = Ceiling(Cable_MTO_Length_NL1 / Max(Cable_MTO_Number_NL1, 1))
                     __XLSheet(__iX, 2).Style = myXLStyle_Normal8
-                    __XLSheet(__iX, 3).Value = Ceiling(Cable_MTO_Length_NL2 / Cable_MTO_Number_NL2)
+                    __XLSheet(__iX, 3).Value = Ceiling(Cable_MTO_Length_NL2 / Max(Cable_MTO_Number_NL2, 1))
                     __XLSheet(__iX, 3).Style = myXLStyle_Normal8
-                    __XLSheet(__iX, 4).Value = Ceiling(Cable_MTO_Length_NL3 / Cable_MTO_Number_NL3)
+                    __XLSheet(__iX, 4).Value = Ceiling(Cable_MTO_Length_NL3 / Max(Cable_MTO_Number_NL3, 1))
                     __XLSheet(__iX, 4).Style = myXLStyle_Normal8
-                    __XLSheet(__iX, 5).Value = Ceiling(Cable_MTO_Length_NL4 / Cable_MTO_Number_NL4)
+                    __XLSheet(__iX, 5).Value = Ceiling(Cable_MTO_Length_NL4 / Max(Cable_MTO_Number_NL4, 1))
                     __XLSheet(__iX, 5).Style = myXLStyle_Normal8
-                    __XLSheet(__iX, 6).Value = Ceiling(Cable_MTO_Length_NL5 / Cable_MTO_Number_NL5)
+                    __XLSheet(__iX, 6).Value = Ceiling(Cable_MTO_Length_NL5 / Max(Cable_MTO_Number_NL5, 1))
                     __XLSheet(__iX, 6).Style = myXLStyle_Normal8
-                    __XLSheet(__iX, 7).Value = Ceiling(Cable_MTO_Length_NL6 / Cable_MTO_Number_NL6)
+                    __XLSheet(__iX, 7).Value = Ceiling(Cable_MTO_Length_NL6 / Max(Cable_MTO_Number_NL6, 1))
                     __XLSheet(__iX, 7).Style = myXLStyle_Normal8
-                    __XLSheet(__iX, 8).Value = Ceiling(Cable_MTO_Length_NL7 / Cable_MTO_Number_NL7)
+                    __XLSheet(__iX, 8).Value = Ceiling(Cable_MTO_Length_NL7 / Max(Cable_MTO_Number_NL7, 1))
                     __XLSheet(__iX, 8).Style = myXLStyle_Normal8
-                    __XLSheet(__iX, 9).Value = Ceiling(Cable_MTO_Length_NL8 / Cable_MTO_Number_NL8)
+                    __XLSheet(__iX, 9).Value = Ceiling(Cable_MTO_Length_NL8 / Max(Cable_MTO_Number_NL8, 1))
                     __XLSheet(__iX, 9).Style = myXLStyle_Normal8
                     __iX += 1
                     '
