@@ -29,6 +29,9 @@ Partial Public Class CavplusE
     ''' file in the user's documents folder, then opens both the folder and the file.
     ''' </summary>
     Private Sub XLSReportROUTEFillingButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles XLSReportROUTEFillingButton.Click
+        Dim sqliteCon As SQLiteConnection = Nothing
+        Dim sqliteDBcon As SQLiteConnection = Nothing
+        Dim sqliteCon_Router As SQLiteConnection = Nothing
         Try
             If String.IsNullOrEmpty(My.Settings.CavplusE_PrjDB_Name) = True Then
                 MsgBox("Create a new project, load or open last one ...", MsgBoxStyle.Exclamation, "Cavplus Enterprise info ...")
@@ -80,7 +83,7 @@ Partial Public Class CavplusE
             sheet(X, 8).Value = "Route Filling %" : sheet(X, 8).Style = xlst_Header
             X += 1
 
-            Dim sqliteCon As New SQLiteConnection
+            sqliteCon = New SQLiteConnection
             sqliteCon.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             sqliteCon.Open()
 
@@ -101,7 +104,7 @@ Partial Public Class CavplusE
                 GoTo Previous_phase
             End If
 
-            Dim sqliteDBcon As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            sqliteDBcon = New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             sqliteDBcon.Open()
             Dim sqlitecmd As SQLiteCommand
             sqlitecmd = sqliteDBcon.CreateCommand()
@@ -112,7 +115,7 @@ Partial Public Class CavplusE
 
                 ' Each route gets its own connection, which is closed and disposed at the end of
                 ' the same loop pass.
-                Dim sqliteCon_Router As New SQLiteConnection
+                sqliteCon_Router = New SQLiteConnection
                 sqliteCon_Router.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
                 sqliteCon_Router.Open()
                 Dim Tmp_Printing_Router As String = Nothing
@@ -227,6 +230,9 @@ Previous_phase:
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
+            If Not IsNothing(sqliteCon_Router) Then sqliteCon_Router.Dispose()
+            If Not IsNothing(sqliteDBcon) Then sqliteDBcon.Dispose()
+            If Not IsNothing(sqliteCon) Then sqliteCon.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
@@ -240,6 +246,7 @@ Previous_phase:
     ''' user, but no framework.
     ''' </summary>
     Private Sub CompactDatabaseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompactDatabaseButton.Click
+        Dim sqliteDBcon As SQLiteConnection = Nothing
         Try
             If String.IsNullOrEmpty(My.Settings.CavplusE_PrjDB_Name) = True Then
                 MsgBox("Create a new project, load or open last one ...", MsgBoxStyle.Exclamation, "Cavplus Enterprise info ...")
@@ -250,7 +257,7 @@ Previous_phase:
             End If
             Me.Cursor = Cursors.WaitCursor
             Application.DoEvents()
-            Dim sqliteDBcon As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            sqliteDBcon = New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             sqliteDBcon.Open()
             Dim sqlitecmd As SQLiteCommand
             sqlitecmd = sqliteDBcon.CreateCommand()
@@ -276,6 +283,7 @@ Previous_phase:
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
+            If Not IsNothing(sqliteDBcon) Then sqliteDBcon.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
