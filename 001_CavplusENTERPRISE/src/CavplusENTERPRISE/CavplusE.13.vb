@@ -25,6 +25,7 @@ Partial Public Class CavplusE
     ''' query.
     ''' </summary>
     Private Sub ReportPDF_CABLE_Quantity(ReportPATH As String, ReportPREVIEW As Boolean, ReportTYPE As String)
+        Dim CN As New SQLiteConnection
         Try
             Cursor = Cursors.WaitCursor
 
@@ -143,7 +144,6 @@ Partial Public Class CavplusE
             Dim brush As XSolidBrush = XBrushes.Black
 
             'Apro la connessione al Database SQLite.
-            Dim CN As New SQLiteConnection
             CN.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CN.Open()
 
@@ -278,6 +278,7 @@ Partial Public Class CavplusE
             ' FileClose without arguments closes every file opened with FileOpen, so the CSV
             ' handle is released on error too.
             FileClose()
+            CN.Dispose()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             ' Copying the message and stack trace lets the user paste the error details elsewhere.
