@@ -24,7 +24,7 @@ Partial Public Class CavplusE
 
         Try
 
-            Dim SourceConString As New SQLiteConnection
+            Using SourceConString As New SQLiteConnection
             SourceConString.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SourceConString.Open()
 
@@ -107,6 +107,7 @@ Partial Public Class CavplusE
             SourceConString.Close()
 
             SourceConString.Dispose()
+            End Using
 
             MsgBox("Report planning successfully saved ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
 
@@ -213,7 +214,7 @@ Partial Public Class CavplusE
             Dim dblSommaTotale_ROUTE_LENGTH As Double = 0
 
             'apro la connessione
-            Dim SourceConString As New SQLiteConnection
+            Using SourceConString As New SQLiteConnection
             SourceConString.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SourceConString.Open()
 
@@ -249,6 +250,7 @@ Partial Public Class CavplusE
                 Return "0"
 
             End If
+            End Using
 
 
         Catch ex As Exception
