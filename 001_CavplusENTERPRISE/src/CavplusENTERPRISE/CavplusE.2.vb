@@ -173,19 +173,20 @@ Partial Public Class CavplusE
             ' message and stack trace replace the clipboard contents.
             If Not String.IsNullOrEmpty(My.Settings.CavplusE_PrjDB_Name) Then
 
-                Dim sqlConnection1 As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+                Using sqlConnection1 As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                 sqlConnection1.Open()
 
                 Dim cmd As SQLiteCommand
                 cmd = sqlConnection1.CreateCommand
+                Using cmd
 
-                ' Deletes every lock row whose PROJECT_USERNAME matches the user name under SQLite
-                ' LIKE, which ignores ASCII case and treats % and _ in the name as wildcards, so
-                ' one close can free more than one row.
-                Dim Str_update = "DELETE FROM NETWORK_LOCKED WHERE PROJECT_USERNAME LIKE @userName;"
+                ' Deletes every lock row whose PROJECT_USERNAME equals the user name exactly.
+                Dim Str_update = "DELETE FROM NETWORK_LOCKED WHERE PROJECT_USERNAME = @userName;"
                 cmd.CommandText = Str_update
                 cmd.Parameters.AddWithValue("@userName", My.Settings.User_NAME)
                 cmd.ExecuteNonQuery()
+                End Using
+                End Using
 
             End If
 
@@ -206,7 +207,7 @@ Partial Public Class CavplusE
 
         Try
 
-            Dim sqlConnection1 As New SQLiteConnection
+            Using sqlConnection1 As New SQLiteConnection
             sqlConnection1.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             sqlConnection1.Open()
 
@@ -225,10 +226,12 @@ Partial Public Class CavplusE
 
             dsNL = New DataSet
             daNL = New SQLiteDataAdapter(Str_NL, sqlConnection1)
+            Using daNL
             daNL.SelectCommand.Parameters.AddWithValue("@userName", My.Settings.User_NAME)
             daNL.SelectCommand.Parameters.AddWithValue("@userDate", My.Settings.User_LOGIN_Date)
             cbNL = New SQLiteCommandBuilder(daNL)
             daNL.Fill(dsNL, "Tmp_NETWORK_LOCKED")
+            End Using
 
             ' The row count minus one, so 1 matching row gives 0 (allowed) and none gives -1
             ' (refused).
@@ -240,6 +243,7 @@ Partial Public Class CavplusE
             End If
 
             Return True
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
@@ -429,15 +433,15 @@ Partial Public Class CavplusE
                 OpenFileDialog1.RestoreDirectory = True
                 If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
                     Me.LoadDocument(OpenFileDialog1.FileName)
-                End If
 
-                ' This runs whether or not the dialog was confirmed, so the stored last path is
-                ' overwritten even when the user cancels.
+                ' This runs only when the dialog was confirmed, so a cancel keeps the stored last
+                ' path.
                 My.Settings.Last_PrjDB_FilePathName = OpenFileDialog1.FileName
                 My.Settings.Last_PrjDB_FilePathName = Replace(My.Settings.Last_PrjDB_FilePathName, "\", "/")
                 ' update registry
                 ' SAVE RECENT DOCUMENTS
                 My.Settings.Save()
+                End If
 
             End If
 
