@@ -253,6 +253,7 @@ Partial Public Class CavplusE
             ' The cursor is reset even though this function never changes it, so a wait cursor set
             ' by a caller ends here.
             Me.Cursor = Cursors.Default
+            If prjManagement IsNot Nothing Then prjManagement.Dispose()
         End Try
 
     End Function
@@ -325,6 +326,7 @@ Partial Public Class CavplusE
             Return Nothing
         Finally
             Me.Cursor = Cursors.Default
+            If prjManagement IsNot Nothing Then prjManagement.Dispose()
         End Try
 
 
