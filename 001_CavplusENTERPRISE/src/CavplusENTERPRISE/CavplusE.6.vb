@@ -50,6 +50,9 @@ Partial Public Class CavplusE
 
     Private Sub PrintTCRibbonButton_Click(sender As Object, e As EventArgs) Handles PrintTCRibbonButton.Click
 
+        Dim ConDB_TABLE_CABLE As New SQLiteConnection
+        Dim DB_conn As SQLiteConnection = Nothing
+
         Try
 
             If String.IsNullOrEmpty(My.Settings.CavplusE_PrjDB_Name) Then
@@ -67,8 +70,6 @@ Partial Public Class CavplusE
 
             ' The print stops when Verify_User_Logged returns False.
             If Verify_User_Logged() = False Then Exit Sub
-
-            Dim ConDB_TABLE_CABLE As New SQLiteConnection
 
             ConDB_TABLE_CABLE.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             ConDB_TABLE_CABLE.Open()
@@ -141,14 +142,13 @@ Partial Public Class CavplusE
             If CreateDB = True Then
 
                 'ESEGUE L'ATTACH DI DETTAGLIO TABELLE A DATABASE STAMPA
-                Dim DB_conn As New SQLiteConnection(
+                DB_conn = New SQLiteConnection(
                     "Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & Tmp_DOCUMENT_CODE_SOLVANEX &
                     " (Table of Cable).cavdb" & ";New=False; Foreign Keys=False; Version=3;")
                 DB_conn.Open()
                 Dim DB_Comm As SQLiteCommand = DB_conn.CreateCommand()
                 ' The parameter is added once and reused by every statement below that names
-                ' @Framework. LIKE treats '_' and '%' in the framework as wildcards, and it
-                ' matches ASCII letters without regard to case.
+                ' @Framework. The framework is compared exactly, including letter case.
                 DB_Comm.Parameters.AddWithValue("@Framework", My.Settings.CavplusE_PrjDB_Framework)
                 Dim SqlQuery As String = Nothing
 
@@ -168,7 +168,7 @@ Partial Public Class CavplusE
                 SqlQuery = "INSERT INTO CHAPTER_TABLE_CABLE (PROJECT_FRAMEWORK, CABLE_REFERENCE_BOARD, " &
                        "CHAPTER_NUMBER) " &
                       "SELECT PROJECT_FRAMEWORK, CABLE_REFERENCE_BOARD, CHAPTER_NUMBER FROM PRINT_DB." &
-                      "CHAPTER_TABLE_CABLE WHERE PROJECT_FRAMEWORK LIKE @Framework" &
+                      "CHAPTER_TABLE_CABLE WHERE PROJECT_FRAMEWORK = @Framework" &
                       " ORDER BY CHAPTER_NUMBER;"
                 DB_Comm.CommandText = SqlQuery
                 DB_Comm.ExecuteNonQuery()
@@ -182,7 +182,7 @@ Partial Public Class CavplusE
                 SqlQuery = "INSERT INTO HEADING_REFERENCE_DRAWINGS (PROJECT_FRAMEWORK, DRAWING_NUMBER, " &
                        "DRAWING_TITLE, DRAWING_NOTE, DRAWING_REV) " &
                       "SELECT PROJECT_FRAMEWORK, DRAWING_NUMBER, DRAWING_TITLE, DRAWING_NOTE, DRAWING_REV FROM " &
-                      "PRINT_DB.HEADING_REFERENCE_DRAWINGS WHERE PROJECT_FRAMEWORK LIKE @Framework" &
+                      "PRINT_DB.HEADING_REFERENCE_DRAWINGS WHERE PROJECT_FRAMEWORK = @Framework" &
                       ";"
                 DB_Comm.CommandText = SqlQuery
                 DB_Comm.ExecuteNonQuery()
@@ -207,7 +207,7 @@ Partial Public Class CavplusE
                       "CODE_EQUAL, OBTEINED_FROM, SUBSTITUITE_FOR, REPLACED_BY, REVISION_CURRENT, " &
                       "PAGE1_NUMBER, REPLACES, SCALE_DOC, Format, SHEETS, NOT_FOR_CONSTRUCTION, " &
                       "CLIENT_NAME_EXTENDED, PROJECT_CONTRACT FROM PRINT_DB.HEADING_TABLE_CABLE WHERE " &
-                      "PROJECT_FRAMEWORK LIKE @Framework" & ";"
+                      "PROJECT_FRAMEWORK = @Framework" & ";"
                 DB_Comm.CommandText = SqlQuery
                 DB_Comm.ExecuteNonQuery()
 
@@ -276,7 +276,7 @@ Partial Public Class CavplusE
                       "TABLE_CABLE.CABLE_JET, TABLE_CABLE.CABLE_ELET_DIAG_PAGE " &
                       "FROM PRINT_DB.SYSTEM_CABLE " &
                       "INNER JOIN PRINT_DB.TABLE_CABLE ON SYSTEM_CABLE.CABLE_CODE = TABLE_CABLE.CABLE_CODE " &
-                      "WHERE PROJECT_FRAMEWORK LIKE @Framework" & ";"
+                      "WHERE PROJECT_FRAMEWORK = @Framework" & ";"
                 DB_Comm.CommandText = SqlQuery
                 DB_Comm.ExecuteNonQuery()
 
@@ -381,6 +381,8 @@ Partial Public Class CavplusE
             ' Finally also runs on every Exit Sub inside the Try, so the wait cursor is reset on
             ' the early returns too.
             Me.Cursor = Cursors.Default
+            ConDB_TABLE_CABLE.Dispose()
+            If DB_conn IsNot Nothing Then DB_conn.Dispose()
 
         End Try
 
