@@ -78,6 +78,8 @@ Partial Public Class CavplusE
             ' string through ToString.
             If String.IsNullOrEmpty(MyDocumentName) Then
                 MsgBox("Enter the SOLVANEX Document Name in the 'Revision Management' for continue ...", MsgBoxStyle.Exclamation, "Cavplus Enterprise info ...")
+                MyConnection.Close()
+                MyConnection.Dispose()
                 Exit Sub
             End If
 
@@ -112,6 +114,7 @@ Partial Public Class CavplusE
 
                 Dim Conn_PrintTRo As New SQLiteConnection("Data Source=" & My.Settings.User_MYDOCUMENT_FOLDER & "\" & MyDocumentName & " (Table of Route).cavdb;New=False; Foreign Keys=False; Version=3;")
 
+                Try
                 Conn_PrintTRo.Open()
 
                 Dim cmdVerify As SQLiteCommand = Conn_PrintTRo.CreateCommand
@@ -132,7 +135,7 @@ Partial Public Class CavplusE
                 ' Only drawings and headings are filtered by framework. The catalogues, cables,
                 ' installations and routes below are copied for every framework.
                 stlVerify = "INSERT INTO HEADING_REFERENCE_DRAWINGS (PROJECT_FRAMEWORK, DRAWING_NUMBER, DRAWING_TITLE, DRAWING_NOTE, DRAWING_REV) 
-                                      SELECT PROJECT_FRAMEWORK, DRAWING_NUMBER, DRAWING_TITLE, DRAWING_NOTE, DRAWING_REV FROM PRINT_DB.HEADING_REFERENCE_DRAWINGS WHERE PROJECT_FRAMEWORK LIKE @framework;"
+                                      SELECT PROJECT_FRAMEWORK, DRAWING_NUMBER, DRAWING_TITLE, DRAWING_NOTE, DRAWING_REV FROM PRINT_DB.HEADING_REFERENCE_DRAWINGS WHERE PROJECT_FRAMEWORK = @framework;"
                 cmdVerify.CommandText = stlVerify
                 cmdVerify.Parameters.AddWithValue("@framework", My.Settings.CavplusE_PrjDB_Framework)
                 cmdVerify.ExecuteNonQuery()
@@ -145,7 +148,7 @@ Partial Public Class CavplusE
                 cmdVerify.ExecuteNonQuery()
 
                 stlVerify = "INSERT INTO HEADING_TABLE_ROUTE (PROJECT_FRAMEWORK, REVISION_NUMBER, REVISION_DESCRIPTION, REVISION_DATE, REVISION_DRAWN, REVISION_CHECKED, REVISION_APPROVED, REFERENCE_DATE, REFERENCE_DRAWN, REFERENCE_CHECKED, CLIENT_NAME, CLIENT_LOCATION, DOCUMENT_CODE_SOLVANEX, DOCUMENT_CODE_CLIENT, DOCUMENT_TITLE_1, DOCUMENT_TITLE_2, DOCUMENT_TITLE_3, CODE_EQUAL, OBTEINED_FROM, SUBSTITUITE_FOR, REPLACED_BY, REVISION_CURRENT, PAGE1_NUMBER, REPLACES, SCALE_DOC, Format, SHEETS, CLIENT_NAME_EXTENDED, PROJECT_CONTRACT) 
-                                      SELECT PROJECT_FRAMEWORK, REVISION_NUMBER, REVISION_DESCRIPTION, REVISION_DATE, REVISION_DRAWN, REVISION_CHECKED, REVISION_APPROVED, REFERENCE_DATE, REFERENCE_DRAWN, REFERENCE_CHECKED, CLIENT_NAME, CLIENT_LOCATION, DOCUMENT_CODE_SOLVANEX, DOCUMENT_CODE_CLIENT, DOCUMENT_TITLE_1, DOCUMENT_TITLE_2, DOCUMENT_TITLE_3, CODE_EQUAL, OBTEINED_FROM, SUBSTITUITE_FOR, REPLACED_BY, REVISION_CURRENT, PAGE1_NUMBER, REPLACES, SCALE_DOC, Format, SHEETS, CLIENT_NAME_EXTENDED, PROJECT_CONTRACT FROM PRINT_DB.HEADING_TABLE_ROUTE WHERE PROJECT_FRAMEWORK LIKE @framework;"
+                                      SELECT PROJECT_FRAMEWORK, REVISION_NUMBER, REVISION_DESCRIPTION, REVISION_DATE, REVISION_DRAWN, REVISION_CHECKED, REVISION_APPROVED, REFERENCE_DATE, REFERENCE_DRAWN, REFERENCE_CHECKED, CLIENT_NAME, CLIENT_LOCATION, DOCUMENT_CODE_SOLVANEX, DOCUMENT_CODE_CLIENT, DOCUMENT_TITLE_1, DOCUMENT_TITLE_2, DOCUMENT_TITLE_3, CODE_EQUAL, OBTEINED_FROM, SUBSTITUITE_FOR, REPLACED_BY, REVISION_CURRENT, PAGE1_NUMBER, REPLACES, SCALE_DOC, Format, SHEETS, CLIENT_NAME_EXTENDED, PROJECT_CONTRACT FROM PRINT_DB.HEADING_TABLE_ROUTE WHERE PROJECT_FRAMEWORK = @framework;"
                 cmdVerify.CommandText = stlVerify
                 cmdVerify.Parameters.AddWithValue("@framework", My.Settings.CavplusE_PrjDB_Framework)
                 cmdVerify.ExecuteNonQuery()
@@ -210,10 +213,12 @@ Partial Public Class CavplusE
                 cmdVerify.CommandText = stlVerify
                 cmdVerify.ExecuteNonQuery()
 
+                Finally
                 If Not IsNothing(Conn_PrintTRo) Then
                     Conn_PrintTRo.Close()
                     Conn_PrintTRo.Dispose()
                 End If
+                End Try
 
             End If
 
