@@ -14,6 +14,7 @@ Partial Public Class CavplusE
     ''' open while this runs.
     ''' </summary>
     Private Sub ReportPDF_CABLETRAY_Quantity(ByVal ReportPATH As String, ByVal ReportPREVIEW As Boolean)
+        Dim Connessione_SQLITE As SQLiteConnection = Nothing
         Try
             Cursor = Cursors.WaitCursor
 
@@ -106,7 +107,6 @@ Partial Public Class CavplusE
             '------------------------------------------------------------------------------------------------------------------------------------------
             Dim BrushFORECOLOR As XBrush = XBrushes.Black
             '------------------------------------------------------------------------------------------------------------------------------------------
-            Dim Connessione_SQLITE As SQLiteConnection
             Connessione_SQLITE = New SQLiteConnection()
             Connessione_SQLITE.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             Connessione_SQLITE.Open()
@@ -217,6 +217,7 @@ Partial Public Class CavplusE
             ' The CSV is closed on failure too, so file number 1 is free for the next report. The
             ' message and stack trace go to the clipboard.
             FileClose()
+            If Connessione_SQLITE IsNot Nothing Then Connessione_SQLITE.Dispose()
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + vbCrLf + "Stack Trace: " + vbCrLf + ex.StackTrace)
@@ -234,6 +235,7 @@ Partial Public Class CavplusE
     ''' and TO board ends. The CSV uses file number 1.
     ''' </summary>
     Private Sub Report_QT_INTERCONNECTION(ByVal ReportPATH As String)
+        Dim Connessione_SQLITE As SQLiteConnection = Nothing
         Try
 
             '----------------------------------------------------------------------------------------------------------------------------------
@@ -258,7 +260,6 @@ Partial Public Class CavplusE
             ConnessioneConn_SQLITE_ = Nothing
             '----------------------------------------------------------------------------------------------------------------------------------
 
-            Dim Connessione_SQLITE As SQLiteConnection
             Connessione_SQLITE = New SQLiteConnection()
             Connessione_SQLITE.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             Connessione_SQLITE.Open()
@@ -346,11 +347,12 @@ Partial Public Class CavplusE
             Connessione_SQLITE.Close()
             Connessione_SQLITE.Dispose()
 
-            MsgBox("Report interconnection successfully saved ...", vbOKOnly + vbInformation, "Cavplus Enterprise info ...")
+            If (Dati_SQL_.Tables("REPORT_INTERCONNESSIONI").Rows.Count - 1) <> -1 Then MsgBox("Report interconnection successfully saved ...", vbOKOnly + vbInformation, "Cavplus Enterprise info ...")
 
         Catch ex As Exception
             ' Closes file number 1 if the loop failed halfway, so the next report can reopen it.
             FileClose()
+            If Connessione_SQLITE IsNot Nothing Then Connessione_SQLITE.Dispose()
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise Error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + vbCrLf + "Stack Trace: " + vbCrLf + ex.StackTrace)
