@@ -15,7 +15,7 @@ Module CavplusFunction
     ''' </summary>
     Public Function GenerateRandomString(ByRef lenStr As Integer, Optional ByVal upper As Boolean = False) As String
 
-        Dim numgen As New Random
+        Static numgen As New Random
         Dim st() As Char = ("abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789").ToCharArray
         Dim SB As New StringBuilder
 
