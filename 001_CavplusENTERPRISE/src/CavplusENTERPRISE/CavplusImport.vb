@@ -199,7 +199,7 @@ Public Class CavplusImport
     Private Sub ImportButton_Click(sender As Object, e As EventArgs) Handles ImportButton.Click
         Try
             If TableDestination = "SYSTEM_CABLE" Then
-                Dim CE_Sqlite_Conn As New SQLiteConnection()
+                Using CE_Sqlite_Conn As New SQLiteConnection()
                 CE_Sqlite_Conn.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
                 CE_Sqlite_Conn.Open()
                 Dim CE_Sqlite_SQL As String = "SELECT * FROM SYSTEM_WIRE_CONNECTION;"
@@ -207,25 +207,26 @@ Public Class CavplusImport
                 Dim CE_Sqlite_DA As New SQLiteDataAdapter(CE_Sqlite_SQL, CE_Sqlite_Conn)
                 Dim CE_Sqlite_CB = New SQLiteCommandBuilder(CE_Sqlite_DA)
                 CE_Sqlite_DA.Fill(CE_Sqlite_DS, "Tmp_SYSTEM_WIRE_CONNECTION")
-                ' Count - 1 <= 0 holds for zero or one row, so cable import goes on only when
-                ' SYSTEM_WIRE_CONNECTION has at least two rows.
+                ' Count - 1 < 0 holds only for zero rows, so cable import goes on when
+                ' SYSTEM_WIRE_CONNECTION has at least one row.
                 Dim CE_Sqlite_Recount As Integer = CE_Sqlite_DS.Tables("Tmp_SYSTEM_WIRE_CONNECTION").Rows.Count - 1
-                If CE_Sqlite_Recount <= 0 Then
+                If CE_Sqlite_Recount < 0 Then
                     MsgBox("Imports Wire System database before importing System Cables ...", vbExclamation + vbOKOnly, "Cavplus Enterprise info ...")
                     Exit Sub
                 End If
                 CE_Sqlite_Conn.Close()
                 CE_Sqlite_Conn.Dispose()
+                End Using
             End If
             Cursor = Cursors.WaitCursor
             Application.DoEvents()
             '-- let's import data
-            Dim CE_Import_FromFile As String = SourceInputFile
-            Dim CE_Import_FromFieldSeparator As String = SourceFieldSeparator
+            Dim CE_Import_FromFile As String = If(String.IsNullOrEmpty(InputFileCombo.Text), SourceInputFile, InputFileCombo.Text)
+            Dim CE_Import_FromFieldSeparator As String = If(String.IsNullOrEmpty(FieldSeparatorCombo.Text), SourceFieldSeparator, FieldSeparatorCombo.Text)
             ' Progress maximum is the physical line count plus one, so every line number the
             ' parser reports stays within range. Example: a header plus 10 data lines gives 11 + 1
             ' = 12.
-            Dim CE_Total_records As Integer = System.IO.File.ReadAllLines(SourceInputFile).Length + 1
+            Dim CE_Total_records As Integer = System.IO.File.ReadAllLines(CE_Import_FromFile).Length + 1
             Dim CE_Process_records As Integer = 0
             Label1.Visible = True
             ProgressBar1.Visible = True
@@ -269,12 +270,11 @@ Public Class CavplusImport
                             Dim CE_Sub_CsvRecordSelect As String = Nothing
                             Dim CE_Sub_Counter As Integer = 0
                             '
-                            For CE_Sub_i As Integer = 0 To CE_Sub_CsvRow.Count - 1
+                            For CE_Sub_i As Integer = 0 To Math.Min(CE_Sub_CsvRow.Count, CE_Sub_CsvColumns.Count) - 1
                                 If CE_Sub_i = 0 Then
-                                    ' The first column is the match key. SQLite LIKE ignores ASCII
-                                    ' case, and % or _ in the value act as wildcards, so one key
-                                    ' can match several records.
-                                    CE_Sub_CsvRecordSelect = QuoteIdentifier(CE_Sub_CsvColumns(CE_Sub_i).ToString) + " like '" + CE_Sub_CsvRow(CE_Sub_i).ToString.Replace("'", "''") + "'"
+                                    ' The first column is the match key, compared for exact
+                                    ' equality.
+                                    CE_Sub_CsvRecordSelect = QuoteIdentifier(CE_Sub_CsvColumns(CE_Sub_i).ToString) + " = '" + CE_Sub_CsvRow(CE_Sub_i).ToString.Replace("'", "''") + "'"
                                 End If
                                 ' Empty fields are left out of the INSERT, so those columns take
                                 ' their table defaults.
@@ -291,11 +291,12 @@ Public Class CavplusImport
                                 End If
                             Next
                             '-- manage the last part of the query
+                            If CE_Sub_CsvRecordField Is Nothing Then Continue While
                             CE_Sub_CsvRecordField = CE_Sub_CsvRecordField.Remove(CE_Sub_CsvRecordField.Count - 2, 2)
                             CE_Sub_CsvRecordValue = CE_Sub_CsvRecordValue.Remove(CE_Sub_CsvRecordValue.Count - 2, 2)
-                            CE_Sub_CsvRecordUpdate = CE_Sub_CsvRecordUpdate.Remove(CE_Sub_CsvRecordUpdate.Count - 2, 2)
+                            If CE_Sub_CsvRecordUpdate IsNot Nothing Then CE_Sub_CsvRecordUpdate = CE_Sub_CsvRecordUpdate.Remove(CE_Sub_CsvRecordUpdate.Count - 2, 2)
                             '-- let's check if record already exixts
-                            Dim CE_Sqlite_Conn As New SQLiteConnection()
+                            Using CE_Sqlite_Conn As New SQLiteConnection()
                             CE_Sqlite_Conn.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
                             CE_Sqlite_Conn.Open()
                             Dim CE_Sqlite_SQL As String = "SELECT * FROM " + TableDestination + " WHERE " + CE_Sub_CsvRecordSelect + " ;"
@@ -307,7 +308,7 @@ Public Class CavplusImport
                             ' matches, the UPDATE changes all of them.
                             Dim CE_Sqlite_Recount As Integer = CE_Sqlite_DS.Tables("Tmp_" + TableDestination).Rows.Count - 1
                             If CE_Sqlite_Recount <> -1 Then                                             '-- record found
-                                If CsvUpdateExistingRecord(TableDestination, CE_Sub_CsvRecordUpdate, CE_Sub_CsvRecordSelect) = False Then
+                                If CE_Sub_CsvRecordUpdate IsNot Nothing AndAlso CsvUpdateExistingRecord(TableDestination, CE_Sub_CsvRecordUpdate, CE_Sub_CsvRecordSelect) = False Then
                                     If CheckBox1.Checked = True Then
                                         ' Each statement commits on its own connection, so rows
                                         ' written before a failure stay written when the import
@@ -324,6 +325,7 @@ Public Class CavplusImport
                             End If
                             CE_Sqlite_Conn.Close()
                             CE_Sqlite_Conn.Dispose()
+                            End Using
                         End If
                         '--
                     Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
@@ -380,7 +382,7 @@ Public Class CavplusImport
     '
     Private Function CsvImportNewRecord(CE_Sub_TableName As String, CE_Sub_CavplusRowField As String, CE_Sub_CavplusRowValue As String)
         Try
-            Dim CE_Sub_Conn As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            Using CE_Sub_Conn As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             CE_Sub_Conn.Open()
             Dim CE_Sub_CmdSqlite As SQLiteCommand = CE_Sub_Conn.CreateCommand
             ' Table name and column list are inserted as text. The values arrive already quoted
@@ -389,6 +391,7 @@ Public Class CavplusImport
             CE_Sub_CmdSqlite.CommandText = CE_Sub_InsertSqlQuery
             CE_Sub_CmdSqlite.ExecuteNonQuery()
             If Not IsNothing(CE_Sub_Conn) Then CE_Sub_Conn.Close()
+            End Using
             '
             Return True
             '
@@ -412,15 +415,16 @@ Public Class CavplusImport
     '
     Private Function CsvUpdateExistingRecord(CE_Sub_TableName As String, CE_Sub_CavplusRowUpdate As String, CE_Sub_CavplusRowSelect As String)
         Try
-            Dim CE_Sub_Conn As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            Using CE_Sub_Conn As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             CE_Sub_Conn.Open()
             Dim CE_Sub_CmdSqlite As SQLiteCommand = CE_Sub_Conn.CreateCommand
-            ' The WHERE clause is the same LIKE test used to find the record, so every record it
+            ' The WHERE clause is the same test used to find the record, so every record it
             ' matched gets updated.
             Dim CE_Sub_InsertSqlQuery As String = "UPDATE " & CE_Sub_TableName & " SET " & CE_Sub_CavplusRowUpdate & " WHERE " & CE_Sub_CavplusRowSelect & ";"
             CE_Sub_CmdSqlite.CommandText = CE_Sub_InsertSqlQuery
             CE_Sub_CmdSqlite.ExecuteNonQuery()
             If Not IsNothing(CE_Sub_Conn) Then CE_Sub_Conn.Close()
+            End Using
             '
             Return True
             '
