@@ -55,7 +55,7 @@ Partial Public Class CavplusImportCEVOXML
             End If
 
             ' Dichiara l'XmlTextReader  
-            Dim currentReader As New XmlTextReader(CevoXMLprojectNAME)
+            Using currentReader As New XmlTextReader(CevoXMLprojectNAME)
             ' With no resolver, external DTDs and entities referenced by the file are not fetched.
             currentReader.XmlResolver = Nothing
 
@@ -76,6 +76,7 @@ Partial Public Class CavplusImportCEVOXML
 
                 End If
             Loop
+            End Using
 
             ' The import buttons become usable only after a file has been chosen and read. Every
             ' import reloads CevoXMLprojectNAME from disk.
@@ -95,7 +96,7 @@ Partial Public Class CavplusImportCEVOXML
 
     Private Function XMLQueryUpdate(CE_XML_Query As String, ParamArray CE_XML_Values() As String)
         Try
-            Dim CavplusE_conn As New SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            Using CavplusE_conn As New SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             CavplusE_conn.Open()
             Dim CavplusE_cmd As SQLite.SQLiteCommand
             CavplusE_cmd = CavplusE_conn.CreateCommand
@@ -112,6 +113,7 @@ Partial Public Class CavplusImportCEVOXML
                 CavplusE_conn.Close()
             End If
             Return True
+            End Using
 
         Catch exc As Exception
             ' The error text and stack trace are copied to the clipboard so they can be pasted
@@ -177,9 +179,8 @@ Partial Public Class CavplusImportCEVOXML
             ' - XML LogFILE import [SYSTEM_WIRE].txt".
             CevoXMLimportLOGFILE = System.IO.Path.GetDirectoryName(CevoXMLprojectNAME) & "\" & System.IO.Path.GetFileNameWithoutExtension(CevoXMLprojectNAME) & " - XML LogFILE import [SYSTEM_WIRE].txt"
 
-            Dim objWriter As StreamWriter
             ' False overwrites the file, so each run replaces the previous log for this table.
-            objWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
+            Using objWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
             '------------
             Dim nodecounter As Integer = 1
             For Each SELECTedNode In CevoXMLnodeList
@@ -255,6 +256,7 @@ Partial Public Class CavplusImportCEVOXML
             Next
 
             objWriter.Close()
+            End Using
             ' The finished log opens in whatever program the shell associates with .txt files.
             Process.Start(CevoXMLimportLOGFILE)
             ' The index is -1 when the section name was not listed, for example when its element
@@ -366,8 +368,7 @@ Partial Public Class CavplusImportCEVOXML
 
             CevoXMLimportLOGFILE = System.IO.Path.GetDirectoryName(CevoXMLprojectNAME) & "\" & System.IO.Path.GetFileNameWithoutExtension(CevoXMLprojectNAME) & " - XML LogFILE import [SYSTEM_WIRE_CONNECTION].txt"
 
-            Dim objWriter As StreamWriter
-            objWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
+            Using objWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
             '------------
             Dim nodecounter As Integer = 1
             For Each SELECTedNode In CevoXMLnodeList
@@ -435,6 +436,7 @@ Partial Public Class CavplusImportCEVOXML
             Next
 
             objWriter.Close()
+            End Using
             Process.Start(CevoXMLimportLOGFILE)
             Dim CheckLISTindex = GetCheckListItemIndex("ANAGRAFICA_FILI_2", C1CheckList1)
             If CheckLISTindex <> -1 Then
@@ -515,8 +517,7 @@ Partial Public Class CavplusImportCEVOXML
 
             CevoXMLimportLOGFILE = System.IO.Path.GetDirectoryName(CevoXMLprojectNAME) & "\" & System.IO.Path.GetFileNameWithoutExtension(CevoXMLprojectNAME) & " - XML LogFILE import [SYSTEM_CABLE].txt"
 
-            Dim objWriter As StreamWriter
-            objWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
+            Using objWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
             '------------
             Dim nodecounter As Integer = 1
             For Each SELECTedNode In CevoXMLnodeList
@@ -645,6 +646,7 @@ Partial Public Class CavplusImportCEVOXML
                 Application.DoEvents()
             Next
             objWriter.Close()
+            End Using
             Process.Start(CevoXMLimportLOGFILE)
 
             Dim CheckLISTindex = GetCheckListItemIndex("ANAGRAFICA_CAVI", C1CheckList1)
