@@ -36,12 +36,11 @@ Partial Public Class CavplusImportCEVOXML
 #Region "Import HEADING TABLE CABLE INSTALLATION & TABELLA PASSERELLE"
 
     Private Sub ImportHEADINGTableofRouteButton_Click(sender As System.Object, e As System.EventArgs) Handles ImportHEADINGTableofRouteButton.Click
+        Dim LogFILEwriter As StreamWriter = Nothing
         Try
             Dim root As Xml.XmlDocument = New Xml.XmlDocument()
             Dim xmlnode As Xml.XmlNodeList
             Dim xmlMainnode As Xml.XmlNode
-
-            Dim LogFILEwriter As StreamWriter
             Dim TABELLACheck As Object
 
             root.Load(CevoXMLprojectNAME)
@@ -243,6 +242,7 @@ Partial Public Class CavplusImportCEVOXML
             ' into a report.
             System.Windows.Forms.Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
+            If LogFILEwriter IsNot Nothing Then LogFILEwriter.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
@@ -306,13 +306,13 @@ Partial Public Class CavplusImportCEVOXML
     ''' one already inserted.
     ''' </summary>
     Private Sub ImportTABLEOFCABLEButton_Click(sender As System.Object, e As System.EventArgs) Handles ImportTABLEOFCABLEButton.Click
+        Dim LogFILEwriter As StreamWriter = Nothing
+        Dim cnTableCABLEdbTABLE As SQLiteConnection = Nothing
         Try
             Dim root As Xml.XmlDocument = New Xml.XmlDocument()
             Dim xmlnode As Xml.XmlNodeList
             Dim xmlMainnode As Xml.XmlNode
             Dim i As Integer = 0
-
-            Dim LogFILEwriter As StreamWriter
             Dim TABELLACheck As Object
 
             root.Load(CevoXMLprojectNAME)
@@ -376,7 +376,7 @@ Partial Public Class CavplusImportCEVOXML
                 Dim sysTableCABLEdbTABLECampoValore As String = _CODICE_CAVO
 
                 ' A new connection is opened and closed for every record, in each of the passes.
-                Dim cnTableCABLEdbTABLE As New SQLiteConnection
+                cnTableCABLEdbTABLE = New SQLiteConnection
                 cnTableCABLEdbTABLE.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
                 cnTableCABLEdbTABLE.Open()
 
@@ -580,6 +580,8 @@ Partial Public Class CavplusImportCEVOXML
             System.Windows.Forms.Clipboard.Clear()
             System.Windows.Forms.Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
+            If cnTableCABLEdbTABLE IsNot Nothing Then cnTableCABLEdbTABLE.Dispose()
+            If LogFILEwriter IsNot Nothing Then LogFILEwriter.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
