@@ -28,6 +28,8 @@ Partial Public Class CavplusImportCEVOXML
     Private Sub ImportREFERENCEDRAWINGSButton_Click(sender As Object, e As EventArgs) Handles ImportREFERENCEDRAWINGSButton.Click
 
         Try
+            ImportREFERENCEDRAWINGSButton.Enabled = False
+            DeleteHEADINGREFERENCEDRAWINGSButton.Enabled = False
 
             'XML FILE (import ref electrical drawings)
             Dim xmlREFERENCEDRAWINGS As New XmlDocument
@@ -49,7 +51,7 @@ Partial Public Class CavplusImportCEVOXML
             ' Append is False, so each run replaces the previous log for this table. The path is
             ' the export's folder, its base name and a table suffix, e.g. C:\Prj\Job.xml gives
             ' C:\Prj\Job - XML LogFILE import [HEADING_REFERENCE_DRAWINGS].txt.
-            Dim oStreamWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
+            Using oStreamWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
 
             'LOOPING FOR XML.DOC --> "record" NODE
             Dim cnt As Integer = 1
@@ -113,7 +115,7 @@ Partial Public Class CavplusImportCEVOXML
 
             ' Closed before the file is opened in the shell, so the buffered lines are on disk
             ' first.
-            oStreamWriter.Close()
+            End Using
             Process.Start(CevoXMLimportLOGFILE)
 
             ' The checklist is searched by the XML section name, not the table name. -1 means no
@@ -125,12 +127,13 @@ Partial Public Class CavplusImportCEVOXML
 
             ' After a full pass the button stays off until the matching delete turns it back on,
             ' which keeps a second run from inserting the same records again. After an exception
-            ' this line is skipped and the button stays enabled.
+            ' this line is skipped and the Catch block enables the button again.
             ImportREFERENCEDRAWINGSButton.Enabled = False
             Cursor = Cursors.Default
             Application.DoEvents()
 
         Catch ex As Exception
+            ImportREFERENCEDRAWINGSButton.Enabled = True
             ' The message plus stack trace replaces whatever the clipboard held.
             MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -139,6 +142,7 @@ Partial Public Class CavplusImportCEVOXML
         Finally
             ' Needed as well because the Catch path skips the reset inside Try.
             Cursor = Cursors.Default
+            DeleteHEADINGREFERENCEDRAWINGSButton.Enabled = True
 
         End Try
 
@@ -204,7 +208,7 @@ Partial Public Class CavplusImportCEVOXML
 
             'LOGFILE (apre file.txt per log)
             CevoXMLimportLOGFILE = System.IO.Path.GetDirectoryName(CevoXMLprojectNAME) & "\" & System.IO.Path.GetFileNameWithoutExtension(CevoXMLprojectNAME) & " - XML LogFILE import [CHAPTER_TABLE_CABLE].txt"
-            Dim oStreamWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
+            Using oStreamWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
 
             'LOOPING FOR XML.DOC --> "record" NODE
             Dim cnt As Integer = 1
@@ -247,7 +251,7 @@ Partial Public Class CavplusImportCEVOXML
                 Application.DoEvents()
             Next
 
-            oStreamWriter.Close()
+            End Using
             Process.Start(CevoXMLimportLOGFILE)
 
             ' Looked up by the XML section name CAPITOLI_TABELLA_CAVI, not by the table name.
@@ -329,7 +333,7 @@ Partial Public Class CavplusImportCEVOXML
 
             'LOGFILE (apre file.txt per log)
             CevoXMLimportLOGFILE = System.IO.Path.GetDirectoryName(CevoXMLprojectNAME) & "\" & System.IO.Path.GetFileNameWithoutExtension(CevoXMLprojectNAME) & " - XML LogFILE import [CHAPTER_TABLE_INTERCONNECTION].txt"
-            Dim oStreamWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
+            Using oStreamWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
 
             'LOOPING FOR XML.DOC --> "record" NODE
             Dim cnt As Integer = 1
@@ -372,7 +376,7 @@ Partial Public Class CavplusImportCEVOXML
                 Application.DoEvents()
             Next
 
-            oStreamWriter.Close()
+            End Using
             Process.Start(CevoXMLimportLOGFILE)
 
             ' Looked up by the XML section name, not by the table name.
@@ -439,12 +443,12 @@ Partial Public Class CavplusImportCEVOXML
 
     ''' <summary>
     ''' Copies the gathered failures and also saves them to their own file. Clipboard.SetText
-    ''' rejects an empty string, so TextBox2 must hold text.
+    ''' rejects an empty string, so an empty report only clears the clipboard.
     ''' </summary>
     Private Sub ReportClipboardButton_Click(sender As Object, e As EventArgs) Handles ReportClipboardButton.Click
 
         Clipboard.Clear()
-        Clipboard.SetText(TextBox2.Text)
+        If TextBox2.Text <> "" Then Clipboard.SetText(TextBox2.Text)
         MsgBox("Report copy to clipboard !", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
 
         ' Replaces "<base name> - XML LogFILE ERROR.txt" beside the export and points
