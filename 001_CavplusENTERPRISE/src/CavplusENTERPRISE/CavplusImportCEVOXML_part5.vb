@@ -106,6 +106,7 @@ Partial Public Class CavplusImportCEVOXML
     ''' document, so the root element must be CavplusEVO, matched case-sensitively.
     ''' </summary>
     Private Sub ImportSYSTEMROUTECodeButton_Click(sender As Object, e As EventArgs) Handles ImportSYSTEMROUTECodeButton.Click
+        Dim LogFile As IO.StreamWriter = Nothing
         Try
 
             ' load the XML file
@@ -126,7 +127,7 @@ Partial Public Class CavplusImportCEVOXML
             ' [SYSTEM_ROUTE].txt. The False argument overwrites the log of an earlier run instead
             ' of appending to it.
             CevoXMLimportLOGFILE = Path.GetDirectoryName(CevoXMLprojectNAME) & "\" & Path.GetFileNameWithoutExtension(CevoXMLprojectNAME) & " - XML LogFILE import [SYSTEM_ROUTE].txt"
-            Dim LogFile As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
+            LogFile = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
 
             Dim i As Integer = 1
             For Each monthNode As XmlNode In month
@@ -231,6 +232,7 @@ Partial Public Class CavplusImportCEVOXML
 
         Finally
 
+            If LogFile IsNot Nothing Then LogFile.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
         End Try
@@ -292,6 +294,7 @@ Partial Public Class CavplusImportCEVOXML
     ''' stay, since this handler deletes nothing.
     ''' </summary>
     Private Sub ImportHEADINGTableofCableButton_Click(sender As Object, e As EventArgs) Handles ImportHEADINGTableofCableButton.Click
+        Dim LogFile As IO.StreamWriter = Nothing
         Try
 
             ' load the XML file
@@ -305,7 +308,7 @@ Partial Public Class CavplusImportCEVOXML
             ProgressBar1.Minimum = 1
 
             CevoXMLimportLOGFILE = Path.GetDirectoryName(CevoXMLprojectNAME) & "\" & Path.GetFileNameWithoutExtension(CevoXMLprojectNAME) & " - XML LogFILE import [HEADING_TABLE_CABLE].txt"
-            Dim LogFile As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
+            LogFile = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
 
             Dim i As Integer = 1
             For Each monthNode As XmlNode In month
@@ -526,6 +529,7 @@ Partial Public Class CavplusImportCEVOXML
 
         Finally
 
+            If LogFile IsNot Nothing Then LogFile.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
         End Try
@@ -581,6 +585,7 @@ Partial Public Class CavplusImportCEVOXML
     ''' </summary>
     Private Sub ImportHEADINGTableofInterconnectionButton_Click(sender As Object, e As EventArgs) Handles ImportHEADINGTableofInterconnectionButton.Click
 
+        Dim LogFile As IO.StreamWriter = Nothing
         Try
 
             ' load the XML file
@@ -594,7 +599,7 @@ Partial Public Class CavplusImportCEVOXML
             ProgressBar1.Minimum = 1
 
             CevoXMLimportLOGFILE = Path.GetDirectoryName(CevoXMLprojectNAME) & "\" & Path.GetFileNameWithoutExtension(CevoXMLprojectNAME) & " - XML LogFILE import [HEADING_TABLE_INTERCONNECTION].txt"
-            Dim LogFile As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
+            LogFile = My.Computer.FileSystem.OpenTextFileWriter(CevoXMLimportLOGFILE, False)
 
             Dim i As Integer = 1
             For Each monthNode As XmlNode In month
@@ -798,6 +803,7 @@ Partial Public Class CavplusImportCEVOXML
 
         Finally
 
+            If LogFile IsNot Nothing Then LogFile.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
         End Try
