@@ -37,6 +37,7 @@ Public Class CavplusLogin
 
     Private Sub OK_Click(sender As Object, e As EventArgs) Handles OK.Click
 
+        Dim connection As SQLiteConnection = Nothing
         Try
             Me.Cursor = Cursors.WaitCursor
             Application.DoEvents()
@@ -111,6 +112,9 @@ Public Class CavplusLogin
             My.Settings.User_SOLVANEX = False
             My.Settings.User_ADMIN = False
             My.Settings.User_VIEWER = False
+            My.Settings.USER_LIMITED_PROJECT = Nothing
+            My.Settings.User_SOLVANEX_DEPARTMENT = Nothing
+            My.Settings.User_PROJECT_ACCESSIBLE = Nothing
 
             If Not System.IO.File.Exists(My.Settings.User_MYDOCUMENT_DBUSERS_FOLDER + "/CE.Users.db") Then
                 Users_Management.CreateUsersDB(My.Settings.User_MYDOCUMENT_DBUSERS_FOLDER, "CE.Users.db")
@@ -122,7 +126,7 @@ Public Class CavplusLogin
             'CONNESSIONE ALLA TABELLA DEGLI UTENTI 
             '******************************************************************
 
-            Dim connection As New SQLiteConnection(My.Settings.LorsaNor_StrConn)
+            connection = New SQLiteConnection(My.Settings.LorsaNor_StrConn)
             connection.Open()
 
             Dim CE_Query As String = "SELECT * FROM USERS WHERE USERNAME LIKE @USERNAME AND PASSWORD LIKE @PASSWORD;"
@@ -188,6 +192,7 @@ Public Class CavplusLogin
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + vbCrLf + "Stack Trace: " + vbCrLf + ex.StackTrace)
         Finally
+            If connection IsNot Nothing Then connection.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
@@ -253,10 +258,11 @@ Public Class CavplusLogin
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Dim connection As SQLiteConnection = Nothing
         Try
 
             If NewPassword.Text = NewPasswordVerify.Text Then
-                Dim connection As New SQLiteConnection(My.Settings.LorsaNor_StrConn)
+                connection = New SQLiteConnection(My.Settings.LorsaNor_StrConn)
                 connection.Open()
 
                 Dim command As SQLiteCommand
@@ -293,6 +299,7 @@ Public Class CavplusLogin
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + vbCrLf + "Stack Trace: " + vbCrLf + ex.StackTrace)
         Finally
+            If connection IsNot Nothing Then connection.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
