@@ -60,10 +60,11 @@ Public Class CavplusSystemVariables
             C1List1.AddItem(CeProg & "|" & "CavplusE_Solvanex_Users_Path" & "|" & My.Settings.CavplusE_Solvanex_Users_Path)
 
             C1List1.AddItem(CeProg & "|" & "User" & "|" & "* * * * * * * * * * * * * * * * * * * * * * * * * * * * * * * * * * * * * * * *")
-            ' These three settings are stored encrypted and shown decrypted with the stored key.
+            ' These three settings are stored encrypted and shown decrypted with the stored key,
+            ' the password only for administrators.
             ' If decryption throws, the Catch ends the list here, and no later group is listed.
             C1List1.AddItem(CeProg & "|" & "User_NAME" & "|" & Decrypt(My.Settings.User_NAME, My.Settings.CavplusE_CryptoKEY))
-            C1List1.AddItem(CeProg & "|" & "User_PASS" & "|" & Decrypt(My.Settings.User_PASS, My.Settings.CavplusE_CryptoKEY))
+            If My.Settings.User_ADMIN = True Then C1List1.AddItem(CeProg & "|" & "User_PASS" & "|" & Decrypt(My.Settings.User_PASS, My.Settings.CavplusE_CryptoKEY))
             C1List1.AddItem(CeProg & "|" & "User_EMAIL" & "|" & Decrypt(My.Settings.User_EMAIL, My.Settings.CavplusE_CryptoKEY))
             C1List1.AddItem(CeProg & "|" & "User_LOGIN_Date" & "|" & My.Settings.User_LOGIN_Date)
             C1List1.AddItem(CeProg & "|" & "User_LOGIN_Framework" & "|" & My.Settings.User_LOGIN_Framework)
