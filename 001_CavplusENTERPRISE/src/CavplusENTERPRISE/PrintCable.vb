@@ -61,6 +61,7 @@ Public Class PrintCable
     End Sub
 
     Private Sub PrintCable_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim myConnection As SQLiteConnection = Nothing
 
         Try
 
@@ -80,7 +81,6 @@ Public Class PrintCable
 
 
             '''''' PRIMO SUBREPORT 
-            Dim myConnection As SQLiteConnection
             myConnection = New SQLiteConnection
             ' Every block below opens its own connection to the same print database file and
             ' closes it before the next block starts.
@@ -255,6 +255,7 @@ Public Class PrintCable
             Clipboard.Clear() : Clipboard.SetText(ex.Message & vbNewLine & "Stack Trace: " & vbNewLine & ex.StackTrace)
         Finally
             ' Finally also runs after each Exit Sub, so the cursor is reset on every path.
+            If myConnection IsNot Nothing Then myConnection.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
