@@ -92,7 +92,7 @@ Partial Public Class PrintCableDatabase
                 ' 2384-point width of A1 landscape. With 12 columns each step is 2200/11 = 200
                 ' points; fractional steps are rounded into the Integer, e.g. 2200/7 = 314.29
                 ' becomes 314.
-                PosX = PosX + (2200 / (C1TrueDBGrid1.Columns.Count - 1))
+                PosX = PosX + (2200 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
             Next
 
             'inizializza i parametri di stampa
@@ -117,7 +117,7 @@ Partial Public Class PrintCableDatabase
                         ' Cells use the same column spacing as the captions, so values stay under
                         ' their headings.
                         Graphics.DrawString(C1TrueDBGrid1.Columns.Item(i).Value.ToString, FontDescriptionDS_6, MyColor, PosX, PosY, XStringFormats.Default)
-                        PosX = PosX + (2200 / (C1TrueDBGrid1.Columns.Count - 1))
+                        PosX = PosX + (2200 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                     Next
 
                     ' The brush is picked after the row is drawn, so it colours the next row: row
@@ -160,7 +160,7 @@ Partial Public Class PrintCableDatabase
 
                         For i As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                             Graphics.DrawString(C1TrueDBGrid1.Columns.Item(i).Caption.ToString, FontDescriptionDS_6b, XBrushes.Black, PosX, PosY, XStringFormats.Default)
-                            PosX = PosX + (2200 / (C1TrueDBGrid1.Columns.Count - 1))
+                            PosX = PosX + (2200 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                         Next
                         'inizializza i parametri di stampa
                         PosY = PosY + 10
@@ -197,7 +197,7 @@ Partial Public Class PrintCableDatabase
             Clipboard.Clear()
             ' Clicking copies the current query text, to pair with NewQueryButton, which adds
             ' clipboard text as a query.
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
 
         Catch myerror As Exception
             MsgBox(myerror.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
