@@ -20,13 +20,17 @@ Partial Public Class PrintCableDatabase
     ''' </summary>
     Private Sub CreateDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateDatabase.Click
 
+        Dim MySQLiteConnection_CABLE_DataBase_PRINTING As SQLiteConnection = Nothing
+        Dim MyMySQLiteConnection_PRINTING As SQLiteConnection = Nothing
+        Dim MySQLiteConnection_CABLE_DataBase_INSTALLATION As SQLiteConnection = Nothing
+
         Try
             Application.DoEvents()
             Cursor = Cursors.WaitCursor
 
             Dim StrSqlCreateTable As String
 
-            Dim MySQLiteConnection_CABLE_DataBase_PRINTING As New SQLiteConnection
+            MySQLiteConnection_CABLE_DataBase_PRINTING = New SQLiteConnection
             MySQLiteConnection_CABLE_DataBase_PRINTING.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
             MySQLiteConnection_CABLE_DataBase_PRINTING.Open()
 
@@ -46,7 +50,7 @@ Partial Public Class PrintCableDatabase
             ' the grid is reloaded.
             If MyDataSet_ALL_CABLE_PRINTING.Tables("Tmp_Printing_1").Rows.Count - 1 <> -1 Then
 
-                Dim MyMySQLiteConnection_PRINTING As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
+                MyMySQLiteConnection_PRINTING = New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
                 MyMySQLiteConnection_PRINTING.Open()
 
                 Dim MysqliteCommand As SQLiteCommand = MyMySQLiteConnection_PRINTING.CreateCommand
@@ -65,17 +69,16 @@ Partial Public Class PrintCableDatabase
 
                     ' Copies every TABLE_CABLE row whose name matches into the document. The
                     ' chapter number comes from the chapter row, and CABLE_LENGTH_PRELIMINARY goes
-                    ' into CABLE_LENGTH_TOTAL as the starting total. LIKE ignores ASCII case and
-                    ' treats % and _ in a name as wildcards.
+                    ' into CABLE_LENGTH_TOTAL as the starting total. The name must match exactly.
                     StrSqlCreateTable = "INSERT INTO TABLE_CABLE_DOCUMENT (PROJECT_FRAMEWORK , CHAPTER_NUMBER, CABLE_REVISION, CABLE_NAME, CABLE_CODE , CABLE_SECTION, CABLE_TYPE, CABLE_DIAMETER, CABLE_REFERENCE_BOARD, CABLE_FROM_BOARD, CABLE_FROM_TERMINAL, CABLE_TO_BOARD, CABLE_TO_TERMINAL, CABLE_NOISE_LEVEL, CABLE_LENGTH_INITIAL, CABLE_LENGTH_FINAL, CABLE_LENGTH_TOTAL, CABLE_LENGTH_3D, CABLE_JET, CABLE_ELET_DIAG_PAGE, CABLE_NOTE) 
                                                         SELECT PROJECT_FRAMEWORK , @CHAPTER_NUMBER , CABLE_REVISION, CABLE_NAME, CABLE_CODE , CABLE_SECTION, CABLE_TYPE, CABLE_DIAMETER, CABLE_REFERENCE_BOARD, CABLE_FROM_BOARD, CABLE_FROM_TERMINAL, CABLE_TO_BOARD, CABLE_TO_TERMINAL, CABLE_NOISE_LEVEL, CABLE_LENGTH_INITIAL, CABLE_LENGTH_FINAL, CABLE_LENGTH_PRELIMINARY, CABLE_LENGTH_3D, CABLE_JET, CABLE_ELET_DIAG_PAGE, CABLE_NOTE FROM TABLE_CABLE 
-                                                        WHERE CABLE_NAME LIKE @CABLE_NAME;"
+                                                        WHERE CABLE_NAME = @CABLE_NAME;"
 
                     MysqliteCommand.CommandText = StrSqlCreateTable
                     MysqliteCommand.ExecuteNonQuery()
 
                     'FACCIO IL TOTALE DEL CAVO: MyDataSet_ALL_CABLE_INSTALLATION sono i percorsi del cavo
-                    Dim MySQLiteConnection_CABLE_DataBase_INSTALLATION As New SQLiteConnection
+                    MySQLiteConnection_CABLE_DataBase_INSTALLATION = New SQLiteConnection
                     MySQLiteConnection_CABLE_DataBase_INSTALLATION.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
                     MySQLiteConnection_CABLE_DataBase_INSTALLATION.Open()
                     ' The INNER JOIN and HAVING leave one row or none. None means no installation
@@ -317,6 +320,9 @@ Partial Public Class PrintCableDatabase
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Cursor = Cursors.Default
+            If MySQLiteConnection_CABLE_DataBase_INSTALLATION IsNot Nothing Then MySQLiteConnection_CABLE_DataBase_INSTALLATION.Dispose()
+            If MyMySQLiteConnection_PRINTING IsNot Nothing Then MyMySQLiteConnection_PRINTING.Dispose()
+            If MySQLiteConnection_CABLE_DataBase_PRINTING IsNot Nothing Then MySQLiteConnection_CABLE_DataBase_PRINTING.Dispose()
         End Try
 
     End Sub
