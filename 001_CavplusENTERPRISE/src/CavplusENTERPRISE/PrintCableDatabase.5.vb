@@ -12,9 +12,10 @@ Partial Public Class PrintCableDatabase
     Inherits C1.Win.Ribbon.C1RibbonForm
 
     Private Sub ExportDocumentPDF_Click(sender As Object, e As EventArgs) Handles ExportDocumentPDF.Click
+        Dim SqlConnDocument As SQLiteConnection = Nothing
         Try
             Dim FR1 As New C1.Win.FlexReport.C1FlexReport
-            Dim SqlConnDocument As New SQLiteConnection
+            SqlConnDocument = New SQLiteConnection
             SqlConnDocument.ConnectionString = "Data Source=" & CE_FilePrinting & ";New=False; foreign keys=true;Version=3;"
             SqlConnDocument.Open()
             Dim Sql As String
@@ -157,6 +158,7 @@ Partial Public Class PrintCableDatabase
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace:  " & vbCrLf & ex.StackTrace)
         Finally
             ' Finally also runs after each Exit Sub, so the cursor is always reset.
+            If SqlConnDocument IsNot Nothing Then SqlConnDocument.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
