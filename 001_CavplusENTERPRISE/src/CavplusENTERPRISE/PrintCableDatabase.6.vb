@@ -140,6 +140,7 @@ Partial Public Class PrintCableDatabase
                 ' sets it.
                 myConnection.ConnectionString = "Data Source=" & CE_FilePrinting & ";New=False; foreign keys=true;Version=3;"
                 myConnection.Open()
+                Try
                 ' The INNER JOIN leaves out document cables whose CABLE_CODE has no SYSTEM_CABLE
                 ' entry. Count skips null CABLE_NAME values, and Sum of all-null lengths is NULL,
                 ' which prints as an empty cell.
@@ -225,8 +226,10 @@ Partial Public Class PrintCableDatabase
                     Next
                 End If
 
-                myConnection.Close()
-                myConnection.Dispose()
+                Finally
+                    myConnection.Close()
+                    myConnection.Dispose()
+                End Try
 
                 ' Saving fails if the target PDF is held open elsewhere. The catch block then
                 ' reports it and closes the CSV.
