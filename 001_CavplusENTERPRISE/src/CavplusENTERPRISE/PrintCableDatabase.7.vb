@@ -9,6 +9,7 @@ Partial Public Class PrintCableDatabase
     Inherits C1.Win.Ribbon.C1RibbonForm
 
     Private Sub ExportQtCodeE3D_Click(sender As Object, e As EventArgs) Handles ExportQtCodeE3D.Click
+        Dim sqlite_conn As SQLiteConnection = Nothing
         Try
             Dim ExportQtCodeE3D As New SaveFileDialog
             ExportQtCodeE3D.RestoreDirectory = True
@@ -97,7 +98,6 @@ Partial Public Class PrintCableDatabase
                 Print(1, "Cable Code" & ";" & "Type" & ";" & "Structure" & ";" & "External diameter(mm.)" & ";" & "Total number of cables" & ";" & "Cable total length" & ";" & vbNewLine)
                 Dim BrushToUseXBlack As XBrush
                 BrushToUseXBlack = XBrushes.Black
-                Dim sqlite_conn As SQLiteConnection
                 sqlite_conn = New SQLiteConnection()
                 ' "foreign keys=true" turns on foreign key enforcement for this connection only.
                 sqlite_conn.ConnectionString = "Data Source=" & CE_FilePrinting & ";New=False; foreign keys=true;Version=3;"
@@ -179,6 +179,7 @@ Partial Public Class PrintCableDatabase
             ' On failure the CSV is closed here, keeping whatever lines were already printed. No
             ' PDF is saved in that case.
             FileClose()
+            If sqlite_conn IsNot Nothing Then sqlite_conn.Dispose()
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
@@ -264,10 +265,10 @@ Partial Public Class PrintCableDatabase
     ''' QueryComboBox, and CE_LastQuery keeps it.
     ''' </summary>
     Public Sub Load_DataBASE(CE_Sub_QRYString As String, CE_Sub_TableName As String)
+        Dim sqlite_conn As SQLiteConnection = Nothing
         Try
             CE_LastQuery = CE_Sub_QRYString
             QueryComboBox.Text = CE_LastQuery.ToString
-            Dim sqlite_conn As SQLiteConnection
             sqlite_conn = New SQLiteConnection()
             sqlite_conn.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
             sqlite_conn.Open()
@@ -284,6 +285,7 @@ Partial Public Class PrintCableDatabase
             C1TrueDBGrid1.SetDataBinding(BindingSource1, CE_Sub_TableName, True)
             sqlite_conn.Close()
         Catch ex As Exception
+            If sqlite_conn IsNot Nothing Then sqlite_conn.Close()
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
@@ -297,6 +299,7 @@ Partial Public Class PrintCableDatabase
         CE_VerifyNewRow = True
     End Sub
     Private Sub C1TrueDBGrid1_BeforeRowColChange(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.CancelEventArgs) Handles C1TrueDBGrid1.BeforeRowColChange
+        Dim sqlite_conn As SQLiteConnection = Nothing
         Try
             ' Nothing is written unless a cell edit is pending when the user moves to another row
             ' or column.
@@ -317,7 +320,7 @@ Partial Public Class PrintCableDatabase
                 Exit Sub
             End If
             CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
-            Dim sqlite_conn As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
+            sqlite_conn = New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
             sqlite_conn.Open()
             Dim sqlite_cmd As SQLiteCommand = sqlite_conn.CreateCommand
             Dim CurrentDateUTC = Date.UtcNow
@@ -338,6 +341,7 @@ Partial Public Class PrintCableDatabase
                 sqlite_conn.Close()
             End If
         Catch ex As Exception
+            If sqlite_conn IsNot Nothing Then sqlite_conn.Close()
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
