@@ -58,6 +58,7 @@ Public Class PrintCableInterconnection
     ''' the viewer.
     ''' </summary>
     Private Sub PrintInterconnection_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim CESqlite_ConnectionLocal As SQLiteConnection = Nothing
         Try
 
             ' The size is read before Dock is changed, so the same width and height can be
@@ -75,7 +76,6 @@ Public Class PrintCableInterconnection
             Me.Location = New System.Drawing.Point(0, 0)
 
             Dim C1FlexReportLocal As New C1.Win.FlexReport.C1FlexReport
-            Dim CESqlite_ConnectionLocal As SQLiteConnection
 
 
             CESqlite_ConnectionLocal = New SQLiteConnection()
@@ -268,8 +268,10 @@ Public Class PrintCableInterconnection
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             Exit Sub
         Finally
-            ' Finally runs even after Exit Sub in Try or Catch, so the cursor is always reset.
+            ' Finally runs even after Exit Sub in Try or Catch, so the cursor is always reset
+            ' and the last section's connection is always released.
             Me.Cursor = Cursors.Default
+            If CESqlite_ConnectionLocal IsNot Nothing Then CESqlite_ConnectionLocal.Dispose()
         End Try
     End Sub
 
