@@ -30,7 +30,7 @@ Partial Public Class PrintCableInterconnectionDatabase
 
             '  ***GRID BINDING***
             C1TrueDBGrid1.DataSource = BindingSource1
-            C1TrueDBGrid1.LoadLayout(My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER & "\CEnterprise_Grid_PrintCableInterconnectionDatabase.xml")
+            If System.IO.File.Exists(My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER & "\CEnterprise_Grid_PrintCableInterconnectionDatabase.xml") Then C1TrueDBGrid1.LoadLayout(My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER & "\CEnterprise_Grid_PrintCableInterconnectionDatabase.xml")
 
             ' Creating SELECT query
             Dim CE_SQL_SELECT_COMMAND As String = Nothing
