@@ -86,7 +86,7 @@ Partial Public Class PrintCableInterconnectionDatabase
 
                 ' Each column advances x by 2200 / (Columns - 1) points, rounded into an Integer.
                 ' For example, 12 columns give 2200 / 11 = 200 pt per column.
-                str_j = str_j + 2200 / (C1TrueDBGrid1.Columns.Count - 1)
+                str_j = str_j + 2200 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)
 
             Next
 
@@ -115,7 +115,7 @@ Partial Public Class PrintCableInterconnectionDatabase
 
                         oGraph.DrawString(C1TrueDBGrid1.Columns.Item(t).Value.ToString, Font10, CE_Color, str_j, str_k, XStringFormats.Default)
 
-                        str_j = str_j + 2200 / (C1TrueDBGrid1.Columns.Count - 1)
+                        str_j = str_j + 2200 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)
 
                     Next
 
@@ -163,7 +163,7 @@ Partial Public Class PrintCableInterconnectionDatabase
 
                             oGraph.DrawString(C1TrueDBGrid1.Columns(j).Caption.ToString, Font10bold, XBrushes.Black, str_j, str_k, XStringFormats.Default)
 
-                            str_j = str_j + 2200 / (C1TrueDBGrid1.Columns.Count - 1)
+                            str_j = str_j + 2200 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)
 
                         Next
 
@@ -208,10 +208,12 @@ Partial Public Class PrintCableInterconnectionDatabase
         Try
 
             'aggiungo gli appunti...
+            If Not String.IsNullOrEmpty(QueryComboBox.Text) Then
             Clipboard.Clear()
             ' Clicking the list copies the shown query, so it can be edited elsewhere and added
             ' back with NewQueryButton.
             Clipboard.SetText(QueryComboBox.Text)
+            End If
 
         Catch ex As Exception
 
