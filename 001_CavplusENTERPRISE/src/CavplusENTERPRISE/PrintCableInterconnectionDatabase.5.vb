@@ -93,13 +93,14 @@ Partial Public Class PrintCableInterconnectionDatabase
         '---------------------------------------------------------------------------------------------------
         '20230612 - Nuova Release
         '---------------------------------------------------------------------------------------------------
+        Dim Sqlite_Conn As SQLiteConnection = Nothing
         Try
             Dim flxrpt As New C1FlexReport
 
             '-----------------------------------------------------------------
             ' TABLE_CABLE_INTERCONNECTION_DOCUMENT
             '-----------------------------------------------------------------
-            Dim Sqlite_Conn = New SQLiteConnection()
+            Sqlite_Conn = New SQLiteConnection()
             ' Each section opens its own connection to CE_FilePrinting, not the settings
             ' connection string the grid uses.
             Sqlite_Conn.ConnectionString = "Data Source=" & CE_FilePrinting & ";New=False; foreign keys=true;Version=3;"
@@ -291,6 +292,7 @@ Partial Public Class PrintCableInterconnectionDatabase
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
+            If Sqlite_Conn IsNot Nothing Then Sqlite_Conn.Dispose()
         End Try
     End Sub
 
@@ -460,6 +462,7 @@ Partial Public Class PrintCableInterconnectionDatabase
     ''' </summary>
     Public Sub Load_DataBASE(ByVal CE_Sub_QRYString As String, ByVal CE_Sub_TableName As String)
 
+        Dim Sqlite_Conn As SQLiteConnection = Nothing
         Try
             '******************************************************************************************************************
             'Carico il DB di riferimento
@@ -475,7 +478,7 @@ Partial Public Class PrintCableInterconnectionDatabase
             '------------------------------------------------------------------
             ' Apertura DB
             '------------------------------------------------------------------
-            Dim Sqlite_Conn = New SQLiteConnection()
+            Sqlite_Conn = New SQLiteConnection()
             Sqlite_Conn.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
             Sqlite_Conn.Open()
 
@@ -525,6 +528,7 @@ Partial Public Class PrintCableInterconnectionDatabase
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
+            If Sqlite_Conn IsNot Nothing Then Sqlite_Conn.Close()
             '--------------------------------------------------------
         End Try
     End Sub
@@ -536,6 +540,7 @@ Partial Public Class PrintCableInterconnectionDatabase
     End Sub
 
     Private Sub C1TrueDBGrid1_BeforeRowColChange(sender As Object, e As C1.Win.C1TrueDBGrid.CancelEventArgs) Handles C1TrueDBGrid1.BeforeRowColChange
+        Dim SqliteCon As SQLiteConnection = Nothing
         Try
 
             ' The save runs only when the user leaves a cell that is being edited. Plain
@@ -563,7 +568,7 @@ Partial Public Class PrintCableInterconnectionDatabase
 
             'SQLITE
             Dim SqliteCommand As SQLiteCommand
-            Dim SqliteCon As SQLiteConnection = New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
+            SqliteCon = New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
 
             '3. Aprire la connessione
             SqliteCon.Open()
@@ -611,6 +616,7 @@ Partial Public Class PrintCableInterconnectionDatabase
             e.Cancel = True
         Finally
             Me.Cursor = Cursors.Default
+            If SqliteCon IsNot Nothing Then SqliteCon.Dispose()
 
         End Try
     End Sub
