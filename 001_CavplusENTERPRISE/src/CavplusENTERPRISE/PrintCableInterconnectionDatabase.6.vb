@@ -30,7 +30,7 @@ Partial Public Class PrintCableInterconnectionDatabase
                 Exit Sub
             End If
 
-            Dim CE_SQL_Conn As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
+            Using CE_SQL_Conn As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
             CE_SQL_Conn.Open()
             Dim CE_SQL_Command As SQLiteCommand = CE_SQL_Conn.CreateCommand
             Dim Field_List As String = Nothing
@@ -60,6 +60,7 @@ Partial Public Class PrintCableInterconnectionDatabase
             If Not IsNothing(CE_SQL_Conn) Then
                 CE_SQL_Conn.Close()
             End If
+            End Using
 
             C1TrueDBGrid1.Columns("PROJECT_FRAMEWORK").Value = My.Settings.CavplusE_PrjDB_Framework
             ' The flag is cleared after one insert, so each further new row needs it set again.
@@ -136,14 +137,14 @@ Partial Public Class PrintCableInterconnectionDatabase
         Try
 
             ' assegna il PATH DEL DB ALLA VARIABILE DI CONNESSIONE .....
-            Dim CE_DB_Connection As SQLiteConnection = New SQLiteConnection
+            Using CE_DB_Connection As SQLiteConnection = New SQLiteConnection
             CE_DB_Connection.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
             CE_DB_Connection.Open()
 
             Dim sql_var As String = CE_Sub_QRYString
             Dim CE_SQL_Ds As DataSet = New DataSet
-            Dim CE_SQL_Da As SQLiteDataAdapter = New SQLiteDataAdapter(sql_var, CE_DB_Connection)
-            Dim CE_SQL_CommandBuilder As SQLiteCommandBuilder = New SQLiteCommandBuilder(CE_SQL_Da)
+            Using CE_SQL_Da As SQLiteDataAdapter = New SQLiteDataAdapter(sql_var, CE_DB_Connection)
+            Using CE_SQL_CommandBuilder As SQLiteCommandBuilder = New SQLiteCommandBuilder(CE_SQL_Da)
             CE_SQL_Da.Fill(CE_SQL_Ds, "Tmp_" + CE_TableName)
 
             ' Rows.Count - 1 is -1 only when the query returned no rows.
@@ -157,6 +158,9 @@ Partial Public Class PrintCableInterconnectionDatabase
                     Return Nothing
 
             End Select
+            End Using
+            End Using
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
@@ -257,13 +261,13 @@ Partial Public Class PrintCableInterconnectionDatabase
             If Rtn = Windows.Forms.DialogResult.Yes Then
 
                 ' collega il programma al DB ....
-                Dim CE_SQL_Conn As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
+                Using CE_SQL_Conn As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
 
                 ' apre la connessione con il DB ....
                 CE_SQL_Conn.Open()
 
                 ' definisce l'oggetto per l'esecuzione delle QUERY ....
-                Dim CE_SQL_Command As SQLiteCommand = CE_SQL_Conn.CreateCommand
+                Using CE_SQL_Command As SQLiteCommand = CE_SQL_Conn.CreateCommand
 
                 ' cancelle singolo record sulla tabella con IDs ....
                 Dim sql_var As String = "DELETE FROM " + CE_TableName + " WHERE ID = @ID;"
@@ -277,6 +281,8 @@ Partial Public Class PrintCableInterconnectionDatabase
                 If Not IsNothing(CE_SQL_Conn) Then
                     CE_SQL_Conn.Close()
                 End If
+                End Using
+                End Using
 
                 ' cancella le linee selezionate sullo schermo dalla tabella solo per la visualizzazione ....
                 C1TrueDBGrid1.Delete(C1TrueDBGrid1.Row)
@@ -314,13 +320,13 @@ Partial Public Class PrintCableInterconnectionDatabase
 
 
                     ' collega il programma al DB ....
-                    Dim CE_SQL_Conn As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
+                    Using CE_SQL_Conn As New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
 
                     ' apre la connessione con il DB ....
                     CE_SQL_Conn.Open()
 
                     ' definisce l'oggetto per l'esecuzione delle QUERY ....
-                    Dim CE_SQL_Command As SQLiteCommand = CE_SQL_Conn.CreateCommand
+                    Using CE_SQL_Command As SQLiteCommand = CE_SQL_Conn.CreateCommand
 
                     ' cancelle singolo record sulla tabella con IDs ....
                     Dim sql_var As String = "DELETE FROM " + CE_TableName + " WHERE ID = @ID;"
@@ -339,6 +345,8 @@ Partial Public Class PrintCableInterconnectionDatabase
                     If Not IsNothing(CE_SQL_Conn) Then
                         CE_SQL_Conn.Close()
                     End If
+                    End Using
+                    End Using
 
                     ' cancella le linee selezionate sullo schermo dalla tabella solo per la visualizzazione ....
                     C1TrueDBGrid1.Delete(C1TrueDBGrid1.Row)
