@@ -10,7 +10,7 @@ Partial Public Class PrintInterconnectionDatabase
         Try
             ' Clipboard.SetText throws on empty text, so an empty combo ends in the error handler.
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
             Exit Sub
         Catch ex As Exception
             ' The message and stack trace replace whatever the clipboard held, including a query
@@ -67,12 +67,14 @@ Partial Public Class PrintInterconnectionDatabase
     End Sub
 
     Private Sub CreateDatabase_Click(sender As Object, e As EventArgs) Handles CreateDatabase.Click
+        Dim ConnessioneDatabase As SQLiteConnection = Nothing
+        Dim Dbc4 As SQLiteConnection = Nothing
+        Dim CableconnectionDatabase As SQLiteConnection = Nothing
         Try
             Application.DoEvents()
             Me.Cursor = Cursors.WaitCursor
 
             ' CREAZIONE DEL QUERY PER VISUALIZZARE I DATI SECONDO LA INDICAZIONE DEL UTENTE
-            Dim ConnessioneDatabase As SQLiteConnection
             ConnessioneDatabase = New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
             ConnessioneDatabase.Open()
 
@@ -141,7 +143,7 @@ Partial Public Class PrintInterconnectionDatabase
             End If
 
             ' CREAZIONE DEL VINCOLO DELLE FUNZIONI CONNESSE
-            Dim Dbc4 As New SQLiteConnection
+            Dbc4 = New SQLiteConnection
             Dbc4.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
             Dbc4.Open()
             ' Reads back the rebuilt table. The name-change test below needs all rows of one cable
@@ -176,14 +178,13 @@ Partial Public Class PrintInterconnectionDatabase
                         cablename = apl4.Tables("Tmp_Printing_1").Rows(EE_AAA).Item("CABLE_NAME").ToString
                         CABLEcount = 0
                         CavplusMemoryData.CEtype_CableConnection.Clear()
-                        Dim CableconnectionDatabase As New SQLiteConnection
+                        CableconnectionDatabase = New SQLiteConnection
                         CableconnectionDatabase.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
                         CableconnectionDatabase.Open()
-                        ' The name is matched with LIKE, so % and _ in a cable name act as
-                        ' wildcards and ASCII case is ignored. ORDER BY ID fixes the order that
+                        ' The name is matched exactly. ORDER BY ID fixes the order that
                         ' CABLEcount indexes into.
                         Dim CableQuery_Text As String = "SELECT * FROM " + "TABLE_INTERCONNECTION" + " 
-                                                   WHERE CABLE_NAME" + " LIKE @CableName
+                                                   WHERE CABLE_NAME" + " = @CableName
                                                    ORDER BY ID ASC;"
                         Dim CableData As New DataSet
                         Dim CableData_Adapter As SQLiteDataAdapter = New SQLiteDataAdapter(CableQuery_Text, CableconnectionDatabase)
@@ -341,6 +342,15 @@ Partial Public Class PrintInterconnectionDatabase
             Clipboard.SetText(ex.Message + vbCrLf + "Stack Trace: " + vbCrLf + ex.StackTrace)
             Exit Sub
         Finally
+            If IsNothing(CableconnectionDatabase) = False Then
+                CableconnectionDatabase.Dispose()
+            End If
+            If IsNothing(ConnessioneDatabase) = False Then
+                ConnessioneDatabase.Dispose()
+            End If
+            If IsNothing(Dbc4) = False Then
+                Dbc4.Dispose()
+            End If
             Me.Cursor = Cursors.Default
         End Try
     End Sub
