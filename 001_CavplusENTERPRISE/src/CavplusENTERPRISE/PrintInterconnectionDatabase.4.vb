@@ -19,11 +19,13 @@ Partial Public Class PrintInterconnectionDatabase
 
     Private Sub ExportDocumentPDF_Click(sender As Object, e As EventArgs) Handles ExportDocumentPDF.Click
 
+        Dim conn_pdf As SQLite.SQLiteConnection = Nothing
+
         Try
 
             Dim report As C1FlexReport = New C1FlexReport()
 
-            Dim conn_pdf As SQLite.SQLiteConnection = New SQLite.SQLiteConnection()
+            conn_pdf = New SQLite.SQLiteConnection()
             conn_pdf.ConnectionString = "Data Source=" & CE_FilePrinting & ";New=False; foreign keys=true;Version=3;"
             conn_pdf.Open()
             Dim sqlquery_pdf As String = "SELECT * FROM TABLE_INTERCONNECTION_DOCUMENT"
@@ -161,6 +163,7 @@ Partial Public Class PrintInterconnectionDatabase
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
+            If conn_pdf IsNot Nothing Then conn_pdf.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
@@ -396,6 +399,7 @@ Partial Public Class PrintInterconnectionDatabase
 
     Private Sub C1TrueDBGrid1_BeforeRowColChange(sender As Object, e As C1.Win.C1TrueDBGrid.CancelEventArgs) Handles C1TrueDBGrid1.BeforeRowColChange
         '
+        Dim CE_db As SQLiteConnection = Nothing
         Try
             '
             If C1TrueDBGrid1.EditActive = False Then
@@ -418,7 +422,7 @@ Partial Public Class PrintInterconnectionDatabase
                 '
                 CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
                 '
-                Dim CE_db As SQLiteConnection = New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
+                CE_db = New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
                 CE_db.Open()
                 '
                 Dim sqlite_cmd As SQLiteCommand = CE_db.CreateCommand()
@@ -452,6 +456,7 @@ Partial Public Class PrintInterconnectionDatabase
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             e.Cancel = True
         Finally
+            If Not IsNothing(CE_db) Then CE_db.Close()
             Me.Cursor = Cursors.Default
         End Try
         '
@@ -459,6 +464,7 @@ Partial Public Class PrintInterconnectionDatabase
 
     Private Sub C1TrueDBGrid1_BeforeUpdate(sender As Object, e As C1.Win.C1TrueDBGrid.CancelEventArgs) Handles C1TrueDBGrid1.BeforeUpdate
         '
+        Dim CE_db As SQLiteConnection = Nothing
         Try
             '
             If CE_VerifyNewRow = False Then
@@ -476,7 +482,7 @@ Partial Public Class PrintInterconnectionDatabase
             End If
             '
             'Il controllo 'e.cancel' non posso metterlo perche 'e gia messo.
-            Dim CE_db As SQLiteConnection = New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
+            CE_db = New SQLiteConnection(My.Settings.CavplusE_PrintDB_StrConn)
             CE_db.Open()
             '
             Dim sqlite_cmd As SQLiteCommand = CE_db.CreateCommand()
@@ -520,6 +526,7 @@ Partial Public Class PrintInterconnectionDatabase
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             e.Cancel = True
         Finally
+            If Not IsNothing(CE_db) Then CE_db.Close()
             Me.Cursor = Cursors.Default
         End Try
         '
