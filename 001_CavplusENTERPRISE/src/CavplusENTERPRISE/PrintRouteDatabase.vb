@@ -393,7 +393,7 @@ Public Class PrintRouteDatabase
                 gfx.DrawString(C1TrueDBGrid1.Columns.Item(riga).Caption.ToString, font_9, XBrushes.Black, position_X, position_Y, XStringFormats.Default)
                 ' Each column takes 1100 divided by (columns − 1) points, starting at x = 30. For
                 ' example, 12 columns give 100 points each, with the last one starting at 1130.
-                position_X = position_X + (1100 / (C1TrueDBGrid1.Columns.Count - 1))
+                position_X = position_X + (1100 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
             Next
             position_Y = position_Y + 10
             Dim myBrush As XSolidBrush = XBrushes.Black
@@ -408,7 +408,7 @@ Public Class PrintRouteDatabase
                         ' end of each pass moves that row, so the grid must stay bound to
                         ' BindingSource1.
                         gfx.DrawString(C1TrueDBGrid1.Columns.Item(idx_col).Value.ToString, font_8, myBrush, position_X, position_Y, XStringFormats.Default)
-                        position_X = position_X + (1100 / (C1TrueDBGrid1.Columns.Count - 1))
+                        position_X = position_X + (1100 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                     Next
                     ' The brush is chosen after a row is drawn and applies to the next row. Row 0
                     ' is black, row 1 magenta, row 2 black, and so on.
@@ -437,7 +437,7 @@ Public Class PrintRouteDatabase
                         position_Y = 80
                         For riga As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                             gfx.DrawString(C1TrueDBGrid1.Columns.Item(riga).Caption.ToString, font_9, XBrushes.Black, position_X, position_Y, XStringFormats.Default)
-                            position_X = position_X + (1100 / (C1TrueDBGrid1.Columns.Count - 1))
+                            position_X = position_X + (1100 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                         Next
                         position_Y = position_Y + 10
 
@@ -460,7 +460,7 @@ Public Class PrintRouteDatabase
     Private Sub QueryComboBox_Click(sender As Object, e As EventArgs) Handles QueryComboBox.Click
         Try
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
             MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -793,6 +793,7 @@ Public Class PrintRouteDatabase
                 _flexReport.DataSource.Recordset = _CE_SelectDataset.Tables("Tmp_PRINT_DOCUMENT")
             Else
                 MsgBox("Printing Database is Empty " & vbCrLf & "(Table of route data) ... ", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Cavplus Info")
+                sqliteFix_Connection.Close()
                 Exit Sub
             End If
             sqliteFix_Connection.Close()
@@ -814,6 +815,7 @@ Public Class PrintRouteDatabase
 
             Else
                 MsgBox("Printing Database is Empty " & vbCrLf & "(Table of route Heading data) ... ", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Cavplus Info")
+                sqliteFix_Connection.Close()
                 Exit Sub
             End If
             sqliteFix_Connection.Close()
@@ -854,6 +856,7 @@ Public Class PrintRouteDatabase
 
             Else
                 MsgBox("Printing Database is Empty " & vbCrLf & "(Table of route Heading data) ... ", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Cavplus Info")
+                sqliteFix_Connection.Close()
                 Exit Sub
             End If
             sqliteFix_Connection.Close()
@@ -875,6 +878,7 @@ Public Class PrintRouteDatabase
 
             Else
                 MsgBox("Printing Database is Empty " & vbCrLf & "(Reference drawings data) ... ", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Cavplus Info")
+                sqliteFix_Connection.Close()
                 Exit Sub
             End If
             sqliteFix_Connection.Close()
@@ -1059,11 +1063,11 @@ Public Class PrintRouteDatabase
     ''' on each call.
     ''' </summary>
     Public Sub Load_DataBASE(ByVal CE_Sub_QRYString As String, ByVal CE_Sub_TableName As String)
+        Dim sqliteFix_Connection As New SQLiteConnection
         Try
             Me.CE_LastQuery = CE_Sub_QRYString
             QueryComboBox.Text = Me.CE_LastQuery.ToString
 
-            Dim sqliteFix_Connection As New SQLiteConnection
             sqliteFix_Connection.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
             sqliteFix_Connection.Open()
             Dim SQLString As String = CE_Sub_QRYString
@@ -1084,6 +1088,7 @@ Public Class PrintRouteDatabase
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
+            sqliteFix_Connection.Close()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
@@ -1295,8 +1300,8 @@ Public Class PrintRouteDatabase
     ''' the query fails. The query must return an ID_TIMESTAMP column.
     ''' </summary>
     Public Function CheckTimeStamp(ByVal CE_Sub_QRYString As String) As Object
+        Dim sqliteFix_Connection As New SQLiteConnection
         Try
-            Dim sqliteFix_Connection As New SQLiteConnection
 
             sqliteFix_Connection.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
             sqliteFix_Connection.Open()
@@ -1317,6 +1322,8 @@ Public Class PrintRouteDatabase
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             Return Nothing
         Finally
+            sqliteFix_Connection.Close()
+            sqliteFix_Connection.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Function
