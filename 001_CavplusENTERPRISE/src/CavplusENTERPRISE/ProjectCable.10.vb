@@ -153,7 +153,7 @@ Partial Public Class ProjectCable
                 If SizeValSystem.Text = "DC" Then
                     SizeValPowerFactor.Text = "1"
                 Else
-                    SizeValPowerFactor.Text = "8"
+                    SizeValPowerFactor.Text = (0.8).ToString()
                 End If
             Else
                 ' With no system chosen nothing is written, even after the user has agreed to
@@ -298,7 +298,7 @@ Partial Public Class ProjectCable
 
                 ElseIf SizeValPowerType.Text = "Apparent Power" Then ' [Apparent Power] ' [Potenza apparente]
                     '[Apparent Power] ' [Potenza apparente] VA ...
-                    SizeValAmpacity.Text = Convert.ToInt32(((Double.Parse(SizeValPower.Text) * 1000) / (Double.Parse(SizeValVoltage.Text) * Double.Parse(SizeValEfficiency.Text))))
+                    SizeValAmpacity.Text = Convert.ToInt32(((Double.Parse(SizeValPower.Text) * 1000) / (Math.Sqrt(3) * Double.Parse(SizeValVoltage.Text) * Double.Parse(SizeValEfficiency.Text))))
 
                 End If
 
@@ -310,12 +310,12 @@ Partial Public Class ProjectCable
 
                 If SizeValPowerType.Text = "Active Power" Then ' [Active Power] '[Potenza attiva]
                     ' [Active Power] ' [Potenza attiva] W ...
-                    SizeValAmpacity.Text = Convert.ToInt32(((Double.Parse(SizeValPower.Text) * 1000) / (Math.Sqrt(2) * Double.Parse(SizeValVoltage.Text) * Double.Parse(SizeValPowerFactor.Text) * Double.Parse(SizeValEfficiency.Text))))
+                    SizeValAmpacity.Text = Convert.ToInt32(((Double.Parse(SizeValPower.Text) * 1000) / (Double.Parse(SizeValVoltage.Text) * Double.Parse(SizeValPowerFactor.Text) * Double.Parse(SizeValEfficiency.Text))))
 
                 ElseIf SizeValPowerType.Text = "Reactive Power" Then ' [Reactive Power] ' [Potenza reattiva]
-                    ' For 1P+N+PE the divisor is √2 × Voltage × PowerFactor × Efficiency. For
-                    ' example, 10, 230, 1 and 1 give 10000 / 325.3 = 30.74, stored as 31.
-                    SizeValAmpacity.Text = Convert.ToInt32(((Double.Parse(SizeValPower.Text) * 1000) / (Math.Sqrt(2) * Double.Parse(SizeValVoltage.Text) * Double.Parse(SizeValPowerFactor.Text) * Double.Parse(SizeValEfficiency.Text))))
+                    ' For 1P+N+PE the divisor is Voltage × PowerFactor × Efficiency. For
+                    ' example, 10, 230, 1 and 1 give 10000 / 230 = 43.48, stored as 43.
+                    SizeValAmpacity.Text = Convert.ToInt32(((Double.Parse(SizeValPower.Text) * 1000) / (Double.Parse(SizeValVoltage.Text) * Double.Parse(SizeValPowerFactor.Text) * Double.Parse(SizeValEfficiency.Text))))
 
                 ElseIf SizeValPowerType.Text = "Apparent Power" Then ' [Apparent Power] ' [Potenza apparente]
                     '[Apparent Power] ' [Potenza apparente] VA ...
