@@ -446,6 +446,7 @@ Partial Public Class ProjectCable
     End Sub
 
     Private Sub SizeBtnK2B_Click(sender As Object, e As EventArgs) Handles SizeBtnK2B.Click
+        Dim tmpConnection As New SQLiteConnection
         Try
             If String.IsNullOrEmpty(SizeValTemperatureGround.Text) = True Then
                 MsgBox("Temperature Ground value not correct ...", 64 + 0, "Cavplus Enterprise info ...")
@@ -453,7 +454,6 @@ Partial Public Class ProjectCable
             End If
 
 
-            Dim tmpConnection As New SQLiteConnection
             tmpConnection.ConnectionString = "Data Source=" + My.Application.Info.DirectoryPath + "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
             tmpConnection.Open()
 
@@ -495,6 +495,7 @@ Partial Public Class ProjectCable
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
+            tmpConnection.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
