@@ -145,7 +145,7 @@ Partial Public Class ProjectCable
                         cable_length_preliminary = C1TrueDBGrid1.Columns("CABLE_LENGTH_PRELIMINARY").Value
 
                         Dim ConnString As String = "Data Source=" & My.Application.Info.DirectoryPath & "\CE.Sizing.db;New=False;foreign keys=true;Version=3;"
-                        Dim SQLConnSizDB As New SQLite.SQLiteConnection
+                        Using SQLConnSizDB As New SQLite.SQLiteConnection
                         SQLConnSizDB.ConnectionString = ConnString
                         SQLConnSizDB.Open()
 
@@ -237,18 +237,19 @@ Partial Public Class ProjectCable
 
                         SQLConnSizDB.Close()
                         SQLConnSizDB.Dispose()
+                        End Using
 
                         ' Worked example: k = 1.73, R = 0.5, X = 0.1, cos 0.8, sin 0.6, I = 100, L
-                        ' = 200, one cable per phase gives (1.73*0.4 + 0.06)*100*200/1000/1 =
-                        ' 15.04. As the parentheses are written, k multiplies only the R*cos term.
+                        ' = 200, one cable per phase gives 1.73*(0.4 + 0.06)*100*200/1000/1 =
+                        ' 15.916. k multiplies both the R*cos and the X*sin terms.
                         ' A zero cables-per-phase value is not checked before this division.
-                        SizeValDVpercCable.Value = (num_conductor_x * (core_factor_r * power_factor_cos) +
+                        SizeValDVpercCable.Value = num_conductor_x * ((core_factor_r * power_factor_cos) +
                         (core_factor_x * power_factor_sin)) *
                         CDbl(SizeValAmpacity.Value) * cable_length_preliminary / 1000 /
                         CDbl(SizeValCableProposedCableForPhase.Value)
 
                         ' Converts the drop to a percentage of the system voltage, e.g.
-                        ' 15.04*100/400 = 3.76. SizeValVoltage is not among the fields checked for
+                        ' 15.916*100/400 = 3.979. SizeValVoltage is not among the fields checked for
                         ' emptiness above.
                         SizeValDVpercCable.Value = (SizeValDVpercCable.Value * 100) /
                         SizeValVoltage.Value
@@ -328,8 +329,14 @@ Partial Public Class ProjectCable
 
             If SizeChkLinkCableSizing.Checked = False Then
 
-                MsgBox("You cannot enabled selection cable for calc. DV % Line if 'Link Cable Sizing' is unchecked ...",
-                       MsgBoxStyle.Information, "Cavplus Enterprise info ...")
+                If SizeChkSelectCableListDVpercLine.Checked = True Then
+
+                    MsgBox("You cannot enabled selection cable for calc. DV % Line if 'Link Cable Sizing' is unchecked ...",
+                           MsgBoxStyle.Information, "Cavplus Enterprise info ...")
+
+                    SizeChkSelectCableListDVpercLine.Checked = False
+
+                End If
 
                 Exit Sub
 
@@ -348,6 +355,15 @@ Partial Public Class ProjectCable
                 SizeChkLinkCableSizing.Enabled = True
                 SizeValLinkedCable.Enabled = True
                 SizeValSizingRevisionDate.Enabled = True
+
+                InputGroupHeader1.Collapsible = True
+                InputGroupHeader2.Collapsible = True
+                InputGroupHeader3.Collapsible = True
+                InputGroupHeader6.Collapsible = True
+                InputGroupHeader8.Collapsible = True
+                InputGroupHeader9.Collapsible = True
+                InputGroupHeader10.Collapsible = True
+                InputGroupHeader11.Collapsible = True
 
                 InputGroupHeader1.Collapsed = False
                 InputGroupHeader2.Collapsed = False
@@ -430,9 +446,9 @@ Partial Public Class ProjectCable
 
                 If Not String.IsNullOrEmpty(SizeValCableListDVpercLine.Text) Then
 
-                    ' The duplicate test is a substring search, so a name contained in an already
-                    ' listed name (C1 inside C10;) is reported as already inserted.
-                    If SizeValCableListDVpercLine.Text.IndexOf(My.Settings.PRJ_CurrentCable.ToString) <> -1 Then
+                    ' The duplicate test matches whole names between ";" separators, so C1 is not
+                    ' found inside C10;.
+                    If (";" & SizeValCableListDVpercLine.Text).IndexOf(";" & My.Settings.PRJ_CurrentCable.ToString & ";") <> -1 Then
 
                         MsgBox("Cable already inserted in the current list ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
                         Exit Sub
