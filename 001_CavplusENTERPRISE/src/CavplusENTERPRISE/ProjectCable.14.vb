@@ -7,17 +7,17 @@ Partial Public Class ProjectCable
 #Region " Cable Size "
     ''' <summary>
     ''' Checks the short-circuit thermal withstand of the proposed section and writes Verified or
-    ''' NOT verified. It reads the Ampacity value as entered, not the CC Max value.
+    ''' NOT verified. It reads the CC Max value scaled by 1000 as the fault current.
     ''' </summary>
     Private Sub SizeBtnI2TK2S2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SizeBtnI2TK2S2.Click
         Try
             ' Count = 0 means BindingSource1 holds no record, and the handler then does nothing.
             If BindingSource1.Count - 1 = -1 Then Return
             ' Check correct variables value
-            If String.IsNullOrEmpty(SizeValAmpacity.Text) Then
+            If String.IsNullOrEmpty(SizeValAmpacityCCMax.Text) Then
                 ' Each empty input stops the handler with its own message before any calculation
                 ' or database access.
-                MsgBox("Ampacity value not correct ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
+                MsgBox("Ampacity CC Max value not correct ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
                 ' *********************************************************************************************************************************************************************************
                 Return
             ElseIf String.IsNullOrEmpty(SizeValTimeBreaker.Text) Then
@@ -42,10 +42,10 @@ Partial Public Class ProjectCable
                     tmpK = 143
                 End If
 
-                ' The test is I²t < k²S². Example: 5000 and 0.1 s give 5000² × 0.1 = 2,500,000.
+                ' The test is I²t < k²S². Example: CC Max 5 (5000) and 0.1 s give 5000² × 0.1 = 2,500,000.
                 ' PVC with section 16 gives 115² × 16² = 13225 × 256 = 3,385,600, so the result is
                 ' Verified. Equality counts as NOT verified, because the test is strict.
-                If SizeValAmpacity.Value * SizeValAmpacity.Value * SizeValTimeBreaker.Value < (tmpK * tmpK * SizeValCableProposedSection.Value * SizeValCableProposedSection.Value) Then
+                If (SizeValAmpacityCCMax.Value * 1000) * (SizeValAmpacityCCMax.Value * 1000) * SizeValTimeBreaker.Value < (tmpK * tmpK * SizeValCableProposedSection.Value * SizeValCableProposedSection.Value) Then
                     SizeValI2TK2S2.Text = "Verified"
                 Else
                     SizeValI2TK2S2.Text = "NOT verified"
@@ -550,11 +550,11 @@ Partial Public Class ProjectCable
                         SizeValNProposedSection.Text = mydata.Tables("TmpSizingDB").Rows(0).Item("SECTION").ToString
                         SizeValNProposedAmpacity.Text = mydata.Tables("TmpSizingDB").Rows(0).Item("AMPACITY").ToString
                         SizeValNProposedTable.Text = mydata.Tables("TmpSizingDB").Rows(0).Item("TABLE").ToString
-                        ' Rounds NAmp × CF / AMPACITY. The row has already passed AMPACITY > NAmp
-                        ' × CF, so the ratio is below 1 and the result is 0 or 1. Math.Round
-                        ' rounds half to even, so exactly 0.5 gives 0. Example: NAmp 100, CF 0.8
+                        ' Rounds NAmp × CF / AMPACITY up. The row has already passed AMPACITY > NAmp
+                        ' × CF, so the ratio is below 1 and any positive ratio gives 1.
+                        ' Example: NAmp 100, CF 0.8
                         ' and AMPACITY 120 give 0.667, shown as 1.
-                        SizeValNProposedCablePhase.Text = Math.Round(Convert.ToDouble((SizeValNAmpacity.Value / mydata.Tables("TmpSizingDB").Rows(0).Item("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
+                        SizeValNProposedCablePhase.Text = Math.Ceiling(Convert.ToDouble((SizeValNAmpacity.Value / mydata.Tables("TmpSizingDB").Rows(0).Item("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
                     Else
                         MsgBox("Proposed Ampacity not verify with current parameter ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
                         ' *********************************************************************************************************************************************************************************
