@@ -54,6 +54,7 @@ Partial Public Class ProjectCable
             Dim _ConnSizingDb As SQLiteConnection
             _ConnSizingDb = New SQLiteConnection
             _ConnSizingDb.ConnectionString = "Data Source=" & My.Application.Info.DirectoryPath & "\" & "CE.Sizing.db" & ";" & "New=False;foreign keys=true;Version=3;"
+            Try
             _ConnSizingDb.Open()
             Dim sSQL As String = Nothing
             Dim NRws As Integer
@@ -107,9 +108,9 @@ Partial Public Class ProjectCable
                     SizeValPENProposedAmpacity.Text = DataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY").ToString
                     SizeValPENProposedTable.Text = DataSet.Tables("TmpSizingDB").Rows(0)("TABLE").ToString
                     ' Number of parallel cables is the PEN ampacity divided by the row ampacity,
-                    ' times the factor. For example, 100 / 125 × 0.8 = 0.64, which rounds to 1.
-                    ' Math.Round rounds a .5 to the even neighbour, so 2.5 gives 2.
-                    SizeValPENProposedCablePhase.Text = Math.Round((Convert.ToDouble((SizeValPENAmpacity.Value / DataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value)))
+                    ' times the factor. For example, 100 / 125 × 0.8 = 0.64, which rounds up to 1.
+                    ' Math.Ceiling rounds any fraction up, so 2.5 gives 3.
+                    SizeValPENProposedCablePhase.Text = Math.Ceiling((Convert.ToDouble((SizeValPENAmpacity.Value / DataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value)))
                 Else
                     MsgBox("Proposed Ampacity not verify with current parameter ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
                 End If
@@ -118,8 +119,10 @@ Partial Public Class ProjectCable
                 MsgBox("Section not  available ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
             End If
 
+            Finally
             _ConnSizingDb.Close()
             _ConnSizingDb.Dispose()
+            End Try
 
 
         Catch ex As Exception
@@ -141,6 +144,7 @@ Partial Public Class ProjectCable
             If MessageBox.Show("Do you want to delete the current record ?", "Cavplus Enterprise info ...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = vbYes Then
 
                 Dim _connTmpPrj As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+                Try
                 _connTmpPrj.Open()
 
                 Dim sqlc As SQLiteCommand
@@ -154,7 +158,9 @@ Partial Public Class ProjectCable
                 sqlc.Parameters.AddWithValue("@CABLE_NAME", SizeValLinkedCable.Text.ToString)
                 sqlc.ExecuteNonQuery()
 
+                Finally
                 If Not (IsNothing(_connTmpPrj)) Then _connTmpPrj.Close()
+                End Try
 
                 ' The form is reset only after the delete has succeeded.
                 SizeBtnNewCalculation_Click(sender, e)
