@@ -36,9 +36,11 @@ Partial Public Class ProjectCable
             SQLQuery1x = "SELECT * FROM TABLE_CABLE WHERE PROJECT_FRAMEWORK LIKE '" & Replace(My.Settings.CavplusE_PrjDB_Framework, "'", "''") & "'; "
             CE_TableName = "TABLE_CABLE"
             Load_DataBASE(SQLQuery1x, CE_TableName)
+#If DEBUG Then
             Clipboard.Clear()
-            ' This replaces whatever the user had on the clipboard with the query text.
+            ' In debug builds this replaces whatever the user had on the clipboard with the query text.
             Clipboard.SetText(SQLQuery1x)
+#End If
             ' Load runs once per form instance, so each label gets exactly one "Text" binding. A
             ' second binding to the same property would throw.
             Rec_ID.DataBindings.Add("Text", BindingSource1, "ID")
