@@ -120,17 +120,19 @@ Partial Public Class ProjectCable
     ''' lookup fails. Callers have to tell these three results apart.
     ''' </summary>
     Public Function Cable_Exist(ByVal Cable As String)
+        Dim SQLconnection1 As New SQLiteConnection
+        Dim Dadapter As SQLiteDataAdapter = Nothing
+        Dim Dcomm As SQLiteCommandBuilder = Nothing
         Try
-            Dim SQLconnection1 As New SQLiteConnection
             SQLconnection1.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SQLconnection1.Open()
             ' With LIKE, % and _ in the name act as wildcards, and SQLite compares ASCII letters
             ' case-insensitively by default. A Nothing name is bound as an empty string.
             Dim Sql As String = "SELECT * FROM TABLE_CABLE WHERE CABLE_NAME LIKE @Cable;"
             Dim dset As New DataSet
-            Dim Dadapter As New SQLiteDataAdapter(Sql, SQLconnection1)
+            Dadapter = New SQLiteDataAdapter(Sql, SQLconnection1)
             Dadapter.SelectCommand.Parameters.AddWithValue("@Cable", If(Cable, ""))
-            Dim Dcomm As New SQLiteCommandBuilder(Dadapter)
+            Dcomm = New SQLiteCommandBuilder(Dadapter)
             Dadapter.Fill(dset, "Tmp_CheckCableExist")
             ' This test means at least one row came back; with several matches only the first is
             ' used.
@@ -145,6 +147,9 @@ Partial Public Class ProjectCable
             Clipboard.SetText(ex.Message & vbNewLine & "Stack Trace: " & vbNewLine & ex.StackTrace)
             Return -1
         Finally
+            If Dcomm IsNot Nothing Then Dcomm.Dispose()
+            If Dadapter IsNot Nothing Then Dadapter.Dispose()
+            SQLconnection1.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Function
@@ -439,13 +444,14 @@ Partial Public Class ProjectCable
             Clipboard.SetText(ex.Message & vbNewLine & "Stack Trace: " & vbNewLine & ex.StackTrace)
             Exit Try
         Finally
+            FileClose(1)
             Me.Cursor = Cursors.Default
         End Try
     End Sub
     Private Sub QueryComboBox_Click(sender As Object, e As EventArgs) Handles QueryComboBox.Click
         Try
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
