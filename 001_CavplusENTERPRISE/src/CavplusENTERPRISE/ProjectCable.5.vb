@@ -447,6 +447,7 @@ Partial Public Class ProjectCable
     End Sub
 
     Public Sub Load_DataBASE(ByVal CE_Sub_QRYString As String, ByVal CE_Sub_TableName As String) ' Load DB Form Elements from table
+        Dim CE_myConnection As New SQLiteConnection
         Try
 
             ' The query is recorded before it runs, so Last Query and QueryComboBox hold it even
@@ -455,7 +456,6 @@ Partial Public Class ProjectCable
             QueryComboBox.Text = CE_LastQuery.ToString
 
             Dim CE_myConnString As String = My.Settings.CavplusE_PrjDB_StrConn
-            Dim CE_myConnection As New SQLiteConnection
             CE_myConnection.ConnectionString = CE_myConnString
             CE_myConnection.Open()
 
@@ -483,6 +483,7 @@ Partial Public Class ProjectCable
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
+            CE_myConnection.Close()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
