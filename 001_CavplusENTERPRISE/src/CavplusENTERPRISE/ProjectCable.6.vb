@@ -97,11 +97,12 @@ Partial Public Class ProjectCable
                 ' section and type filter buttons and the PRJ_CurrentCableCode settings from
                 ' SYSTEM_CABLE.
                 Dim RData As Tuple(Of String, String) = Me.INFO_SystemCableCode(C1TrueDBGrid1.Columns("CABLE_CODE").Value.ToString)
+                If RData IsNot Nothing Then
                 WireCodeButton.Text = RData.Item1.ToString
                 CableCodeLabel.Text = RData.Item2.ToString
 
                 Dim WireDescriptionFromSystemWireCode = Me.INFO_SystemWireCode(RData.Item1)
-                CableCodeLabel.Text = CableCodeLabel.Text & " - " & "[" & WireDescriptionFromSystemWireCode.ToString & "]"
+                CableCodeLabel.Text = CableCodeLabel.Text & " - " & "[" & Convert.ToString(WireDescriptionFromSystemWireCode) & "]"
 
                 WireNumberLabel.Text = Me.INFO_SystemWireCode_WireNumber(RData.Item1)
 
@@ -122,6 +123,7 @@ Partial Public Class ProjectCable
                     ProjectConnection.Load_DataBASE_Linked(Str_Query, Str_Table_DB)
 
                     ProjectConnection.Aggiorna_Dati_Griglia()
+                End If
                 End If
             End If
 
@@ -158,7 +160,7 @@ Partial Public Class ProjectCable
             Dim Value_RouteLenght As Double = 0
             Dim Value_CableTotalLength As Double = 0
 
-            Dim SQLite_DBConnection = New SQLite.SQLiteConnection()
+            Using SQLite_DBConnection = New SQLite.SQLiteConnection()
             SQLite_DBConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SQLite_DBConnection.Open()
             ' HAVING keeps only the group for the requested cable, so only routes named in this
@@ -189,6 +191,7 @@ Partial Public Class ProjectCable
             Else
                 Return "0"
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -206,7 +209,7 @@ Partial Public Class ProjectCable
     ''' </summary>
     Private Function INFO_SystemCableCode(ByVal SystemCableCode As String) As Tuple(Of String, String)
         Try
-            Dim SQLite_DBConnection = New SQLite.SQLiteConnection()
+            Using SQLite_DBConnection = New SQLite.SQLiteConnection()
             SQLite_DBConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SQLite_DBConnection.Open()
             Dim Str_Query = "SELECT * FROM SYSTEM_CABLE WHERE CABLE_CODE LIKE @SystemCableCode;"
@@ -243,6 +246,7 @@ Partial Public Class ProjectCable
             Else
                 Return Nothing
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -259,7 +263,7 @@ Partial Public Class ProjectCable
     ''' </summary>
     Private Function INFO_CableNumberInterconnection(ByVal CurrentCable As String)
         Try
-            Dim SQLite_DBConnection = New SQLite.SQLiteConnection()
+            Using SQLite_DBConnection = New SQLite.SQLiteConnection()
             SQLite_DBConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SQLite_DBConnection.Open()
             Dim Str_Query = "SELECT * FROM TABLE_INTERCONNECTION WHERE CABLE_NAME LIKE @CurrentCable ORDER BY ID; "
@@ -273,6 +277,7 @@ Partial Public Class ProjectCable
             Else
                 Return Nothing
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -289,7 +294,7 @@ Partial Public Class ProjectCable
     ''' </summary>
     Private Function INFO_SystemWireCode(ByVal SystemWireCode As String)
         Try
-            Dim SQLite_DBConnection = New SQLite.SQLiteConnection()
+            Using SQLite_DBConnection = New SQLite.SQLiteConnection()
             SQLite_DBConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SQLite_DBConnection.Open()
             Dim Str_Query = "SELECT * FROM SYSTEM_WIRE WHERE WIRE_CODE LIKE @SystemWireCode;"
@@ -305,6 +310,7 @@ Partial Public Class ProjectCable
             Else
                 Return Nothing
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -321,7 +327,7 @@ Partial Public Class ProjectCable
     ''' </summary>
     Private Function INFO_SystemWireCode_WireNumber(ByVal SystemWireCode As String)
         Try
-            Dim SQLite_DBConnection = New SQLite.SQLiteConnection()
+            Using SQLite_DBConnection = New SQLite.SQLiteConnection()
             SQLite_DBConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SQLite_DBConnection.Open()
             Dim Str_Query = "SELECT * FROM SYSTEM_WIRE_CONNECTION WHERE WIRE_CODE LIKE @SystemWireCode;"
@@ -335,6 +341,7 @@ Partial Public Class ProjectCable
             Else
                 Return Nothing
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -368,7 +375,7 @@ Partial Public Class ProjectCable
         Try
             ' No is the default button, so pressing Enter by accident keeps the record.
             If MessageBox.Show("Do you want to delete the current record (including all related table data) ?", "Cavplus Enterprise info ...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                Dim SqlConnection_Temp As New SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+                Using SqlConnection_Temp As New SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                 SqlConnection_Temp.Open()
 
                 Dim objCmd As SQLite.SQLiteCommand = SqlConnection_Temp.CreateCommand
@@ -408,6 +415,7 @@ Partial Public Class ProjectCable
                 If Not IsNothing(SqlConnection_Temp) = True Then
                     SqlConnection_Temp.Close()
                 End If
+                End Using
 
                 ' The grid row is removed only after every database delete has run.
                 Me.C1TrueDBGrid1.Delete(Me.C1TrueDBGrid1.Row)
