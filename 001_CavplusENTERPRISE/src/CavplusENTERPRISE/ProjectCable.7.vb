@@ -463,13 +463,15 @@ Partial Public Class ProjectCable
         End Try
     End Sub
 
+    Private Shared ReadOnly CellTipFont As New Font("Calibri", 8, FontStyle.Bold)
+
     Private Sub C1TrueDBGrid1_FetchCellTips(sender As Object, e As C1.Win.C1TrueDBGrid.FetchCellTipsEventArgs) Handles C1TrueDBGrid1.FetchCellTips
         Try
             ' Tip colours and font are set on each fetch because the event supplies the style with
             ' the tip.
             e.TipStyle.BackColor = Color.Orange
             e.TipStyle.ForeColor = Color.Black
-            e.TipStyle.Font = New Font("Calibri", 8, FontStyle.Bold)
+            e.TipStyle.Font = CellTipFont
             ' The tip is the same for every cell. It is built from the current-cable-code
             ' settings, not from the cell under the pointer.
             e.CellTip = My.MySettings.Default.PRJ_CurrentCableCode & " [Section: " & My.MySettings.Default.PRJ_CurrentCableCodeSection & "] - [Type: " & My.MySettings.Default.PRJ_CurrentCableCodeType & "] - [Diam.: " & My.MySettings.Default.PRJ_CurrentCableCodeDiameter & "]"
