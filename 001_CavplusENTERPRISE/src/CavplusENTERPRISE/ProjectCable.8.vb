@@ -101,9 +101,9 @@ Partial Public Class ProjectCable
     ''' With no match, every field is blanked.
     ''' </summary>
     Private Sub SizingLoadData(Cable As String)
+        Dim SizingConnection As New SQLiteConnection
         Try
 
-            Dim SizingConnection As New SQLiteConnection
             SizingConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SizingConnection.Open()
             ' The name is bound as a parameter, so quotes in it are harmless. Because LIKE is
@@ -293,6 +293,7 @@ Partial Public Class ProjectCable
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
+            SizingConnection.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Sub
@@ -303,9 +304,9 @@ Partial Public Class ProjectCable
     ''' separately, which is why the return type is Object.
     ''' </summary>
     Public Function SizingCableExist(Cable As String) As Object
+        Dim SizingConnection As New SQLiteConnection
         Try
 
-            Dim SizingConnection As New SQLiteConnection
             SizingConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SizingConnection.Open()
             ' The same LIKE matching as SizingLoadData applies, so a name containing % or _ can
@@ -331,6 +332,7 @@ Partial Public Class ProjectCable
             ' exists.
             Return -1
         Finally
+            SizingConnection.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Function
