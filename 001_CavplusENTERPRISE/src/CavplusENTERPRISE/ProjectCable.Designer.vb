@@ -2455,7 +2455,7 @@ Partial Class ProjectCable
         Me.SizeValPEProposedCablePhase.Break = C1.Win.C1InputPanel.BreakType.None
         Me.SizeValPEProposedCablePhase.DecimalPlaces = 2
         Me.SizeValPEProposedCablePhase.Format = "n"
-        Me.SizeValPEProposedCablePhase.Maximum = New Decimal(New Integer() {1, 0, 0, -2147483648})
+        Me.SizeValPEProposedCablePhase.Maximum = Decimal.MaxValue
         Me.SizeValPEProposedCablePhase.Minimum = New Decimal(New Integer() {1, 0, 0, -2147483648})
         Me.SizeValPEProposedCablePhase.Name = "SizeValPEProposedCablePhase"
         Me.SizeValPEProposedCablePhase.Width = 150
@@ -2596,7 +2596,7 @@ Partial Class ProjectCable
         Me.SizeValNProposedCablePhase.Break = C1.Win.C1InputPanel.BreakType.None
         Me.SizeValNProposedCablePhase.DecimalPlaces = 2
         Me.SizeValNProposedCablePhase.Format = "n"
-        Me.SizeValNProposedCablePhase.Maximum = New Decimal(New Integer() {1, 0, 0, -2147483648})
+        Me.SizeValNProposedCablePhase.Maximum = Decimal.MaxValue
         Me.SizeValNProposedCablePhase.Minimum = New Decimal(New Integer() {1, 0, 0, -2147483648})
         Me.SizeValNProposedCablePhase.Name = "SizeValNProposedCablePhase"
         Me.SizeValNProposedCablePhase.Width = 150
@@ -2737,7 +2737,7 @@ Partial Class ProjectCable
         Me.SizeValPENProposedCablePhase.Break = C1.Win.C1InputPanel.BreakType.None
         Me.SizeValPENProposedCablePhase.DecimalPlaces = 2
         Me.SizeValPENProposedCablePhase.Format = "n"
-        Me.SizeValPENProposedCablePhase.Maximum = New Decimal(New Integer() {1, 0, 0, -2147483648})
+        Me.SizeValPENProposedCablePhase.Maximum = Decimal.MaxValue
         Me.SizeValPENProposedCablePhase.Minimum = New Decimal(New Integer() {1, 0, 0, -2147483648})
         Me.SizeValPENProposedCablePhase.Name = "SizeValPENProposedCablePhase"
         Me.SizeValPENProposedCablePhase.Width = 150
