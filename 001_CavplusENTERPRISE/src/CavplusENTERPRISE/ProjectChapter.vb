@@ -406,7 +406,7 @@ Public Class ProjectChapter
             Dim Yint As Integer = 80
             For i As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                 CE_PdfGrafic.DrawString(C1TrueDBGrid1.Columns(i).Caption.ToString, PdfText07B, PdfSharp.Drawing.XBrushes.Black, Xint1, Yint, PdfSharp.Drawing.XStringFormats.Default)
-                Xint1 = CInt(Xint1 + 700 / (C1TrueDBGrid1.Columns.Count - 1))
+                Xint1 = CInt(Xint1 + 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
             Next
             Yint += 10
             '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -420,7 +420,7 @@ Public Class ProjectChapter
                     Xint1 = 30
                     For K As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                         CE_PdfGrafic.DrawString(C1TrueDBGrid1.Columns(K).Value.ToString, PdfText07, PdfXBrush, Xint1, Yint, PdfSharp.Drawing.XStringFormats.Default)
-                        Xint1 = CInt(Xint1 + 700 / (C1TrueDBGrid1.Columns.Count - 1))
+                        Xint1 = CInt(Xint1 + 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                     Next
 
                     If i Mod 2 = 0 Then
@@ -455,7 +455,7 @@ Public Class ProjectChapter
 
                         For C As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                             CE_PdfGrafic.DrawString(C1TrueDBGrid1.Columns(C).Caption.ToString, PdfText07B, PdfSharp.Drawing.XBrushes.Black, Xint1, Yint, PdfSharp.Drawing.XStringFormats.Default)
-                            Xint1 = CInt(Xint1 + 700 / (C1TrueDBGrid1.Columns.Count - 1))
+                            Xint1 = CInt(Xint1 + 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                         Next
 
                         Yint += 10
@@ -485,7 +485,7 @@ Public Class ProjectChapter
         Try
 
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
@@ -694,7 +694,7 @@ Public Class ProjectChapter
             End If
 
             For Each objListaAree As Object In ListBox1.Items
-                Dim stringToSave As String = CType(objListaAree, [String])
+                Dim stringToSave As String = Convert.ToString(objListaAree)
                 File.AppendAllLines(GE_TemporaryFilePathText, New String() {stringToSave})
             Next
 
@@ -775,7 +775,7 @@ Public Class ProjectChapter
             End If
 
             For Each objListaAree As Object In ListBox2.Items
-                Dim stringToSave As String = CType(objListaAree, [String])
+                Dim stringToSave As String = Convert.ToString(objListaAree)
                 File.AppendAllLines(GE_TemporaryFilePathText, New String() {stringToSave})
             Next
 
@@ -798,10 +798,9 @@ Public Class ProjectChapter
     Sub Load_DataBASE(ByVal CE_Sub_QRYString As String, ByVal CE_Sub_TableName As String)
         Try
 
-            CE_LastQuery = CE_Sub_QRYString
-            QueryComboBox.Text = CE_LastQuery.ToString
+            QueryComboBox.Text = CE_Sub_QRYString.ToString
 
-            Dim Connection_strg As New SQLiteConnection
+            Using Connection_strg As New SQLiteConnection
             Connection_strg.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             Connection_strg.Open()
 
@@ -811,12 +810,14 @@ Public Class ProjectChapter
             CESqlite_CommandBuilder = New SQLiteCommandBuilder(CESqlite_DataAdapter)
 
             CESqlite_DataAdapter.Fill(CESqlite_Dataset, CE_Sub_TableName)
+            CE_LastQuery = CE_Sub_QRYString
             BindingSource1.DataSource = CESqlite_Dataset
             BindingSource1.DataMember = CE_Sub_TableName
             C1TrueDBGrid1.DataSource = BindingSource1
             C1TrueDBGrid1.SetDataBinding(BindingSource1, CE_Sub_TableName, True)
 
             Connection_strg.Close()
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
@@ -849,7 +850,7 @@ Public Class ProjectChapter
 
             CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
 
-            Dim con As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            Using con As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             con.Open()
 
             Dim cmd As SQLiteCommand = con.CreateCommand()
@@ -867,6 +868,7 @@ Public Class ProjectChapter
             Rec_Timestamp.Text = Data_Visual_TimeStamp
 
             If Not IsNothing(con) Then con.Close()
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
@@ -897,7 +899,7 @@ Public Class ProjectChapter
                 Exit Sub
             End If
 
-            Dim con As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            Using con As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             con.Open()
 
             Dim cmd As SQLiteCommand = con.CreateCommand()
@@ -927,6 +929,7 @@ Public Class ProjectChapter
             cmd.ExecuteNonQuery()
 
             If Not IsNothing(con) Then con.Close()
+            End Using
 
             C1TrueDBGrid1.Columns("PROJECT_FRAMEWORK").Value = My.Settings.CavplusE_PrjDB_Framework
             CE_VerifyNewRow = False
@@ -1003,7 +1006,7 @@ Public Class ProjectChapter
 
     Function CheckTimeStamp(ByVal CE_Sub_QRYString As String) As Object
         Try
-            Dim cnTmp As New SQLiteConnection
+            Using cnTmp As New SQLiteConnection
             cnTmp.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             cnTmp.Open()
 
@@ -1021,6 +1024,7 @@ Public Class ProjectChapter
                 CE_CheckTimestamp = Nothing
             End If
             Return CE_CheckTimestamp
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
@@ -1086,7 +1090,7 @@ Public Class ProjectChapter
             Dim ResultLostData As DialogResult = MessageBox.Show("Do you want to delete the current record ?", "Cavplus Enterprise info ...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If ResultLostData = Windows.Forms.DialogResult.Yes Then
 
-                Dim con As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+                Using con As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                 con.Open()
 
                 Dim cmd As SQLiteCommand = con.CreateCommand()
@@ -1095,6 +1099,7 @@ Public Class ProjectChapter
                 cmd.ExecuteNonQuery()
 
                 If Not IsNothing(con) Then con.Close()
+                End Using
 
                 C1TrueDBGrid1.Delete(C1TrueDBGrid1.Row)
 
