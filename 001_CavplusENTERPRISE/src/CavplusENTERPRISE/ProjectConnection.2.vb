@@ -38,7 +38,7 @@ Partial Public Class ProjectConnection
 
             Else
 
-                Dim CavplusE_Con As New System.Data.SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+                Using CavplusE_Con As New System.Data.SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                 CavplusE_Con.Open()
 
                 Dim CavplusE_XCmd As System.Data.SQLite.SQLiteCommand = CavplusE_Con.CreateCommand
@@ -75,6 +75,7 @@ Partial Public Class ProjectConnection
                 CavplusE_XCmd.ExecuteNonQuery()
 
                 If Not IsNothing(CavplusE_Con) Then CavplusE_Con.Close()
+                End Using
 
 
                 ' The saved row is tagged with the current cable in the grid as well, so the grid
@@ -167,7 +168,7 @@ Partial Public Class ProjectConnection
     ''' </summary>
     Function CheckTimeStamp(CE_Sub_QRYString As String)
         Try
-            Dim CavplusE_Con As New System.Data.SQLite.SQLiteConnection
+            Using CavplusE_Con As New System.Data.SQLite.SQLiteConnection
             CavplusE_Con.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CavplusE_Con.Open()
 
@@ -186,6 +187,7 @@ Partial Public Class ProjectConnection
             Else
                 CheckTimeStamp = Nothing
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -337,7 +339,7 @@ Partial Public Class ProjectConnection
 
     Function RicercaMorsettiDoppiPartenza(FromBoard As String, FromTerminal As String, FromConnection As String)
         Try
-            Dim CavplusE_Con As New System.Data.SQLite.SQLiteConnection
+            Using CavplusE_Con As New System.Data.SQLite.SQLiteConnection
             CavplusE_Con.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CavplusE_Con.Open()
 
@@ -363,6 +365,7 @@ Partial Public Class ProjectConnection
             Else
                 RicercaMorsettiDoppiPartenza = Nothing
             End If
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise Error ...")
@@ -377,7 +380,7 @@ Partial Public Class ProjectConnection
 
     Function RicercaMorsettiDoppiArrivo(ToBoard As String, ToTerminal As String, ToConnection As String)
         Try
-            Dim CavplusE_Con As New System.Data.SQLite.SQLiteConnection
+            Using CavplusE_Con As New System.Data.SQLite.SQLiteConnection
             CavplusE_Con.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CavplusE_Con.Open()
 
@@ -402,6 +405,7 @@ Partial Public Class ProjectConnection
             Else
                 RicercaMorsettiDoppiArrivo = Nothing
             End If
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise Error ...")
