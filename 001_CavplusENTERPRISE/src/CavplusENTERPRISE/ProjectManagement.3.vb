@@ -187,9 +187,9 @@ Partial Public Class ProjectManagement
     '//-----------------------------------------------------------------------------------------
     Public Sub LoadRevision(HeadingTable As String)
 
+        Dim objconnectionSQLI As New SQLiteConnection
         Try
 
-            Dim objconnectionSQLI As New SQLiteConnection
             objconnectionSQLI.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             objconnectionSQLI.Open()
 
@@ -254,6 +254,7 @@ Partial Public Class ProjectManagement
             Exit Sub
 
         Finally
+            objconnectionSQLI.Dispose()
             Me.Cursor = Cursors.Default
         End Try
 
@@ -496,7 +497,7 @@ Partial Public Class ProjectManagement
                 ' columns the step is 700 / 7 = 100, so captions start at 30, 130, …, 730. PosX is
                 ' an Integer, so each step is rounded. With 12 columns the step is 63.64 and PosX
                 ' goes 30, 94, 158, …
-                PosX = PosX + (700 / (C1TrueDBGrid1.Columns.Count - 1)) 'Vincolo per stare nello spazio del foglio
+                PosX = PosX + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)) 'Vincolo per stare nello spazio del foglio
             Next
             PosY = PosY + 10 'Vincolo per stare nello spazio del foglio
 
@@ -514,7 +515,7 @@ Partial Public Class ProjectManagement
                     For i = 0 To C1TrueDBGrid1.Columns.Count - 1
                         'PRINT COLUMNS CONTENTS
                         gfx.DrawString(C1TrueDBGrid1.Columns(i).Value.ToString, font7, pen1, PosX, PosY, XStringFormats.Default)
-                        PosX = PosX + (700 / (C1TrueDBGrid1.Columns.Count - 1)) 'Vincolo per stare nello spazio del foglio
+                        PosX = PosX + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)) 'Vincolo per stare nello spazio del foglio
                     Next
                     ' The brush is switched after row i2 is drawn, so it colours the next row. Row
                     ' 0 prints black, row 1 magenta, row 2 black, and so on.
@@ -556,7 +557,7 @@ Partial Public Class ProjectManagement
                             'PRINT COLUMNS HEADER
                             gfx.DrawString(C1TrueDBGrid1.Columns(i1).Caption.ToString, font7B, XBrushes.Black, PosX, PosY, XStringFormats.Default)
 
-                            PosX = PosX + (700 / (C1TrueDBGrid1.Columns.Count - 1)) 'Vincolo per stare nello spazio del foglio
+                            PosX = PosX + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)) 'Vincolo per stare nello spazio del foglio
 
                         Next
 
@@ -602,7 +603,7 @@ Partial Public Class ProjectManagement
             ' the error handler, and the clipboard is left cleared, then filled with the error
             ' text.
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
             Exit Sub
         Catch ex As Exception
 
