@@ -263,6 +263,8 @@ Partial Public Class ProjectManagement
             ' for the current user.
             If DS_Network.Tables("Tmp_EPLANCABLE").Rows.Count - 1 > 0 Then
                 MsgBox("ATTENTION, this function can be used only if there are no users connected !", MsgBoxStyle.Exclamation, "Cavplus Enterprise info ...")
+                myConnection.Close()
+                myConnection.Dispose()
                 Exit Sub
             End If
 
@@ -347,6 +349,8 @@ Partial Public Class ProjectManagement
                             lock2Cmd.CommandText = sSQL2query
                             lock2Cmd.Parameters.AddWithValue("@id", Rec_ID.Text)
                             lock2Cmd.ExecuteNonQuery()
+                            myConnection2lock.Close()
+                            myConnection2lock.Dispose()
 
                         End If
 
@@ -423,6 +427,8 @@ Partial Public Class ProjectManagement
 
                     cablebase2Cmd.CommandText = MsgOutCav
                     cablebase2Cmd.ExecuteNonQuery()
+                    myConnectCablebase2.Close()
+                    myConnectCablebase2.Dispose()
                 Next
             End If
 
