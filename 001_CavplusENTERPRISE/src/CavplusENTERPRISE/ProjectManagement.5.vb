@@ -5,6 +5,8 @@ Partial Public Class ProjectManagement
     Inherits C1.Win.Ribbon.C1RibbonForm
 
     Private Sub ImportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImportToolStripMenuItem.Click
+        Dim my_MASTER_conn As SQLiteConnection = Nothing
+        Dim MASTER_conn As SQLiteConnection = Nothing
         Try
             Dim Prj_path_master As String = Nothing
             Dim ProjectMaster_STR_conn As String = Nothing
@@ -13,7 +15,7 @@ Partial Public Class ProjectManagement
 
             '' **************************************************************************************************************************
             '' verify that no user is connected to the db
-            Dim my_MASTER_conn As New SQLiteConnection
+            my_MASTER_conn = New SQLiteConnection
 
             ' The live central database is opened only to count NETWORK_LOCKED rows.
             my_MASTER_conn.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
@@ -129,7 +131,6 @@ Partial Public Class ProjectManagement
                 '' *************************************************************************************************************************
                 '' process each FRAMEWORK on the MASTER project DB
                 For f As Integer = 0 To FrwList.Count - 1
-                    Dim MASTER_conn As SQLiteConnection
 
                     Me.Cursor = Cursors.WaitCursor
                     Application.DoEvents()
@@ -336,11 +337,10 @@ Partial Public Class ProjectManagement
                                     strSQL = strSQL & "ROUTE_3D_PU = @ROUTE_3D_PU "
                                     Mastercmd.Parameters.AddWithValue("@ROUTE_3D_PU", Master_ds.Tables("Tmp_ROUTE").Rows(i).Item("ROUTE_3D_PU").ToString)
                                 End If
-                                ' LIKE in SQLite ignores ASCII case and treats % and _ as
-                                ' wildcards, so every route whose name matches this pattern
-                                ' receives the same values. ROUTE_NAME itself is never rewritten
+                                ' The name is compared exactly, so only the route with this
+                                ' name receives these values. ROUTE_NAME itself is never rewritten
                                 ' by this update.
-                                strSQL = strSQL & "WHERE ROUTE_NAME Like @ROUTE_NAME;"
+                                strSQL = strSQL & "WHERE ROUTE_NAME = @ROUTE_NAME;"
                                 Mastercmd.Parameters.AddWithValue("@ROUTE_NAME", Master_ds.Tables("Tmp_ROUTE").Rows(i).Item("ROUTE_NAME").ToString)
                             End If
 
@@ -780,6 +780,8 @@ Partial Public Class ProjectManagement
             ' This runs on every exit, including each Exit Sub inside the Try, so the cursor is
             ' always restored.
             Me.Cursor = Cursors.Default
+            If my_MASTER_conn IsNot Nothing Then my_MASTER_conn.Dispose()
+            If MASTER_conn IsNot Nothing Then MASTER_conn.Dispose()
 
         End Try
 
