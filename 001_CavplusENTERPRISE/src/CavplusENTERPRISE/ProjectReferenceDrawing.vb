@@ -73,7 +73,9 @@ Public Class ProjectReferenceDrawing
 
 
             ' Restores the column layout that FormClosed saved in the user's grid folder.
-            C1TrueDBGrid1.LoadLayout(My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER & "\CEnterprise_Grid_ProjectReferenceDrawing.xml")
+            If System.IO.File.Exists(My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER & "\CEnterprise_Grid_ProjectReferenceDrawing.xml") Then
+                C1TrueDBGrid1.LoadLayout(My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER & "\CEnterprise_Grid_ProjectReferenceDrawing.xml")
+            End If
 
             '' Load table 
             Dim CE_Query As String = "SELECT * FROM " + CE_TableName + " WHERE PROJECT_FRAMEWORK LIKE '" + SqlText(My.Settings.CavplusE_PrjDB_Framework) + "'; "
@@ -462,7 +464,7 @@ Public Class ProjectReferenceDrawing
                 ' Columns are spaced 700 / (Columns.Count - 1) points apart, starting at 30. With
                 ' 8 columns, each step is 100. The result is stored in an Integer, so fractions
                 ' are rounded: 13 columns give 58.33, which becomes 58.
-                width_column += 700 / (C1TrueDBGrid1.Columns.Count - 1)
+                width_column += 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)
             Next
             height_column += 10
 
@@ -478,7 +480,7 @@ Public Class ProjectReferenceDrawing
                         ' Value reads the grid's current row, which follows BindingSource1 as
                         ' MoveNext advances.
                         gfx.DrawString(C1TrueDBGrid1.Columns(u).Value.ToString, font_Arial_Narrow, brush_foreground, width_column, height_column, XStringFormats.Default)
-                        width_column += 700 / (C1TrueDBGrid1.Columns.Count - 1)
+                        width_column += 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)
 
                     Next
 
@@ -514,7 +516,7 @@ Public Class ProjectReferenceDrawing
 
                         For p As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1 Step 1
                             gfx.DrawString(C1TrueDBGrid1.Columns(p).Caption.ToString, font_Bold_Arial_Narrow, XBrushes.Black, width_column, height_column, XStringFormats.Default)
-                            width_column += 700 / (C1TrueDBGrid1.Columns.Count - 1)
+                            width_column += 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)
                         Next
 
                         height_column += 10
@@ -546,7 +548,7 @@ Public Class ProjectReferenceDrawing
         Try
 
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
@@ -607,12 +609,12 @@ Public Class ProjectReferenceDrawing
         ' edits repeat the current search or admin query rather than the full list. The result is
         ' always stored under CE_Sub_TableName, whatever the query reads from, so the binding
         ' member never changes.
+        Dim sqliteconnection As New SQLiteConnection
         Try
 
             CE_LastQuery = CE_Sub_QRYString
             QueryComboBox.Text = CE_LastQuery.ToString
 
-            Dim sqliteconnection As New SQLiteConnection
             sqliteconnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             sqliteconnection.Open()
 
@@ -634,6 +636,7 @@ Public Class ProjectReferenceDrawing
             sqliteconnection.Close()
 
         Catch ex As Exception
+            sqliteconnection.Close()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
@@ -656,6 +659,7 @@ Public Class ProjectReferenceDrawing
     ''' cell. New rows are skipped here, because BeforeUpdate inserts them as a whole.
     ''' </summary>
     Private Sub C1TrueDBGrid1_BeforeRowColChange(sender As Object, e As C1.Win.C1TrueDBGrid.CancelEventArgs) Handles C1TrueDBGrid1.BeforeRowColChange
+        Dim conn As SQLiteConnection = Nothing
         Try
 
             ' Without an active edit, nothing has changed, so moving around the grid never touches
@@ -687,7 +691,7 @@ Public Class ProjectReferenceDrawing
 
             ' Load Connection SQLite
             ''''''''' TimeStamp UTC
-            Dim conn As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            conn = New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
 
             conn.Open()
 
@@ -716,6 +720,7 @@ Public Class ProjectReferenceDrawing
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
+            If Not IsNothing(conn) Then conn.Close()
             ' On any failure, the move is cancelled so the cell keeps its unsaved value.
             e.Cancel = True
         Finally
@@ -878,8 +883,8 @@ Public Class ProjectReferenceDrawing
     ''' no row or when an error occurs. It fills its own DataSet, so the bound data is untouched.
     ''' </summary>
     Public Function CheckTimeStamp(ByVal CE_Sub_QRYString As String) As Object
+        Dim sqliteconnection As New SQLiteConnection
         Try
-            Dim sqliteconnection As New SQLiteConnection
             sqliteconnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             sqliteconnection.Open()
 
@@ -902,6 +907,8 @@ Public Class ProjectReferenceDrawing
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
             Return Nothing
         Finally
+            sqliteconnection.Close()
+            sqliteconnection.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Function
@@ -1181,6 +1188,7 @@ Public Class ProjectReferenceDrawing
                         End If
                     End If
                 Next
+                If CE_SQL_Adhoc.EndsWith(" OR") Then CE_SQL_Adhoc = CE_SQL_Adhoc.Remove(CE_SQL_Adhoc.Length - 3)
 
                 ' Each condition ends in ") ", so ORDER BY needs no leading space.
                 CE_SQL_Adhoc += "ORDER BY " + CE_NomeCampo + "; "
