@@ -483,7 +483,7 @@ Public Class ProjectRevision
                 ' Columns are spread over 700 points from x = 30. With 8 columns the step is 700 /
                 ' 7 = 100, so captions sit at 30, 130, … 730. A single column divides by zero, the
                 ' Infinity result does not fit an Integer, and the export ends in the catch.
-                PunX += 700 / (C1TrueDBGrid1.Columns.Count - 1)
+                PunX += 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)
             Next
 
             '.... Contenuto Griglia
@@ -501,7 +501,7 @@ Public Class ProjectRevision
                     For CE_c2 = 0 To C1TrueDBGrid1.Columns.Count - 1
                         ' DBNull values print as empty text.
                         CE_Gfx.DrawString(C1TrueDBGrid1.Columns(CE_c2).Value.ToString, CE_Font_7_normal, CE_PennaNerantra, PunX, PunY, PdfSharp.Drawing.XStringFormats.Default)
-                        PunX += 700 / (C1TrueDBGrid1.Columns.Count - 1)
+                        PunX += 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)
                     Next
 
                     ' The brush changes after a row is drawn, so rows alternate black, magenta,
@@ -546,7 +546,7 @@ Public Class ProjectRevision
 
                         For CE_c3 = 0 To C1TrueDBGrid1.Columns.Count - 1
                             CE_Gfx.DrawString(C1TrueDBGrid1.Columns(CE_c3).Caption.ToString, CE_Font_7_bold, XBrushes.Black, PunX, PunY, PdfSharp.Drawing.XStringFormats.Default)
-                            PunX += 700 / (C1TrueDBGrid1.Columns.Count - 1)
+                            PunX += 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1)
                         Next
 
                         PunY += 10
@@ -578,7 +578,7 @@ Public Class ProjectRevision
             Clipboard.Clear()
             ' Clicking copies the query shown, which Load_DataBASE keeps equal to the statement
             ' last loaded.
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -629,13 +629,12 @@ Public Class ProjectRevision
     End Sub
 
     Sub Load_DataBASE(ByVal CE_Sub_QRYString As String, ByVal CE_Sub_TableName As String)
+        Dim CE_ConnToDb_ADOsqlite1 As SQLiteConnection = New SQLiteConnection
         Try
             ' The query is stored and shown before it runs. A failing query still becomes the one
             ' replayed by AfterUpdate and the status refresh.
             CE_LastQuery = CE_Sub_QRYString
             QueryComboBox.Text = CE_LastQuery.ToString
-
-            Dim CE_ConnToDb_ADOsqlite1 As SQLiteConnection = New SQLiteConnection
             'Legge la connectionString salvata nel My.Settings o nell'inizializzazione del programma
             CE_ConnToDb_ADOsqlite1.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             'Apre Db
@@ -673,6 +672,7 @@ Public Class ProjectRevision
             Clipboard.SetText(ex.Message & vbNewLine & "Stack Trace: " & vbNewLine & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
+            CE_ConnToDb_ADOsqlite1.Dispose()
         End Try
     End Sub
 
@@ -681,6 +681,7 @@ Public Class ProjectRevision
     End Sub
 
     Private Sub C1TrueDBGrid1_BeforeRowColChange(sender As Object, e As C1.Win.C1TrueDBGrid.CancelEventArgs) Handles C1TrueDBGrid1.BeforeRowColChange
+        Dim CE_AdoSQLite_sql_connection As SQLiteConnection = Nothing
         Try
             ' Only a cell that was actually being edited is written, so moving between cells
             ' without editing does no database work. Rows added through the grid are skipped here
@@ -703,7 +704,7 @@ Public Class ProjectRevision
             ' reload.
             CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
 
-            Dim CE_AdoSQLite_sql_connection As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            CE_AdoSQLite_sql_connection = New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             CE_AdoSQLite_sql_connection.Open()
 
             Dim CE_AdoSQLite_sql_cmd As SQLiteCommand
@@ -743,10 +744,12 @@ Public Class ProjectRevision
             e.Cancel = True
         Finally
             Me.Cursor = Cursors.Default
+            If Not IsNothing(CE_AdoSQLite_sql_connection) Then CE_AdoSQLite_sql_connection.Dispose()
         End Try
     End Sub
 
     Private Sub C1TrueDBGrid1_BeforeUpdate(sender As Object, e As C1.Win.C1TrueDBGrid.CancelEventArgs) Handles C1TrueDBGrid1.BeforeUpdate
+        Dim CE_AdoSQLite_sql_connection As SQLiteConnection = Nothing
         Try
             'Inserisce nuovo record
             If CE_VerifyNewRow = False Then
@@ -766,7 +769,7 @@ Public Class ProjectRevision
                 End If
             End If
 
-            Dim CE_AdoSQLite_sql_connection As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            CE_AdoSQLite_sql_connection = New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             CE_AdoSQLite_sql_connection.Open()
 
             Dim CE_AdoSQLite_sql_cmd As SQLiteCommand
@@ -818,6 +821,7 @@ Public Class ProjectRevision
             e.Cancel = True
         Finally
             Me.Cursor = Cursors.Default
+            If Not IsNothing(CE_AdoSQLite_sql_connection) Then CE_AdoSQLite_sql_connection.Dispose()
         End Try
     End Sub
 
@@ -875,8 +879,8 @@ Public Class ProjectRevision
     ''' the read fails.
     ''' </summary>
     Function CheckTimeStamp(ByVal CE_Sub_QRYString As String) As Object
+        Dim CE_ConnToDb_ADOsqlite1 As SQLiteConnection = New SQLiteConnection
         Try
-            Dim CE_ConnToDb_ADOsqlite1 As SQLiteConnection = New SQLiteConnection
             'Legge la connectionString salvata nel My.Settings o nell'inizializzazione del programma
             CE_ConnToDb_ADOsqlite1.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             'Apre Db
@@ -908,6 +912,7 @@ Public Class ProjectRevision
             CheckTimeStamp = Nothing
         Finally
             Me.Cursor = Cursors.Default
+            CE_ConnToDb_ADOsqlite1.Dispose()
         End Try
     End Function
 
