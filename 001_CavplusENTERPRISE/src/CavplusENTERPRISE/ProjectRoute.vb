@@ -224,6 +224,7 @@ Public Class ProjectRoute
             Sub_CommandBuilder = New SQLiteCommandBuilder(Sub_DataAdapter)
             Sub_TableName = "Tmp_CheckRouteExist"
             Sub_DataAdapter.Fill(Sub_Dataset, Sub_TableName)
+            CESqlite_Connection.Close()
 
             If Sub_Dataset.Tables(Sub_TableName).Rows.Count - 1 <> -1 Then
                 Return Sub_Dataset.Tables(Sub_TableName).Rows(0).Item("ID_TIMESTAMP")
@@ -397,7 +398,7 @@ Public Class ProjectRoute
             ' 100 points.
             For I = 0 To C1TrueDBGrid1.Columns.Count - 1
                 gfx.DrawString(C1TrueDBGrid1.Columns(I).Caption.ToString(), Bold_Font_Size_7, XBrushes.Black, X_1, Y_1, XStringFormats.Default)
-                X_1 = X_1 + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                X_1 = X_1 + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
             Next
 
             Y_1 = Y_1 + 10
@@ -414,7 +415,7 @@ Public Class ProjectRoute
                     For J = 0 To C1TrueDBGrid1.Columns.Count - 1
                         ' DBNull cells print as empty text.
                         gfx.DrawString(C1TrueDBGrid1.Columns(J).Value.ToString(), Normal_Font_Size_7, Color, X_1, Y_1, XStringFormats.Default)
-                        X_1 = X_1 + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                        X_1 = X_1 + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                     Next
 
                     ' The colour chosen here applies to the next row, so rows alternate black,
@@ -447,7 +448,7 @@ Public Class ProjectRoute
                         Y_1 = 80
                         For I = 0 To C1TrueDBGrid1.Columns.Count - 1
                             gfx.DrawString(C1TrueDBGrid1.Columns(I).Caption.ToString(), Bold_Font_Size_7, XBrushes.Black, X_1, Y_1, XStringFormats.Default)
-                            X_1 = X_1 + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                            X_1 = X_1 + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                         Next
 
                         Y_1 = Y_1 + 10
@@ -475,7 +476,7 @@ Public Class ProjectRoute
     Private Sub QueryComboBox_Click(sender As Object, e As EventArgs) Handles QueryComboBox.Click
         Try
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
             MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -529,11 +530,11 @@ Public Class ProjectRoute
     ''' </summary>
     Sub Load_DataBASE(ByVal CE_Sub_QRYString As String, ByVal CE_Sub_TableName As String)
 
+        Dim CESqlite_Connection As SQLiteConnection = Nothing
         Try
             CE_LastQuery = CE_Sub_QRYString
             QueryComboBox.Text = CE_LastQuery.ToString
 
-            Dim CESqlite_Connection As SQLiteConnection
             CESqlite_Connection = New SQLiteConnection()
             CESqlite_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CESqlite_Connection.Open()
@@ -558,6 +559,7 @@ Public Class ProjectRoute
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
+            If CESqlite_Connection IsNot Nothing Then CESqlite_Connection.Close()
             Me.Cursor = Cursors.Default
         End Try
 
@@ -678,6 +680,8 @@ Public Class ProjectRoute
                             ' changed.
                             C1TrueDBGrid1.Columns("ROUTE_NOISE_LEVEL").Value = My.Settings.PRJ_CurrentRouteNoiseLevel
                             C1TrueDBGrid1.EditActive = False
+                            CESqlite_Connection_W.Close()
+                            CESqlite_Connection_W.Dispose()
                             Exit Sub
                         End If
                     End If
@@ -780,7 +784,11 @@ Public Class ProjectRoute
                 Dim CommandString As String = "INSERT INTO " & CE_TableName & " (" & DataField & ") VALUES (" & DataValue & ");"
                 cmd.CommandText = CommandString
 
-                cmd.ExecuteNonQuery()
+                Try
+                    cmd.ExecuteNonQuery()
+                Finally
+                    linkOpen.Close()
+                End Try
 
                 If Information.IsNothing(linkOpen) = False Then linkOpen.Close()
 
@@ -876,6 +884,7 @@ Public Class ProjectRoute
             ' The "Tmp_" prefix only names the DataSet table; the SQL is unaffected.
             Sub_TableName = "Tmp_" & CE_TableName
             Sub_DataAdapter.Fill(Sub_Dataset, Sub_TableName)
+            CESqlite_Connection.Close()
 
             If Sub_Dataset.Tables(Sub_TableName).Rows.Count - 1 <> -1 Then
                 Return Sub_Dataset.Tables(Sub_TableName).Rows(0).Item("ID_TIMESTAMP")
@@ -968,6 +977,7 @@ Public Class ProjectRoute
             Sub_DataAdapter.SelectCommand.Parameters.AddWithValue("@RouteName", RouteName)
             Sub_CommandBuilder = New SQLiteCommandBuilder(Sub_DataAdapter)
             Sub_DataAdapter.Fill(Sub_Dataset, Sub_TableName)
+            CESqlite_Connection.Close()
 
             ' The GROUP BY with HAVING returns no row for a route without cables, which gives a
             ' filling of 0.
@@ -1006,6 +1016,7 @@ Public Class ProjectRoute
             Sub_DataAdapter.SelectCommand.Parameters.AddWithValue("@RouteName", RouteName)
             Sub_CommandBuilder = New SQLiteCommandBuilder(Sub_DataAdapter)
             Sub_DataAdapter.Fill(Sub_Dataset, Sub_TableName)
+            CESqlite_Connection.Close()
 
             If Sub_Dataset.Tables(Sub_TableName).Rows.Count - 1 <> -1 Then
                 ' Example: cables of 6 and 8 give an area sum of 28.26 + 50.24 = 78.5. Times
@@ -1043,6 +1054,7 @@ Public Class ProjectRoute
             Sub_DataAdapter.SelectCommand.Parameters.AddWithValue("@RouteCode", SystemRouteCode)
             Sub_CommandBuilder = New SQLiteCommandBuilder(Sub_DataAdapter)
             Sub_DataAdapter.Fill(Sub_Dataset, Sub_TableName)
+            CESqlite_Connection.Close()
 
             Dim Info_Series As String = Nothing
             ' With no matching route code the result is Nothing. The caller then keeps the old
@@ -1277,7 +1289,7 @@ Public Class ProjectRoute
                 DuplicateRouteToolStripMenuItem_Click(sender, e)
             End If
             ' Goes through the same confirmation as the Delete button.
-            If (e.Alt = False And e.KeyCode = Keys.F8) Then
+            If (e.Alt = False And e.KeyCode = Keys.F8) And My.Settings.User_VIEWER = False Then
                 DeleteButton_Click(sender, e)
             End If
 
@@ -1330,6 +1342,7 @@ Public Class ProjectRoute
             Dim Found_Answer_string2 As String = Nothing
             Dim Found_Answer_Num As Integer = 0
             Dim Val As String = Nothing
+            Dim Exist_Result As Object = Nothing
 
             ' Splits the name into a leading part and its trailing digit run. For a name made only
             ' of digits the leading part stays Nothing, so "12" becomes "13".
@@ -1358,7 +1371,9 @@ Public Class ProjectRoute
                     End If
                     Val = Found_Answer_string2
                     Found_Answer_string2 = Found_Answer_string1 & Found_Answer_string2
-                Loop Until Route_Exist(Found_Answer_string2) = Nothing
+                    Exist_Result = Route_Exist(Found_Answer_string2)
+                    If TypeOf Exist_Result Is Integer AndAlso CInt(Exist_Result) = -1 Then Exit Sub
+                Loop Until Exist_Result = Nothing
             Else
                 'a partire dalla stringa cerco il carattere successivo
                 Do
@@ -1367,7 +1382,9 @@ Public Class ProjectRoute
                     ' exists.
                     Found_Answer_string2 = Found_Answer_string1.Substring(0, Len(Found_Answer_string1) - 1) & (Chr(Asc(Found_Answer_string1.Substring(Len(Found_Answer_string1) - 1, 1)) + 1))
                     Found_Answer_string1 = Found_Answer_string2
-                Loop Until Route_Exist(Found_Answer_string2) = Nothing
+                    Exist_Result = Route_Exist(Found_Answer_string2)
+                    If TypeOf Exist_Result Is Integer AndAlso CInt(Exist_Result) = -1 Then Exit Sub
+                Loop Until Exist_Result = Nothing
             End If
 
 
