@@ -343,7 +343,7 @@ Public Class SystemCable
                 GraphPDF.DrawString(C1TrueDBGrid1.Columns(CIdx).Caption.ToString, FontHead8, XBrushes.Black, XPos, YPos, XStringFormats.Default)
                 ' Columns are spread over 700 points from x 30: 8 columns give a step of 700 / 7 =
                 ' 100, so captions sit at 30, 130 … 730.
-                XPos = XPos + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                XPos = XPos + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
             Next
             '@@ Valore
             YPos = YPos + 10
@@ -356,7 +356,7 @@ Public Class SystemCable
                     XPos = 30
                     For CIdx = 0 To C1TrueDBGrid1.Columns.Count - 1 Step 1
                         GraphPDF.DrawString(C1TrueDBGrid1.Columns(CIdx).Value.ToString(), FontNorm8, FontBrush, XPos, YPos, XStringFormats.Default)
-                        XPos = XPos + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                        XPos = XPos + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                     Next
                     '@@ Color choice row
                     If RIdx Mod 2 = 0 Then
@@ -385,7 +385,7 @@ Public Class SystemCable
                         '@@ Caption   
                         For CIdx = 0 To C1TrueDBGrid1.Columns.Count - 1 Step 1
                             GraphPDF.DrawString(C1TrueDBGrid1.Columns(CIdx).Caption.ToString, FontHead8, XBrushes.Black, XPos, YPos, XStringFormats.Default)
-                            XPos = XPos + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                            XPos = XPos + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                         Next
                         YPos = YPos + 10
                     End If
@@ -409,7 +409,7 @@ Public Class SystemCable
     Private Sub QueryComboBox_Click(sender As Object, e As EventArgs) Handles QueryComboBox.Click
         Try
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -521,6 +521,7 @@ Public Class SystemCable
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + vbCrLf + "Stack Trace: " + vbCrLf + ex.StackTrace)
         Finally
+            If Not IsNothing(CESqlite_Connection) Then CESqlite_Connection.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
     End Sub
@@ -577,8 +578,8 @@ Public Class SystemCable
         ' This saves one cell at a time. Before the grid leaves an edited cell of an existing row,
         ' only that column is written with an UPDATE keyed on the ID label, and ID_TIMESTAMP is
         ' restamped in the same statement.
+        Dim CESqlite_Connect As SQLiteConnection = Nothing
         Try
-            Dim CESqlite_Connect As SQLiteConnection
             Dim CESqlite_Command As SQLiteCommand
 
             '@@ EXIT ...
@@ -633,6 +634,7 @@ Public Class SystemCable
             ' saved.
             e.Cancel = True
         Finally
+            If Not IsNothing(CESqlite_Connect) Then CESqlite_Connect.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
     End Sub
@@ -640,8 +642,8 @@ Public Class SystemCable
     Private Sub C1TrueDBGrid1_BeforeUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.CancelEventArgs) Handles C1TrueDBGrid1.BeforeUpdate
         ' This saves a whole row, but only for new rows. Existing rows were already written cell
         ' by cell in BeforeRowColChange.
+        Dim CESqlite_Connect As SQLiteConnection = Nothing
         Try
-            Dim CESqlite_Connect As SQLiteConnection
             Dim CESqlite_Command As SQLiteCommand
             '@@ Aggiornamento effettuato sulla riga (grattre basse) di INSERIMENTO
             If CE_VerifyNewRow = False Then
@@ -693,6 +695,7 @@ Public Class SystemCable
             Clipboard.SetText(ex.Message + vbCrLf + "Stack Trace: " + vbCrLf + ex.StackTrace)
             e.Cancel = True
         Finally
+            If Not IsNothing(CESqlite_Connect) Then CESqlite_Connect.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
     End Sub
@@ -796,6 +799,7 @@ Public Class SystemCable
             Clipboard.SetText(ex.Message + vbCrLf + "Stack Trace: " + vbCrLf + ex.StackTrace)
             Return Nothing
         Finally
+            If Not IsNothing(CE_SqliteTimestamp_Connection) Then CE_SqliteTimestamp_Connection.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
     End Function
@@ -860,6 +864,7 @@ Public Class SystemCable
     End Sub
     '@@ Cancellazione della riga corrente
     Private Sub DeleteButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DeleteButton.Click
+        Dim CESqlite_Connect As SQLiteConnection = Nothing
         Try
             ' Protected rows are refused before the confirmation, which defaults to No.
             If C1TrueDBGrid1.Columns("CABLE_CODE").Value.ToString = "CE.Sys.Cable" Then
@@ -870,7 +875,6 @@ Public Class SystemCable
                                "Cavplus Enterprise info ...",
                                MessageBoxButtons.YesNo,
                                MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                Dim CESqlite_Connect As SQLiteConnection
                 Dim CESqlite_Command As SQLiteCommand
                 CESqlite_Connect = New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                 CESqlite_Connect.Open()
@@ -890,6 +894,7 @@ Public Class SystemCable
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + vbCrLf + "Stack Trace: " + vbCrLf + ex.StackTrace)
         Finally
+            If Not IsNothing(CESqlite_Connect) Then CESqlite_Connect.Close()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
     End Sub
