@@ -327,7 +327,7 @@ Public Class SystemRoute
                                  CE_XStep, CE_YStep, XStringFormats.Default)
                 ' Columns are spread over 700 points from x = 30. With 8 columns each step is
                 ' 700/7 = 100. CE_XStep is Integer, so fractional steps are rounded.
-                CE_XStep = CE_XStep + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                CE_XStep = CE_XStep + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
             Next
             CE_YStep = CE_YStep + 10
             Dim MyBrush As PdfSharp.Drawing.XBrush = XBrushes.Black
@@ -341,7 +341,7 @@ Public Class SystemRoute
                         ' MoveNext below advances it.
                         GFX.DrawString(C1TrueDBGrid1.Columns(CEColCont).Value.ToString, FontPage, MyBrush,
                                  CE_XStep, CE_YStep, XStringFormats.Default)
-                        CE_XStep = CE_XStep + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                        CE_XStep = CE_XStep + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                     Next
                     ' The brush is switched after drawing, so rows alternate black and magenta,
                     ' starting with black.
@@ -373,7 +373,7 @@ Public Class SystemRoute
                         For CEColCont As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                             GFX.DrawString(C1TrueDBGrid1.Columns(CEColCont).Caption.ToString, FontPageBld, XBrushes.Black,
                                  CE_XStep, CE_YStep, XStringFormats.Default)
-                            CE_XStep = CE_XStep + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                            CE_XStep = CE_XStep + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                         Next
                         CE_YStep = CE_YStep + 10
                     End If
@@ -395,7 +395,7 @@ Public Class SystemRoute
     Private Sub QueryComboBox_Click(sender As Object, e As EventArgs) Handles QueryComboBox.Click
         Try
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -481,7 +481,7 @@ Public Class SystemRoute
         Try
             CE_LastQuery = CE_Sub_QRYString
             QueryComboBox.Text = CE_LastQuery.ToString
-            Dim CESqlite_Connection As New System.Data.SQLite.SQLiteConnection
+            Using CESqlite_Connection As New System.Data.SQLite.SQLiteConnection
             CESqlite_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CESqlite_Connection.Open()
             Dim CE_QRY As String = CE_Sub_QRYString
@@ -495,6 +495,7 @@ Public Class SystemRoute
             C1TrueDBGrid1.DataSource = BindingSource1
             C1TrueDBGrid1.SetDataBinding(BindingSource1, CE_Sub_TableName, True)
             CESqlite_Connection.Close()
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -540,7 +541,7 @@ Public Class SystemRoute
             ' Saved so AfterUpdate can restore the scroll position after it reloads the data.
             CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
 
-            Dim CESqlite_Connection As New System.Data.SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            Using CESqlite_Connection As New System.Data.SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             CESqlite_Connection.Open()
             Dim CESqlite_Cmd As System.Data.SQLite.SQLiteCommand
             CESqlite_Cmd = CESqlite_Connection.CreateCommand
@@ -562,6 +563,7 @@ Public Class SystemRoute
             If IsNothing(CESqlite_Connection) = False Then
                 CESqlite_Connection.Close()
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
@@ -593,7 +595,7 @@ Public Class SystemRoute
                     C1TrueDBGrid1.DataChanged = False
                 End If
             Else
-                Dim CESqlite_Connection As New System.Data.SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+                Using CESqlite_Connection As New System.Data.SQLite.SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
                 CESqlite_Connection.Open()
                 Dim CESqlite_Cmd As System.Data.SQLite.SQLiteCommand
                 CESqlite_Cmd = CESqlite_Connection.CreateCommand
@@ -620,6 +622,7 @@ Public Class SystemRoute
                 If IsNothing(CESqlite_Connection) = False Then
                     CESqlite_Connection.Close()
                 End If
+                End Using
                 ' Cleared only after a successful insert. After a failure the row is still treated
                 ' as new on the next try.
                 CE_VerifyNewRow = False
@@ -695,7 +698,7 @@ Public Class SystemRoute
     ''' </summary>
     Function CheckTimeStamp(ByVal CE_Sub_QRYString As String)
         Try
-            Dim CESqlite_Connection As New System.Data.SQLite.SQLiteConnection
+            Using CESqlite_Connection As New System.Data.SQLite.SQLiteConnection
             CESqlite_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CESqlite_Connection.Open()
             Dim CE_QRY As String = CE_Sub_QRYString
@@ -708,6 +711,7 @@ Public Class SystemRoute
             Else
                 Return Nothing
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
