@@ -404,7 +404,7 @@ Public Class SystemWire
             For CESubColumn_Index = 0 To C1TrueDBGrid1.Columns.Count - 1 ' Column Caption
 
                 CESubProg_XGraphics_1.DrawString(C1TrueDBGrid1.Columns(CESubColumn_Index).Caption.ToString, CESubProgFont_1_b, XBrushes.Black, CESubProg_X, CESubProg_Y, XStringFormats.Default)
-                CESubProg_X = CInt(CESubProg_X + 700 / (C1TrueDBGrid1.Columns.Count - 1))
+                CESubProg_X = CInt(CESubProg_X + 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
 
             Next
 
@@ -425,7 +425,7 @@ Public Class SystemWire
                     For CESubColumn_Index = 0 To C1TrueDBGrid1.Columns.Count - 1 ' Column value row n.
 
                         CESubProg_XGraphics_1.DrawString(C1TrueDBGrid1.Columns(CESubColumn_Index).Value.ToString, CESubProgFont_1, CESubProgBrushColor, CESubProg_X, CESubProg_Y, XStringFormats.Default)
-                        CESubProg_X = CInt(CESubProg_X + 700 / (C1TrueDBGrid1.Columns.Count - 1))
+                        CESubProg_X = CInt(CESubProg_X + 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
 
                     Next
 
@@ -468,7 +468,7 @@ Public Class SystemWire
                         For CESubColumn_Index = 0 To C1TrueDBGrid1.Columns.Count - 1 ' Column Caption
 
                             CESubProg_XGraphics_1.DrawString(C1TrueDBGrid1.Columns(CESubColumn_Index).Caption.ToString, CESubProgFont_1_b, XBrushes.Black, CESubProg_X, CESubProg_Y, XStringFormats.Default)
-                            CESubProg_X = CInt(CESubProg_X + 700 / (C1TrueDBGrid1.Columns.Count - 1))
+                            CESubProg_X = CInt(CESubProg_X + 700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
 
                         Next
 
@@ -501,7 +501,7 @@ Public Class SystemWire
 
         Try
             System.Windows.Forms.Clipboard.Clear()
-            System.Windows.Forms.Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then System.Windows.Forms.Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
             System.Windows.Forms.Clipboard.Clear()
@@ -570,7 +570,7 @@ Public Class SystemWire
             CE_LastQuery = CE_Sub_QRYString
             QueryComboBox.Text = CE_LastQuery.ToString
 
-            Dim CESqlite_Connection As New SQLiteConnection()
+            Using CESqlite_Connection As New SQLiteConnection()
             CESqlite_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CESqlite_Connection.Open()
 
@@ -590,6 +590,7 @@ Public Class SystemWire
             C1TrueDBGrid1.SetDataBinding(BindingSource1, CE_Sub_TableName, True)
 
             CESqlite_Connection.Close()
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
@@ -688,7 +689,7 @@ Public Class SystemWire
             ' The top visible row is saved so AfterUpdate can scroll back to it after the reload.
             CE_CheckFirstRow = C1TrueDBGrid1.FirstRow
 
-            Dim CE_Connection As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            Using CE_Connection As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             CE_Connection.Open()
 
             Dim CE_Command = CE_Connection.CreateCommand()
@@ -715,6 +716,7 @@ Public Class SystemWire
             If Not IsNothing(CE_Connection) Then
                 CE_Connection.Close()
             End If
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
@@ -747,7 +749,7 @@ Public Class SystemWire
                 Exit Sub
             End If
 
-            Dim CE_Connection As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+            Using CE_Connection As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
             CE_Connection.Open()
 
             Dim CE_Command = CE_Connection.CreateCommand()
@@ -779,6 +781,7 @@ Public Class SystemWire
             If Not IsNothing(CE_Connection) Then
                 CE_Connection.Close()
             End If
+            End Using
 
             ' The flag is cleared only after a successful insert. After a failure it stays set,
             ' and the next BeforeUpdate tries the INSERT again.
@@ -869,7 +872,7 @@ Public Class SystemWire
 
         Try
 
-            Dim CESqlite_Connection As New SQLiteConnection()
+            Using CESqlite_Connection As New SQLiteConnection()
             CESqlite_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CESqlite_Connection.Open()
 
@@ -886,6 +889,7 @@ Public Class SystemWire
             Else
                 CheckTimeStamp = Nothing
             End If
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
@@ -1399,7 +1403,7 @@ Public Class SystemWire
 
         Try
 
-            Dim CESqlite_Connection As New SQLiteConnection()
+            Using CESqlite_Connection As New SQLiteConnection()
             CESqlite_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CESqlite_Connection.Open()
 
@@ -1416,6 +1420,7 @@ Public Class SystemWire
             Else
                 CheckTimeStampLinked = Nothing
             End If
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Cavplus Enterprise error ...")
@@ -1604,7 +1609,7 @@ Public Class SystemWire
             If DlgOpen.ShowDialog() <> Windows.Forms.DialogResult.OK Then
             Else
 
-                Dim CE_SysWireConn_Connection As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
+                Using CE_SysWireConn_Connection As New SQLiteConnection(My.Settings.CavplusE_PrjDB_StrConn)
 
                 CE_SysWireConn_Connection.Open()
 
@@ -1651,6 +1656,7 @@ Public Class SystemWire
                     CE_SysWireConn_Connection.Close()
                     CE_SysWireConn_Connection.Dispose()
                 End If
+                End Using
 
 
             End If
