@@ -58,6 +58,8 @@ Public Class PrintInterconnection
 
     Private Sub PrintInterconnection_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
+        Dim CESqlite_Connection As SQLiteConnection = Nothing
+
         Try
             Dim TmpDimW As Integer = Me.Size.Width
             Dim TmpDimH As Integer = Me.Size.Height
@@ -73,7 +75,6 @@ Public Class PrintInterconnection
 
             Dim Rpt As New C1.Win.FlexReport.C1FlexReport
 
-            Dim CESqlite_Connection As SQLiteConnection
             Dim CESqlite_Dataset As DataSet
             Dim CESqlite_DataAdapter As SQLiteDataAdapter
             Dim CESqlite_CommandBuilder As SQLiteCommandBuilder
@@ -269,6 +270,7 @@ Public Class PrintInterconnection
             ' Finally also runs on the Exit Sub paths inside Try, so the cursor is reset after an
             ' empty-table message too.
             Me.Cursor = Cursors.Default
+            If CESqlite_Connection IsNot Nothing Then CESqlite_Connection.Dispose()
 
         End Try
     End Sub
