@@ -47,6 +47,7 @@ Public Class PrintRoute
         CE_Logo = PrintLogo
     End Sub
     Private Sub PrintRoute_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Dim mySQLConnx As SQLiteConnection = Nothing
         Try
             Dim CE_Formwidth As Integer = Me.Size.Width
             Dim CE_FormHeight As Integer = Me.Size.Height
@@ -61,7 +62,6 @@ Public Class PrintRoute
             Me.Location = New System.Drawing.Point(0, 0)
 
             Dim CE_NewReport As New C1FlexReport
-            Dim mySQLConnx As SQLiteConnection
             mySQLConnx = New SQLiteConnection()
             'Create a connection object to the sqlite DB 
             mySQLConnx.ConnectionString = "Data Source=" & CE_FilePrinting & ";New=False; foreign keys=true;Version=3;"
@@ -249,6 +249,7 @@ Public Class PrintRoute
         Finally
             ' Finally resets the cursor on every path, including the early Exit Sub after an
             ' empty-table warning.
+            If mySQLConnx IsNot Nothing Then mySQLConnx.Dispose()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
     End Sub
