@@ -208,6 +208,7 @@ Public Class CevoXML
             Me.Cursor = Cursors.Default
 
         Catch Ex As Exception
+            FileClose(1)
             Me.Cursor = Cursors.Default
             ' The error text is put on the clipboard as well as shown, so it can be pasted as it
             ' is. The method name comes from the current stack frame, which here is this handler.
@@ -258,6 +259,7 @@ Public Class CevoXML
     ''' result is an Object, and every path returns False.
     ''' </summary>
     Public Function Report_XML(ByVal ProjectNAME_FOLDER As String, ByVal ProjectNAME_ACCDB As String, ByVal ProjectNAME_ACCDB_PASS As String, ByVal ProjectNAME As String)
+        Dim writer As XmlTextWriter = Nothing
         Try
 
             Dim DBConnString As String = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & ProjectNAME_FOLDER & "\" & ProjectNAME_ACCDB & ";Jet OLEDB:Database Password=" & ProjectNAME_ACCDB_PASS
@@ -345,14 +347,14 @@ Public Class CevoXML
                 .FilterIndex = 1
                 .InitialDirectory = ProjectNAME_FOLDER
             End With
-            ' Only the writing depends on the dialog result. The message and the opening of the
-            ' folder after End If run in either case.
+            ' A cancelled dialog writes nothing and returns before the message and the opening of
+            ' the folder after End If.
             If saveFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Me.Cursor = Cursors.WaitCursor
                 ' Lets the form repaint after the dialog closes, before the write holds the UI
                 ' thread.
                 Application.DoEvents()
-                Dim writer As New XmlTextWriter(saveFileDialog.FileName, System.Text.Encoding.UTF8)
+                writer = New XmlTextWriter(saveFileDialog.FileName, System.Text.Encoding.UTF8)
                 writer.Formatting = Formatting.Indented
                 writer.Indentation = 1
                 writer.IndentChar = vbTab
@@ -445,6 +447,8 @@ Public Class CevoXML
                 ' could be left incomplete and locked.
                 writer.Close()
                 writer = Nothing
+            Else
+                Return False
             End If
             Me.Cursor = Cursors.Default
             Application.DoEvents()
@@ -457,7 +461,11 @@ Public Class CevoXML
 
         Catch ex As Exception
 
-            ' Any exception in the export ends here and returns False with no message to the user.
+            ' Any exception in the export ends here, closes the writer if open, shows the error
+            ' and returns False.
+            If writer IsNot Nothing Then writer.Close()
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Info")
             Return False
 
         End Try
@@ -559,6 +567,10 @@ Public Class CevoXML
                 catalog = Nothing
                 cnDatabase.Close()
                 cnDatabase = Nothing
+                cnDatabase = New ADODB.Connection
+                catalog = New ADOX.Catalog
+                cnDatabase.Open("Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & ProjectNAME_FOLDER & "\" & ProjectNAME_ACCDB & ";Jet OLEDB:Database Password=" & ProjectNAME_ACCDB_PASS)
+                catalog.ActiveConnection = cnDatabase
 
                 ' One message box appears for each step actually applied, so a long-unopened
                 ' project can show many of them in sequence.
@@ -575,6 +587,7 @@ Public Class CevoXML
 
                 objODBConnect = New System.Data.OleDb.OleDbConnection(DBConnString)
                 objODBConnect.Open()
+                Try
                 Dim objODBCommand As New OleDbCommand(DBQuery, objODBConnect)
                 objODBCommand.ExecuteNonQuery()
 
@@ -590,7 +603,9 @@ Public Class CevoXML
                 objODBCommand = New OleDbCommand(DBQuery, objODBConnect)
                 objODBCommand.ExecuteNonQuery()
 
-                objODBConnect.Close()
+                Finally
+                    objODBConnect.Close()
+                End Try
 
                 MsgBox("Update Cavplus.DB" & vbCrLf & "Update_TO_Ver1_4_0_0_Ver2", MsgBoxStyle.Information, "Cavplus EVO")
             End If
@@ -1031,6 +1046,7 @@ Public Class CevoXML
 
             ' A fresh connection and catalog are opened so that the scans below read the schema as
             ' it now stands, including tables and columns added earlier in this call.
+            cnDatabase.Close()
             cnDatabase = New ADODB.Connection
             catalog = New ADOX.Catalog
             table = New ADOX.Table
@@ -1130,6 +1146,7 @@ Public Class CevoXML
 
             ' Reopened for the same reason as above, so the following scans see TABELLA_BOBINE and
             ' the other tables created earlier in this call.
+            cnDatabase.Close()
             cnDatabase = New ADODB.Connection
             catalog = New ADOX.Catalog
             table = New ADOX.Table
