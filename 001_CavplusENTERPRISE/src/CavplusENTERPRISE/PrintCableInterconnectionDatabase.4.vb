@@ -208,7 +208,7 @@ Partial Public Class PrintCableInterconnectionDatabase
 
                         '############## LEGGE TUTTE LE CONNECTION #################################################
                         DB_Command_2 = "SELECT * FROM TABLE_INTERCONNECTION " + vbCrLf +
-                                                   "WHERE CABLE_NAME LIKE @CABLE_NAME" + vbCrLf +
+                                                   "WHERE CABLE_NAME = @CABLE_NAME" + vbCrLf +
                                                    "ORDER BY ID ASC;"
                         Dim DATASET_CableConnection As New DataSet
                         Dim adapter_1 As SQLiteDataAdapter = New SQLiteDataAdapter(DB_Command_2, DB_Connection_2)
@@ -535,7 +535,7 @@ Partial Public Class PrintCableInterconnectionDatabase
 
                         '############## LEGGE TUTTE LE ROUTE #################################################
                         DB_Command_2 = "SELECT * FROM TABLE_CABLE_INSTALLATION" + vbCrLf +
-                                                   "WHERE CABLE_NAME LIKE @CABLE_NAME" + vbCrLf +
+                                                   "WHERE CABLE_NAME = @CABLE_NAME" + vbCrLf +
                                                    "ORDER BY ROUTE_SEQUENCE ASC;"
                         Dim DATASET_CableConnection As New DataSet
                         Dim adapter_1 As SQLiteDataAdapter = New SQLiteDataAdapter(DB_Command_2, DB_Connection_2)
