@@ -124,7 +124,7 @@ Partial Public Class ProjectCable
                     SizeValNProposedTable.Text = Ds.Tables("TmpSizingDB").Rows(0)("TABLE").ToString
 
                     'Tiene conto del fattore numero di condutture
-                    SizeValNProposedCablePhase.Text = Math.Round(Convert.ToDouble((SizeValNAmpacity.Value / Ds.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
+                    SizeValNProposedCablePhase.Text = Math.Ceiling(Convert.ToDouble((SizeValNAmpacity.Value / Ds.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
 
                 Else
                     MsgBox("Proposed Ampacity not verify with current parameter ...", MsgBoxStyle.Information Or vbOKOnly, "Cavplus Enterprise info ...")
@@ -259,7 +259,7 @@ Partial Public Class ProjectCable
                     SizeValNProposedTable.Text = Ds.Tables("TmpSizingDB").Rows(0)("TABLE").ToString
 
                     'Tiene conto del fattore numero di condutture
-                    SizeValNProposedCablePhase.Text = Math.Round(Convert.ToDouble((SizeValNAmpacity.Value / Ds.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
+                    SizeValNProposedCablePhase.Text = Math.Ceiling(Convert.ToDouble((SizeValNAmpacity.Value / Ds.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
                 Else
                     MsgBox("Proposed Ampacity not verify with current parameter ...", MsgBoxStyle.Information Or vbOKOnly, "Cavplus Enterprise info ...")
                 End If
@@ -437,7 +437,7 @@ Partial Public Class ProjectCable
                     SizeValPENProposedTable.Text = Ds.Tables("TmpSizingDB").Rows(0)("TABLE").ToString
 
                     'Tiene conto del fattore numero di condutture
-                    SizeValPENProposedCablePhase.Text = Math.Round(Convert.ToDouble((SizeValPENAmpacity.Value / Ds.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
+                    SizeValPENProposedCablePhase.Text = Math.Ceiling(Convert.ToDouble((SizeValPENAmpacity.Value / Ds.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
                 Else
                     MsgBox("Proposed Ampacity not verify with current parameter ...", MsgBoxStyle.Information Or vbOKOnly, "Cavplus Enterprise info ...")
                 End If
@@ -571,7 +571,7 @@ Partial Public Class ProjectCable
                     SizeValPENProposedTable.Text = Ds.Tables("TmpSizingDB").Rows(0)("TABLE").ToString
 
                     'Tiene conto del fattore numero di condutture
-                    SizeValPENProposedCablePhase.Text = Math.Round(Convert.ToDouble((SizeValPENAmpacity.Value / Ds.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
+                    SizeValPENProposedCablePhase.Text = Math.Ceiling(Convert.ToDouble((SizeValPENAmpacity.Value / Ds.Tables("TmpSizingDB").Rows(0)("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
                 Else
                     MsgBox("Proposed Ampacity not verify with current parameter ...", MsgBoxStyle.Information Or vbOKOnly, "Cavplus Enterprise info ...")
                 End If
