@@ -394,7 +394,7 @@ Public Class CavplusAccountLogged
                 ' 100, starting at x = 30, 130 … 730. With a single column the divisor is zero,
                 ' the Infinity result cannot be stored in an Integer, and the export ends in the
                 ' Catch.
-                CE_PrintLeft = CE_PrintLeft + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                CE_PrintLeft = CE_PrintLeft + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
             Next
             CE_PrintTop = CE_PrintTop + 10
             Dim myBrushes As XSolidBrush = XBrushes.Black
@@ -409,7 +409,7 @@ Public Class CavplusAccountLogged
                     CE_PrintLeft = 30
                     For k As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1 Step 1
                         xgrCE_DocPDF.DrawString(C1TrueDBGrid1.Columns(k).Value.ToString, CE_Font_FNormal, myBrushes, CE_PrintLeft, CE_PrintTop, XStringFormats.Default)
-                        CE_PrintLeft = CE_PrintLeft + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                        CE_PrintLeft = CE_PrintLeft + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                     Next
                     ' The brush is chosen after row Ni is drawn, so it applies to the next row:
                     ' row 0 black, row 1 magenta, row 2 black, and so on.
@@ -445,7 +445,7 @@ Public Class CavplusAccountLogged
                             xgrCE_DocPDF.DrawString(C1TrueDBGrid1.Columns(k).Caption.ToString,
                                                 CE_Font_FBold, XBrushes.Black,
                                                 CE_PrintLeft, CE_PrintTop, XStringFormats.Default)
-                            CE_PrintLeft = CE_PrintLeft + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                            CE_PrintLeft = CE_PrintLeft + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                         Next
                         '--------------------------------------------------------------------------------------------------------------------
                         CE_PrintTop = CE_PrintTop + 10
@@ -473,7 +473,7 @@ Public Class CavplusAccountLogged
         Try
 
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
