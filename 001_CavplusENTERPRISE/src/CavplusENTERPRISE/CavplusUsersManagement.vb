@@ -320,7 +320,7 @@ Public Class CavplusUsersManagement
 
             For xc As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                 gfx.DrawString(C1TrueDBGrid1.Columns(xc).Caption.ToString, CavalnetFontNormalTitletBold, XBrushes.Black, xx, yy, XStringFormats.Default)
-                xx = xx + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                xx = xx + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
             Next
 
             Dim ColorY As Integer = 0 Mod 3
@@ -335,7 +335,7 @@ Public Class CavplusUsersManagement
                     xx = 30
                     For xc As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                         gfx.DrawString(C1TrueDBGrid1.Columns(xc).Value.ToString, CavalnetFontNormalTitlet, BrushY, xx, yy, XStringFormats.Default)
-                        xx = xx + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                        xx = xx + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                     Next
 
                     If ((yi Mod 2) = 0) Then
@@ -364,7 +364,7 @@ Public Class CavplusUsersManagement
                         yy = 80
                         For xc As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                             gfx.DrawString(C1TrueDBGrid1.Columns(xc).Caption.ToString, CavalnetFontNormalTitletBold, XBrushes.Black, xx, yy, XStringFormats.Default)
-                            xx = xx + (700 / (C1TrueDBGrid1.Columns.Count - 1))
+                            xx = xx + (700 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                         Next
 
                         yy = yy + 10
@@ -395,7 +395,7 @@ Public Class CavplusUsersManagement
     Private Sub QueryComboBox_Click(sender As Object, e As EventArgs) Handles QueryComboBox.Click
         Try
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
