@@ -430,7 +430,7 @@ Exit_this_procdure:
                 ' Each column gets 2200 points divided by one less than the column count. With 12
                 ' columns that is 2200 / 11 = 200 points per step. With 7 columns it is 366.67,
                 ' which is rounded each time it is added back into the Integer X.
-                X += (2200 / (C1TrueDBGrid1.Columns.Count - 1))
+                X += (2200 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
             Next
             Y += 10
 
@@ -446,7 +446,7 @@ Exit_this_procdure:
                         ' so MoveFirst and MoveNext on the binding source choose which record is
                         ' printed here.
                         gfx.DrawString(C1TrueDBGrid1.Columns.Item(c).Value.ToString, fontBody, myBrushes, X, Y, PdfSharp.Drawing.XStringFormats.Default)
-                        X += (2200 / (C1TrueDBGrid1.Columns.Count - 1))
+                        X += (2200 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                     Next
                     ' The brush set here is used for the next row, so row 0 prints black, row 1
                     ' magenta, row 2 black, and so on.
@@ -487,7 +487,7 @@ Exit_this_procdure:
                         Y = 80
                         For j As Integer = 0 To C1TrueDBGrid1.Columns.Count - 1
                             gfx.DrawString(C1TrueDBGrid1.Columns.Item(j).Caption.ToString, fontBodyBold, PdfSharp.Drawing.XBrushes.Black, X, Y, PdfSharp.Drawing.XStringFormats.Default)
-                            X += (2200 / (C1TrueDBGrid1.Columns.Count - 1))
+                            X += (2200 / Math.Max(C1TrueDBGrid1.Columns.Count - 1, 1))
                         Next
                         Y += 10
                     End If
