@@ -274,7 +274,7 @@ Partial Public Class ProjectConnection
 
             ' SEND NAME OF ROW ON CLIPBOARD ...
             Clipboard.Clear()
-            Clipboard.SetText(QueryComboBox.Text)
+            If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
 
         Catch ex As Exception
             MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
