@@ -10,9 +10,8 @@ Partial Public Class ProjectManagement
 
     ''' <summary>
     ''' Returns the stored ROUTE_NAME of the first matching row, or Nothing when there is no match
-    ''' or the query fails. A Nothing argument is searched as an empty string. Because the match
-    ''' uses LIKE, % and _ in the argument act as wildcards, and ASCII letters match
-    ''' case-insensitively.
+    ''' or the query fails. A Nothing argument is searched as an empty string. The name must match
+    ''' exactly, as the update of the route does.
     ''' </summary>
     Public Function VerifyRoute(RouteName As String)
         Try
@@ -21,7 +20,7 @@ Partial Public Class ProjectManagement
             sqliteConn.ConnectionString = connString
             sqliteConn.Open()
             Dim tmpQuery As String
-            tmpQuery = "SELECT * FROM TABLE_ROUTE WHERE ROUTE_NAME LIKE @ROUTE_NAME;"
+            tmpQuery = "SELECT * FROM TABLE_ROUTE WHERE ROUTE_NAME = @ROUTE_NAME;"
             Dim CE_dataset As New DataSet
             Dim CE_DataAdapter = New SQLiteDataAdapter(tmpQuery, sqliteConn)
             CE_DataAdapter.SelectCommand.Parameters.AddWithValue("@ROUTE_NAME", If(RouteName, String.Empty))
