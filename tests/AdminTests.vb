@@ -137,6 +137,11 @@ Public Class AdminTests
                  account.EMAIL.Text = "admin@plant.example"
                  account.PASSWORD.Text = "CE2021"
                  Assert.True(account.NEW_PASSWORD.Visible)
+                 account.NEW_PASSWORD.Text = "CE2012"
+                 Click(account, "UpdateAccount_Click")
+                 Assert.Equal("New Password and confirmation do not match ... | Cavplus Enterprise info ...", Messages.Single())
+                 Assert.StartsWith("ADMIN|CE2020|", Users(usersDb).First())
+                 Messages.Clear()
                  account.NEW_PASSWORD.Text = "CE2021"
                  Click(account, "UpdateAccount_Click")
                  Assert.Equal("Account info saved successfully with new Password ... | Cavplus Enterprise info ...", Messages.Single())

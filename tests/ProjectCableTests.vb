@@ -159,13 +159,19 @@ Public Class ProjectCableTests
                  Assert.Equal("1x10", r("SIZE_PROPOSED_FORMATION"))
                  Assert.Equal(71L, r("SIZE_PROPOSED_AMPACITY"))
                  Assert.Equal(1L, r("SIZE_PROPOSED_CABLE_PHASE"))
-                 Assert.True(CDbl(r("SIZE_DV")) > 0)
+                 ' 1.73 x (R 2.3334 x 0.8 + X 0.09 x 0.6) x 60 A x 50 m / 1000 = 9.97 V, 2.49 % of 400 V.
+                 Assert.Equal(2.49, CDbl(r("SIZE_DV")), 2)
                  Assert.Equal("Verified", r("SIZE_I2T_K2S2"))
                  ' PE: 1 kA x sqrt(0.1 s) / 115 = 2.75 mm2, next section 1x4.
                  Assert.Equal("1x4", r("SIZE_PE_PROPOSED_FORMATION"))
+                 Assert.Equal(1.0, CDbl(r("SIZE_PE_PROPOSED_CABLE_PHASE")))
                  Assert.Equal("C1X10", r("SIZE_PROPOSED_SOLVANEX_CODE"))
                  Assert.Equal("C1X10", r("SIZE_PE_PROPOSED_SOLVANEX_CODE"))
                  Assert.Equal("", r("SIZE_PEN_PROPOSED_SOLVANEX_CODE"))
+                 ' A 50 kA fault for 0.1 s heats 1x10 XLPE past k2S2 (143 x 143 x 10 x 10).
+                 pc.SizeValAmpacityCCMax.Text = "50"
+                 Click(pc, "SizeBtnI2TK2S2_Click")
+                 Assert.Equal("NOT verified", pc.SizeValI2TK2S2.Text)
 
                  Click(pc, "InputButton1_Click")
                  pc.C1TrueDBGrid1.Col = pc.C1TrueDBGrid1.Columns.IndexOf("CABLE_NOTE")
@@ -175,6 +181,18 @@ Public Class ProjectCableTests
                  Answers.Enqueue(DialogResult.Yes)
                  Click(pc, "SizeBtnDeleteSizing_Click")
                  Assert.Equal(0L, Query(db, "SELECT COUNT(*) FROM TABLE_CABLE_SIZING").Rows(0)(0))
+
+                 ' The design current follows the system and the power type: 30 kVA / (sqrt(3) x 400 V x 0.9) = 48 A,
+                 ' single phase 30 kW / (400 V x 0.8 x 0.9) = 104 A; an AC system's default power factor is 0.8.
+                 SizingInputs(pc, "3P+PE (motor)", "Apparent Power")
+                 Click(pc, "SizeBtnCalculateAmpacity_Click")
+                 Assert.Equal("48", pc.SizeValAmpacity.Text)
+                 SizingInputs(pc, "1P+N+PE", "Active Power")
+                 Click(pc, "SizeBtnCalculateAmpacity_Click")
+                 Assert.Equal("104", pc.SizeValAmpacity.Text)
+                 Answers.Enqueue(DialogResult.Yes)
+                 Click(pc, "SizeBtnlPowerFactor_Click")
+                 Assert.Equal(0.8D, pc.SizeValPowerFactor.Value)
              End Sub)
     End Sub
 

@@ -118,8 +118,10 @@ Public Class SystemCatalogTests
                  Import(sc, "ImportButton_Click", "cables.csv", header, "C2;3G1.5;FG7OR;10.2;W3;Power", "C3;7G1.5;FG7OR;14;W3;Control")
                  Assert.Contains(Messages, Function(m) m.StartsWith("Imports Wire System database before importing System Cables"))
                  Execute(db, "INSERT INTO SYSTEM_WIRE (WIRE_CODE) VALUES ('W3')")
-                 Execute(db, "INSERT INTO SYSTEM_WIRE_CONNECTION (WIRE_CODE, CONNECTION_NAME) VALUES ('W3', '1'), ('W3', '2'), ('W3', 'PE')")
+                 ' one wire connection is enough
+                 Execute(db, "INSERT INTO SYSTEM_WIRE_CONNECTION (WIRE_CODE, CONNECTION_NAME) VALUES ('W3', '1')")
                  Import(sc, "ImportButton_Click", "cables.csv", header, "C2;3G1.5;FG7OR;10.2;W3;Power", "C3;7G1.5;FG7OR;14;W3;Control")
+                 Execute(db, "INSERT INTO SYSTEM_WIRE_CONNECTION (WIRE_CODE, CONNECTION_NAME) VALUES ('W3', '2'), ('W3', 'PE')")
                  Import(sc, "ImportButton_Click", "cables2.csv", header, "C2;3G1.5;FG7OR;10.4;W3;Power, armoured")
                  Assert.Equal({"C1|13|", "C2|10.4|Power, armoured", "C3|14|Control"}, Rows(db, "SELECT CABLE_CODE, CABLE_DIAMETER, CABLE_DESCRIPTION_1 FROM SYSTEM_CABLE WHERE ID > 1 ORDER BY ID"))
                  Assert.Equal(4, grid.Rows.Count)
