@@ -551,9 +551,8 @@ Partial Public Class ProjectCable
                         SizeValNProposedAmpacity.Text = mydata.Tables("TmpSizingDB").Rows(0).Item("AMPACITY").ToString
                         SizeValNProposedTable.Text = mydata.Tables("TmpSizingDB").Rows(0).Item("TABLE").ToString
                         ' Rounds NAmp × CF / AMPACITY up. The row has already passed AMPACITY > NAmp
-                        ' × CF, so the ratio is below 1 and any positive ratio gives 1.
-                        ' Example: NAmp 100, CF 0.8
-                        ' and AMPACITY 120 give 0.667, shown as 1.
+                        ' × CF, so the ratio is below 1 and any positive ratio gives 1. Example:
+                        ' NAmp 100, CF 0.8 and AMPACITY 120 give 0.667, shown as 1.
                         SizeValNProposedCablePhase.Text = Math.Ceiling(Convert.ToDouble((SizeValNAmpacity.Value / mydata.Tables("TmpSizingDB").Rows(0).Item("AMPACITY")) * SizeValAmpacityCorrectionFactors.Value))
                     Else
                         MsgBox("Proposed Ampacity not verify with current parameter ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
