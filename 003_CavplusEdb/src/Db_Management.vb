@@ -13,9 +13,10 @@ Public Class Db_Management
     Public Shared Sub CreateDB(ByVal Project_Db_Path As String, ByVal Project_Db_Name As String)
         ' The path and name are joined with one backslash. For example, "D:\Jobs" and "Plant.db"
         ' give "D:\Jobs\Plant.db", so the folder is expected without a trailing separator.
+        Dim newProject_Db_Connection As SQLiteConnection = Nothing
         Try
             'Create new SqllConnectioni
-            Dim newProject_Db_Connection As New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True;")
+            newProject_Db_Connection = New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True;")
             'Open Db
             newProject_Db_Connection.Open()
             'Create SqlCommand ad Execute
@@ -54,8 +55,8 @@ Public Class Db_Management
                                         [DRAWING_NOTE] VARCHAR(250),
                                         [DRAWING_REV] VARCHAR(250), 
                                         CHECK(LENGTH([DRAWING_TITLE]) <= 250), 
-                                        CHECK(LENGTH([DRAWING_TITLE]) <= 250), 
-                                        CHECK(LENGTH([DRAWING_TITLE]) <= 250), 
+                                        CHECK(LENGTH([DRAWING_NOTE]) <= 250), 
+                                        CHECK(LENGTH([DRAWING_REV]) <= 250), 
                                         CHECK(LENGTH([DRAWING_NUMBER]) <= 250), 
                                         CHECK(LENGTH([PROJECT_FRAMEWORK]) <= 50));"
             'Execute
@@ -629,7 +630,7 @@ Public Class Db_Management
                                         CHECK(LENGTH([CABLE_JET]) <= 12), 
                                         CHECK(LENGTH([WP_CABLE_AREA]) <= 250),
                                         CHECK(LENGTH([REEL_NAME]) <= 250), 
-                                        CHECK(LENGTH([REEL_REVISION]) <= 1),                                         
+                                        CHECK(LENGTH([REEL_REVISION]) <= 2),                                         
                                         CHECK(LENGTH([CABLE_3D_REFNO]) <= 50), 
                                         CHECK(LENGTH([CABLE_NOTE]) <= 250), 
                                         CHECK(LENGTH([CABLE_NOISE_LEVEL]) <= 1), 
@@ -1154,6 +1155,7 @@ Public Class Db_Management
             ' The exception is shown and swallowed. The caller continues as if the call had
             ' returned normally, and the file may hold only the tables created before the failing
             ' statement.
+            If newProject_Db_Connection IsNot Nothing Then newProject_Db_Connection.Dispose()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
         End Try
     End Sub
@@ -1167,9 +1169,10 @@ Public Class Db_Management
         ' Builds the cable print file. Unlike the project schema, PROJECT_FRAMEWORK here has no
         ' REFERENCES, so rows can be written without a PROJECT_DOCUMENT table, which this file
         ' does not have.
+        Dim newProject_Db_Connection As SQLiteConnection = Nothing
         Try
             'Create new SqllConnectioni
-            Dim newProject_Db_Connection As New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True;")
+            newProject_Db_Connection = New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True;")
             'Open Db
             newProject_Db_Connection.Open()
             'Create SqlCommand ad Execute
@@ -1392,7 +1395,7 @@ Public Class Db_Management
                                         CHECK(LENGTH([CABLE_JET]) <= 12), 
                                         CHECK(LENGTH([WP_CABLE_AREA]) <= 250),
                                         CHECK(LENGTH([REEL_NAME]) <= 250), 
-                                        CHECK(LENGTH([REEL_REVISION]) <= 1), 
+                                        CHECK(LENGTH([REEL_REVISION]) <= 2), 
                                         CHECK(LENGTH([CABLE_NOTE]) <= 250), 
                                         CHECK(LENGTH([CABLE_NOISE_LEVEL]) <= 1), 
                                         CHECK(LENGTH([CABLE_TO_TERMINAL]) <= 100), 
@@ -1593,6 +1596,7 @@ Public Class Db_Management
         Catch ex As Exception
             ' The error is shown and not rethrown, so the caller cannot detect a half-built print
             ' file.
+            If newProject_Db_Connection IsNot Nothing Then newProject_Db_Connection.Dispose()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
         End Try
     End Sub
@@ -1605,9 +1609,10 @@ Public Class Db_Management
     Public Shared Sub CreateDB_PrintTI(ByVal Project_Db_Path As String, ByVal Project_Db_Name As String)
         ' Builds the interconnection print file with 9 tables and 20 indexes, 29 statements in
         ' all, each committed on its own.
+        Dim newProject_Db_Connection As SQLiteConnection = Nothing
         Try
             'Create new SqllConnectioni
-            Dim newProject_Db_Connection As New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True;")
+            newProject_Db_Connection = New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True;")
             'Open Db
             newProject_Db_Connection.Open()
             'Create SqlCommand ad Execute
@@ -1793,7 +1798,7 @@ Public Class Db_Management
                                         CHECK(LENGTH([CABLE_JET]) <= 12), 
                                         CHECK(LENGTH([WP_CABLE_AREA]) <= 250),
                                         CHECK(LENGTH([REEL_NAME]) <= 250),
-                                        CHECK(LENGTH([REEL_REVISION]) <= 1),
+                                        CHECK(LENGTH([REEL_REVISION]) <= 2),
                                         CHECK(LENGTH([CABLE_NOTE]) <= 250),
                                         CHECK(LENGTH([CABLE_NOISE_LEVEL]) <= 1),
                                         CHECK(LENGTH([CABLE_TO_TERMINAL]) <= 100),
@@ -1980,6 +1985,7 @@ Public Class Db_Management
 
         Catch ex As Exception
             ' Shown and swallowed. Tables created before the failing statement remain in the file.
+            If newProject_Db_Connection IsNot Nothing Then newProject_Db_Connection.Dispose()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
         End Try
     End Sub
@@ -1992,9 +1998,10 @@ Public Class Db_Management
     Public Shared Sub CreateDB_PrintTCI(ByVal Project_Db_Path As String, ByVal Project_Db_Name As String)
         ' Builds the cable installation print file with 12 tables and 25 indexes, 37 statements
         ' committed one by one.
+        Dim newProject_Db_Connection As SQLiteConnection = Nothing
         Try
             'Create new SqllConnectioni
-            Dim newProject_Db_Connection As New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True")
+            newProject_Db_Connection = New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True")
             'Open Db
             newProject_Db_Connection.Open()
             'Create SqlCommand ad Execute
@@ -2201,7 +2208,7 @@ Public Class Db_Management
                                         CHECK(LENGTH([CABLE_JET]) <= 12), 
                                         CHECK(LENGTH([WP_CABLE_AREA]) <= 250),
                                         CHECK(LENGTH([REEL_NAME]) <= 250),
-                                        CHECK(LENGTH([REEL_REVISION]) <= 1),
+                                        CHECK(LENGTH([REEL_REVISION]) <= 2),
                                         CHECK(LENGTH([CABLE_NOTE]) <= 250),
                                         CHECK(LENGTH([CABLE_NOISE_LEVEL]) <= 1),
                                         CHECK(LENGTH([CABLE_TO_TERMINAL]) <= 100),
@@ -2467,6 +2474,7 @@ Public Class Db_Management
 
         Catch ex As Exception
             ' Shown and swallowed; the caller gets no signal that the file is incomplete.
+            If newProject_Db_Connection IsNot Nothing Then newProject_Db_Connection.Dispose()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
         End Try
     End Sub
@@ -2479,9 +2487,10 @@ Public Class Db_Management
     Public Shared Sub CreateDB_PrintTRo(ByVal Project_Db_Path As String, ByVal Project_Db_Name As String)
         ' Builds the route print file with 8 tables and 17 indexes, 25 statements committed one by
         ' one.
+        Dim newProject_Db_Connection As SQLiteConnection = Nothing
         Try
             'Create new SqllConnectioni
-            Dim newProject_Db_Connection As New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True;")
+            newProject_Db_Connection = New SQLiteConnection("Data Source=" & Project_Db_Path & "\" & Project_Db_Name & ";Version=3;New=True;")
             'Open Db
             newProject_Db_Connection.Open()
             'Create SqlCommand ad Execute
@@ -2656,7 +2665,7 @@ Public Class Db_Management
                                         CHECK(LENGTH([CABLE_JET]) <= 12), 
                                         CHECK(LENGTH([WP_CABLE_AREA]) <= 250),
                                         CHECK(LENGTH([REEL_NAME]) <= 250),
-                                        CHECK(LENGTH([REEL_REVISION]) <= 1),
+                                        CHECK(LENGTH([REEL_REVISION]) <= 2),
                                         CHECK(LENGTH([CABLE_NOTE]) <= 250),
                                         CHECK(LENGTH([CABLE_NOISE_LEVEL]) <= 1),
                                         CHECK(LENGTH([CABLE_TO_TERMINAL]) <= 100),
@@ -2838,6 +2847,7 @@ Public Class Db_Management
 
         Catch ex As Exception
             ' Shown and swallowed, as in the other creation methods.
+            If newProject_Db_Connection IsNot Nothing Then newProject_Db_Connection.Dispose()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
         End Try
     End Sub
@@ -2851,11 +2861,12 @@ Public Class Db_Management
         ' Brings an existing project file up to the current column set in two steps. Each step
         ' checks one marker column and, if it is absent, adds a group of columns with ALTER TABLE
         ' and then runs VACUUM.
+        Dim newConnection As SQLiteConnection = Nothing
+        Dim systemTransaction As SQLiteTransaction = Nothing
         Try
             Dim systemColumnCount As Integer = 0
             Dim sql_Begin As String = Nothing
             Dim sql As String = Nothing
-            Dim newConnection As SQLiteConnection
             Dim systemDataSet As DataSet
             Dim systemDataAdapter As SQLiteDataAdapter
             ' Set only when a step actually ran its ALTERs, so the version message appears only
@@ -2904,6 +2915,8 @@ Public Class Db_Management
             If Aggiorna_Trovato = True Then
 
                 Dim systemCommand As SQLiteCommand = newConnection.CreateCommand
+                systemTransaction = newConnection.BeginTransaction()
+                systemCommand.Transaction = systemTransaction
                 ' ADD appends the column at the end of the table. Every existing row reads NULL in
                 ' it, since no default is given.
                 sql = ("ALTER TABLE TABLE_CABLE ADD CABLE_JET VARCHAR(12) NULL ;")
@@ -2917,9 +2930,8 @@ Public Class Db_Management
                 systemCommand.ExecuteNonQuery()
 
                 ' If any heading table already has CLIENT_NAME_EXTENDED, that ALTER fails and the
-                ' remaining ones are not run. Because CABLE_JET is already committed by then,
-                ' every later run skips this whole block, and the heading tables after the failing
-                ' one keep lacking the column.
+                ' remaining ones are not run. The transaction is then not committed, so CABLE_JET
+                ' is not kept either and a later run tries this whole block again.
                 sql = ("ALTER TABLE HEADING_TABLE_CABLE ADD CLIENT_NAME_EXTENDED VARCHAR(250) NULL ;")
                 systemCommand.CommandText = sql
                 systemCommand.ExecuteNonQuery()
@@ -2941,6 +2953,8 @@ Public Class Db_Management
                 sql = ("ALTER TABLE HEADING_TABLE_ROUTE ADD CLIENT_NAME_EXTENDED VARCHAR(250) NULL ;")
                 systemCommand.CommandText = sql
                 systemCommand.ExecuteNonQuery()
+
+                systemTransaction.Commit()
 
                 ' VACUUM rewrites the whole file into a compact copy. It needs free disk space for
                 ' a temporary copy about as large as the database.
@@ -2999,6 +3013,8 @@ Public Class Db_Management
             If Aggiorna_Trovato_2 = True Then
 
                 Dim systemCommand As SQLiteCommand = newConnection.CreateCommand
+                systemTransaction = newConnection.BeginTransaction()
+                systemCommand.Transaction = systemTransaction
                 ' The new column is nullable with no default, so existing heading rows read NULL.
                 ' The 10 in VARCHAR(10) is not enforced here, unlike the CHECK that CreateDB adds.
                 sql = ("ALTER TABLE HEADING_TABLE_CABLE ADD PROJECT_CONTRACT VARCHAR(10) NULL ;")
@@ -3023,6 +3039,8 @@ Public Class Db_Management
                 systemCommand.CommandText = sql
                 systemCommand.ExecuteNonQuery()
 
+                systemTransaction.Commit()
+
                 ' A second VACUUM, run only when step 2 changed the file. A file that needs both
                 ' steps is therefore rewritten twice in one call.
                 sql = ("VACUUM;")
@@ -3037,13 +3055,16 @@ Public Class Db_Management
             If Aggiornato = True Then MsgBox("Cavplus database update to Version 3.1.0.0 ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
 
             ' Reached only when step 2 finished without an exception. On any error, the Catch runs
-            ' instead and this connection is left for the garbage collector.
+            ' instead and releases the connection.
             newConnection.Close()
 
 
         Catch ex As Exception
             ' Any failure in either step ends up here. The message is shown and the exception
             ' swallowed, so the caller cannot tell a current file from a partly upgraded one.
+            ' Disposing a transaction that was not committed rolls its ALTERs back.
+            If systemTransaction IsNot Nothing Then systemTransaction.Dispose()
+            If newConnection IsNot Nothing Then newConnection.Dispose()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
         End Try
     End Sub
