@@ -5,7 +5,7 @@ Imports CavplusENTERPRISE
 Public Class PrintDocumentTests
 
     ' A project with framework FW1 holding headings, a reference drawing, chapters for boards QE1 and QE2,
-    ' three cables of two codes, their connections and routes; FW1 selected, the report templates in place.
+    ' three cables of two codes (reel revisions B1, B, none), their connections and routes; FW1 selected, the report templates in place.
     Private Shared Function PrintProject() As CavplusE
         Dim main = OpenMainWindow()
         Dim db = OpenProject(main)
@@ -17,10 +17,10 @@ Public Class PrintDocumentTests
         For Each t In {"CHAPTER_TABLE_CABLE", "CHAPTER_TABLE_INTERCONNECTION"}
             Execute(db, "INSERT INTO " & t & " (PROJECT_FRAMEWORK, CABLE_REFERENCE_BOARD, CHAPTER_NUMBER) VALUES ('FW1', 'QE1', 1), ('FW1', 'QE2', 2)")
         Next
-        Execute(db, "INSERT INTO TABLE_CABLE (PROJECT_FRAMEWORK, CABLE_REVISION, CABLE_NAME, CABLE_CODE, CABLE_REFERENCE_BOARD, CABLE_FROM_BOARD, CABLE_FROM_TERMINAL, CABLE_TO_BOARD, CABLE_TO_TERMINAL, CABLE_NOISE_LEVEL, CABLE_LENGTH_INITIAL, CABLE_LENGTH_FINAL, CABLE_LENGTH_PRELIMINARY, CABLE_LENGTH_3D) VALUES " &
-                "('FW1', 'A', 'QE1-W001', 'C3G25', 'QE1', 'QE1', 'X1', 'M101', 'U', 'P', 2, 1.5, 30, 21.2), " &
-                "('FW1', 'A', 'QE1-W002', 'C3G25', 'QE1', 'QE1', 'X2', 'M102', 'U', 'P', 0, 0, 40, 33.6), " &
-                "('FW1', 'A', 'QE2-W001', 'C2X15', 'QE2', 'QE2', 'X9', 'LS201', 'A', 'C', 1, 1, 25, 18)")
+        Execute(db, "INSERT INTO TABLE_CABLE (PROJECT_FRAMEWORK, CABLE_REVISION, CABLE_NAME, CABLE_CODE, CABLE_REFERENCE_BOARD, CABLE_FROM_BOARD, CABLE_FROM_TERMINAL, CABLE_TO_BOARD, CABLE_TO_TERMINAL, CABLE_NOISE_LEVEL, CABLE_LENGTH_INITIAL, CABLE_LENGTH_FINAL, CABLE_LENGTH_PRELIMINARY, CABLE_LENGTH_3D, REEL_REVISION) VALUES " &
+                "('FW1', 'A', 'QE1-W001', 'C3G25', 'QE1', 'QE1', 'X1', 'M101', 'U', 'P', 2, 1.5, 30, 21.2, 'B1'), " &
+                "('FW1', 'A', 'QE1-W002', 'C3G25', 'QE1', 'QE1', 'X2', 'M102', 'U', 'P', 0, 0, 40, 33.6, 'B'), " &
+                "('FW1', 'A', 'QE2-W001', 'C2X15', 'QE2', 'QE2', 'X9', 'LS201', 'A', 'C', 1, 1, 25, 18, NULL)")
         For Each c In {"QE1-W001|L1|X1:1|M101:U", "QE1-W001|L2|X1:2|M101:V", "QE2-W001|L1|X9:1|LS201:1"}
             Dim p = c.Split("|"c)
             Execute(db, "INSERT INTO TABLE_INTERCONNECTION (CABLE_NAME, CONNECTION_REVISION, CONNECTION_FROM, CONNECTION_TO, WIRE_NUMBER) VALUES (@c, 'A', @f, @t, @w)", "@c", p(0), "@w", p(1), "@f", p(2), "@t", p(3))

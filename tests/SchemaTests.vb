@@ -28,9 +28,13 @@ Public Class SchemaTests
             cmd.CommandText = "CREATE TABLE TABLE_CABLE (ID Integer PRIMARY KEY, CABLE_NAME VARCHAR(100)); CREATE TABLE PROJECT_DOCUMENT (ID Integer PRIMARY KEY, PROJECT_FRAMEWORK VARCHAR(50)); CREATE TABLE HEADING_TABLE_CABLE (ID Integer PRIMARY KEY);"
             cmd.ExecuteNonQuery()
         End Using
+        ' HEADING_TABLE_CABLE_INSTALLATION is missing, so the first step stops there and keeps none of its columns
         OnUi(Sub() CavplusE_db.Db_Management.AggiornaDB(folder, "old.cavdb"))
-        Dim columns = Query(db, "PRAGMA table_info(TABLE_CABLE)").Rows.Cast(Of DataRow).Select(Function(r) r("name").ToString).ToList()
-        Assert.Contains("CABLE_JET", columns)
+        Assert.DoesNotContain("CABLE_JET", Rows(db, "SELECT name FROM pragma_table_info('TABLE_CABLE')"))
+        Execute(db, "CREATE TABLE HEADING_TABLE_CABLE_INSTALLATION (ID Integer PRIMARY KEY); CREATE TABLE HEADING_TABLE_INTERCONNECTION (ID Integer PRIMARY KEY); CREATE TABLE HEADING_TABLE_REEL (ID Integer PRIMARY KEY); CREATE TABLE HEADING_TABLE_ROUTE (ID Integer PRIMARY KEY);")
+        OnUi(Sub() CavplusE_db.Db_Management.AggiornaDB(folder, "old.cavdb"))
+        Assert.Contains("CABLE_JET", Rows(db, "SELECT name FROM pragma_table_info('TABLE_CABLE')"))
+        Assert.Equal({"ID", "CLIENT_NAME_EXTENDED", "PROJECT_CONTRACT"}, Rows(db, "SELECT name FROM pragma_table_info('HEADING_TABLE_ROUTE')"))
     End Sub
 
     <Fact>
