@@ -76,7 +76,7 @@ Partial Public Class ProjectCable
             Dim Cmd As String = Nothing
             ' The table is chosen by exact, case-sensitive match on these two texts. Any other
             ' text leaves Cmd as Nothing and no table is chosen for the query.
-            If CType(SizeValConductor.Text, String) = "COPPER" Then
+            If SizeValConductor.Text = "COPPER" Then
                 ' LIKE with a bound value and no wildcard acts as an equality test,
                 ' case-insensitive for ASCII in SQLite; a % or _ in the combo text would act as a
                 ' wildcard. SECTION below the start, in descending order with LIMIT 1, returns
@@ -89,7 +89,7 @@ Partial Public Class ProjectCable
                            ORDER BY SECTION DESC
                            LIMIT 1;"
 
-            ElseIf CType(SizeValConductor.Text, String) = "ALLUMINIUM" Then
+            ElseIf SizeValConductor.Text = "ALLUMINIUM" Then
                 Cmd = "SELECT * FROM AMPACITY_CABLES_ALLUMINIUM 
                            WHERE 
                            LAYING LIKE @Laying AND 
@@ -214,7 +214,7 @@ Partial Public Class ProjectCable
             ConnectionString.Open()
 
             Dim Cmd As String = Nothing
-            If CType(SizeValConductor.Text, String) = "COPPER" Then
+            If SizeValConductor.Text = "COPPER" Then
                 ' SECTION above the start, in ascending order with LIMIT 1, gives the next larger
                 ' section. An equal section is skipped, so a found row always moves the proposal.
                 Cmd = "SELECT * FROM AMPACITY_CABLES_COPPER 
@@ -225,7 +225,7 @@ Partial Public Class ProjectCable
                            ORDER BY SECTION ASC
                            LIMIT 1;"
 
-            ElseIf CType(SizeValConductor.Text, String) = "ALLUMINIUM" Then
+            ElseIf SizeValConductor.Text = "ALLUMINIUM" Then
                 Cmd = "SELECT * FROM AMPACITY_CABLES_ALLUMINIUM 
                            WHERE 
                            LAYING LIKE @Laying AND 
@@ -394,7 +394,7 @@ Partial Public Class ProjectCable
             ConnectionString.Open()
 
             Dim Cmd As String = Nothing
-            If CType(SizeValConductor.Text, String) = "COPPER" Then
+            If SizeValConductor.Text = "COPPER" Then
                 ' Greater-or-equal with ascending order picks the smallest table section not below
                 ' the computed minimum, so a table section exactly equal to it is kept.
                 Cmd = "SELECT * FROM AMPACITY_CABLES_COPPER 
@@ -405,7 +405,7 @@ Partial Public Class ProjectCable
                            ORDER BY SECTION ASC
                            LIMIT 1;"
 
-            ElseIf CType(SizeValConductor.Text, String) = "ALLUMINIUM" Then
+            ElseIf SizeValConductor.Text = "ALLUMINIUM" Then
                 Cmd = "SELECT * FROM AMPACITY_CABLES_ALLUMINIUM 
                            WHERE 
                            LAYING LIKE @Laying AND 
@@ -528,7 +528,7 @@ Partial Public Class ProjectCable
             ConnectionString.Open()
 
             Dim Cmd As String = Nothing
-            If CType(SizeValConductor.Text, String) = "COPPER" Then
+            If SizeValConductor.Text = "COPPER" Then
                 Cmd = "SELECT * FROM AMPACITY_CABLES_COPPER 
                            WHERE 
                            LAYING LIKE @Laying AND 
@@ -537,7 +537,7 @@ Partial Public Class ProjectCable
                            ORDER BY SECTION DESC
                            LIMIT 1;"
 
-            ElseIf CType(SizeValConductor.Text, String) = "ALLUMINIUM" Then
+            ElseIf SizeValConductor.Text = "ALLUMINIUM" Then
                 Cmd = "SELECT * FROM AMPACITY_CABLES_ALLUMINIUM 
                            WHERE 
                            LAYING LIKE @Laying AND 
