@@ -210,7 +210,7 @@ Partial Public Class CavplusE
     End Sub
 
     '----------------------------------------------------------------------------
-    ' CAVPLUS ACCOUNT - Create/Edit/View CavplusE users - STEP 1
+    ' CAVPLUS ACCOUNT - Create/Edit/View CavplusE users
     '----------------------------------------------------------------------------
     Private Sub AccountButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AccountButton.Click
         Try
@@ -243,7 +243,7 @@ Partial Public Class CavplusE
     End Sub
 
     '----------------------------------------------------------------------------
-    ' CAVPLUS USER LOGGED - Manage CavplusE users allowed - STEP 2
+    ' CAVPLUS USER LOGGED - Manage CavplusE users allowed
     '----------------------------------------------------------------------------
     Private Sub UsersLoggedButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UsersLoggedButton.Click
         Try
@@ -418,7 +418,7 @@ Partial Public Class CavplusE
     End Sub
 
     '----------------------------------------------------------------------------
-    ' CAVPLUS USERS MANAGEMENT - Users Db Import/Export & more - STEP 2.5
+    ' CAVPLUS USERS MANAGEMENT - Users Db Import/Export & more
     '----------------------------------------------------------------------------
     Private Sub UsersManagementButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UsersManagementButton.Click
         Try
@@ -486,7 +486,7 @@ Partial Public Class CavplusE
     End Sub
 
     '----------------------------------------------------------------------------
-    ' CAVPLUS IMPORT CVO XML - STEP 3 
+    ' CAVPLUS IMPORT CVO XML
     '                                - Raggruppamento dei Cavi secondo logiche predefinite 
     '                                     (destinazioni comuni, sezioni conduttori) 
     '                                - Generazione troncamento cavo-potenza per singolo argano
@@ -512,7 +512,6 @@ Partial Public Class CavplusE
             ' check is the only message the user sees.
             If Verify_User_Logged() = False Then Exit Sub
 
-            'STEP 1
             ' Check existing instance of CavplusImportCEVOXML
             Dim co As Integer
 
