@@ -63,7 +63,7 @@ Partial Public Class PrintInterconnectionDatabase
             ' This lets the wait cursor paint before the print form is built.
             Application.DoEvents()
 
-            ' The print view opens as an MDI child of PelrerioE, filling it, and gets this form's
+            ' The print view opens as an MDI child of CavplusE, filling it, and gets this form's
             ' table, file, note type and logo.
             Dim VModule As New PrintInterconnection(CE_TableName, CE_FilePrinting, CE_NoteType, CE_Logo) With {.MdiParent = CavplusE, .Dock = DockStyle.Fill}
             VModule.Show()
@@ -395,7 +395,7 @@ Partial Public Class PrintInterconnectionDatabase
                     ' already filters on it.
                     If C1TrueDBGrid1.Columns(i).DataField.ToString <> "PROJECT_FRAMEWORK" Then
 
-                        '  Search loop active per recors where Project_Framework = My.Settings.PelrerioE_PrjDB_Framework ... 
+                        '  Search loop active per recors where Project_Framework = My.Settings.CavplusE_PrjDB_Framework ... 
                         CE_SearchQueryString &= " (PROJECT_FRAMEWORK LIKE '" & My.Settings.CavplusE_PrjDB_Framework & "'" & " AND " & C1TrueDBGrid1.Columns(i).DataField.ToString & " LIKE '" & CE_SearchIputString & "') "
 
                         ' " OR" goes between clauses but not after the last column. With

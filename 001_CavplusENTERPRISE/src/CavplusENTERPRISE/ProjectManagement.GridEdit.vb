@@ -158,7 +158,7 @@ Partial Public Class ProjectManagement
                 conn.Close()
             End If
             ' Changing the framework invalidates the remembered revisions, so they are cleared and
-            ' the parent window's labels are refreshed. This requires MdiParent to be a PelrerioE.
+            ' the parent window's labels are refreshed. This requires MdiParent to be a CavplusE.
             ' If it is not, the exception cancels the move, but only after the UPDATE above has
             ' already run.
             If C1TrueDBGrid1.Columns(C1TrueDBGrid1.Col).DataField.ToString = "PROJECT_FRAMEWORK" Then
