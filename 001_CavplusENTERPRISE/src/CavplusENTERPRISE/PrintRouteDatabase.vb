@@ -101,7 +101,7 @@ Public Class PrintRouteDatabase
         Catch ex As Exception
             ' Every handler reports errors the same way, with a message box and the message plus
             ' stack trace placed on the clipboard.
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -141,7 +141,7 @@ Public Class PrintRouteDatabase
             C1TrueDBGrid1.SaveLayout(My.Settings.User_MYDOCUMENT_XMLGRID_FOLDER & "\" & "CEnterprise_Grid_PrintRouteDatabase.xml")
             Me.Visible = False
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -163,7 +163,7 @@ Public Class PrintRouteDatabase
             Application.DoEvents()
             Me.Close()
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -212,7 +212,7 @@ Public Class PrintRouteDatabase
             C1TrueDBGrid1.Splits(0).DisplayColumns("PROJECT_FRAMEWORK").Locked = True
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -235,7 +235,7 @@ Public Class PrintRouteDatabase
             Me.Cursor = Cursors.Default
             Application.DoEvents()
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -273,7 +273,7 @@ Public Class PrintRouteDatabase
             Me.Cursor = Cursors.Default
             Application.DoEvents()
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -295,7 +295,7 @@ Public Class PrintRouteDatabase
             Me.Cursor = Cursors.Default
             Application.DoEvents()
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -308,7 +308,7 @@ Public Class PrintRouteDatabase
 
             C1TrueDBGrid1.ExportTo()
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -321,7 +321,7 @@ Public Class PrintRouteDatabase
             Clipboard.Clear()
             Clipboard.SetText(Me.RibbonButton1.Text)
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -449,7 +449,7 @@ Public Class PrintRouteDatabase
             Process.Start(Percorso_Nome)
             Me.Cursor = Cursors.Default
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -462,7 +462,7 @@ Public Class PrintRouteDatabase
             Clipboard.Clear()
             If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -478,7 +478,7 @@ Public Class PrintRouteDatabase
             Me.QueryComboBox.Items.Add(Clipboard.GetText)
             Me.QueryComboBox.SelectedIndex = Me.QueryComboBox.Items.Count - 1
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -503,7 +503,7 @@ Public Class PrintRouteDatabase
             Application.DoEvents()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -674,7 +674,7 @@ Public Class PrintRouteDatabase
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise Error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise Error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -696,7 +696,7 @@ Public Class PrintRouteDatabase
             Pannello_Procedura.Show()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -908,7 +908,7 @@ Public Class PrintRouteDatabase
 
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -970,7 +970,7 @@ Public Class PrintRouteDatabase
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -989,7 +989,7 @@ Public Class PrintRouteDatabase
                 Me.CE_NoteType = My.Settings.User_MYDOCUMENT_XMLREPORT_FOLDER & "\" & "CEnterprise_ReportNote_TRo_" & My.Settings.PRJ_CurrentFrameworkLanguage & "_BD.RTF"
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1003,7 +1003,7 @@ Public Class PrintRouteDatabase
                 Me.CE_NoteType = My.Settings.User_MYDOCUMENT_XMLREPORT_FOLDER & "\" & "CEnterprise_ReportNote_TRo_" & My.Settings.PRJ_CurrentFrameworkLanguage & "_DD.RTF"
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1017,7 +1017,7 @@ Public Class PrintRouteDatabase
                 Me.CE_NoteType = My.Settings.User_MYDOCUMENT_XMLREPORT_FOLDER & "\" & "CEnterprise_ReportNote_TRo_" & My.Settings.PRJ_CurrentFrameworkLanguage & "_PROJECT.RTF"
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1034,7 +1034,7 @@ Public Class PrintRouteDatabase
                 Me.CE_Logo = "LogoDC"
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1048,7 +1048,7 @@ Public Class PrintRouteDatabase
                 Me.CE_Logo = "LogoDA"
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1084,7 +1084,7 @@ Public Class PrintRouteDatabase
             sqliteFix_Connection.Close()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1156,7 +1156,7 @@ Public Class PrintRouteDatabase
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             ' A failed UPDATE also cancels the move, so the cursor stays on the cell that was not
@@ -1231,7 +1231,7 @@ Public Class PrintRouteDatabase
             C1TrueDBGrid1.Columns("PROJECT_FRAMEWORK").Value = My.Settings.CavplusE_PrjDB_Framework
             Me.CE_VerifyNewRow = False
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             e.Cancel = True
@@ -1256,7 +1256,7 @@ Public Class PrintRouteDatabase
             C1TrueDBGrid1.FirstRow = Me.CE_CheckFirstRow
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1268,7 +1268,7 @@ Public Class PrintRouteDatabase
         Try
             Me.CE_CheckTimestamp = System.DateTime.UtcNow
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1287,7 +1287,7 @@ Public Class PrintRouteDatabase
                 C1TrueDBGrid1.EditActive = True
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1317,7 +1317,7 @@ Public Class PrintRouteDatabase
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             Return Nothing
@@ -1355,7 +1355,7 @@ Public Class PrintRouteDatabase
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1373,7 +1373,7 @@ Public Class PrintRouteDatabase
             C1TrueDBGrid1.Select()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1408,7 +1408,7 @@ Public Class PrintRouteDatabase
                 C1TrueDBGrid1.Delete(C1TrueDBGrid1.Row)
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1454,7 +1454,7 @@ Public Class PrintRouteDatabase
                 MsgBox("Data deleted permanently ... ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1472,7 +1472,7 @@ Public Class PrintRouteDatabase
                 Aggiorna_Dati_Griglia()
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1485,7 +1485,7 @@ Public Class PrintRouteDatabase
             Aggiorna_Dati_Griglia()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1582,7 +1582,7 @@ Public Class PrintRouteDatabase
             Application.DoEvents()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally

@@ -13,7 +13,7 @@ Partial Public Class ProjectCable
             ' because the K2A and K2B lookups match the text as typed against the database.
             If String.IsNullOrEmpty(SizeValInsulation.Text) = False Then
                 If Not SizeValInsulation.Items.ContainsText(SizeValInsulation.Text) Then
-                    MsgBox("Currente value not correct ! " + ControlChars.NewLine + "Select data from list", 16 + 0, "Cavplus Enterprise info ...")
+                    MsgBox("Currente value not correct ! " + ControlChars.NewLine + "Select data from list", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
                     SizeValInsulation.Text = Nothing
                 End If
 
@@ -43,7 +43,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             ' 16 is the critical icon and 64, used in the info messages, is the information icon.
             ' The added 0 selects the OK button alone.
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             ' The literal "Stack Trace:" text keeps the string non-empty, which SetText requires.
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
@@ -70,7 +70,7 @@ Partial Public Class ProjectCable
             SizeValAmpacityDerated.Text = Nothing
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -93,7 +93,7 @@ Partial Public Class ProjectCable
             SizeValCustomDerating.Text = "1"
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -113,7 +113,7 @@ Partial Public Class ProjectCable
             SizeValAmpacityDerated.Text = Nothing
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -130,7 +130,7 @@ Partial Public Class ProjectCable
             SizeValAmpacityCorrectionFactors.Text = Nothing
             SizeValAmpacityDerated.Text = Nothing
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -146,7 +146,7 @@ Partial Public Class ProjectCable
 
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -164,7 +164,7 @@ Partial Public Class ProjectCable
             SizeValAmpacityDerated.Text = Nothing
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -177,7 +177,7 @@ Partial Public Class ProjectCable
             ' Ambient temperature is required before the lookup. The insulation is not checked
             ' here, and when it is empty the lookup ends in the "not applicable" message instead.
             If String.IsNullOrEmpty(SizeValTemperatureAmbient.Text) = True Then
-                MsgBox("Temperature Ambient value not correct ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Temperature Ambient value not correct ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
                 Exit Sub
             End If
 
@@ -223,14 +223,14 @@ Partial Public Class ProjectCable
                 ' The field is emptied rather than left with an earlier factor that belonged to
                 ' different inputs.
                 SizeValK2A.Text = Nothing
-                MsgBox("Coefficient not applicable in relation to the reference parameters ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Coefficient not applicable in relation to the reference parameters ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
             End If
 
             tmpConnection.Close()
             tmpConnection.Dispose()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -245,7 +245,7 @@ Partial Public Class ProjectCable
             SizeValAmpacityDerated.Text = Nothing
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -257,7 +257,7 @@ Partial Public Class ProjectCable
         Try
             ' K3A is keyed only on the number of circuits, so that is the only input checked.
             If String.IsNullOrEmpty(SizeValCircuitNumbers.Text) = True Then
-                MsgBox("Circuit Numbers value not correct ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Circuit Numbers value not correct ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
                 Exit Sub
             End If
 
@@ -289,14 +289,14 @@ Partial Public Class ProjectCable
                 SizeValK3A.Text = ds.Tables("TmpSizingDB").Rows(0)("FACTOR_K3A").ToString
             Else
                 SizeValK3A.Text = Nothing
-                MsgBox("Coefficient not applicable in relation to the reference parameter ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Coefficient not applicable in relation to the reference parameter ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
             End If
 
             tmpConnection.Close()
             tmpConnection.Dispose()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -315,7 +315,7 @@ Partial Public Class ProjectCable
                         'OK
 
                     Case Else
-                        MsgBox("Currente value not correct ! " + ControlChars.NewLine + "Select data from list", 16 + 0, "Cavplus Enterprise info ...")
+                        MsgBox("Currente value not correct ! " + ControlChars.NewLine + "Select data from list", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
                         SizeValSoilThermalResistivity.Text = Nothing
 
                 End Select
@@ -331,7 +331,7 @@ Partial Public Class ProjectCable
             SizeValAmpacityDerated.Text = Nothing
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -346,7 +346,7 @@ Partial Public Class ProjectCable
             SizeValAmpacityDerated.Text = Nothing
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -357,7 +357,7 @@ Partial Public Class ProjectCable
     Private Sub SizeBtnK1_Click(sender As Object, e As EventArgs) Handles SizeBtnK1.Click
         Try
             If String.IsNullOrEmpty(SizeValSoilThermalResistivity.Text) = True Then
-                MsgBox("Soil Thermal Resistivity value not correct ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Soil Thermal Resistivity value not correct ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
                 Exit Sub
             End If
 
@@ -391,7 +391,7 @@ Partial Public Class ProjectCable
                 SizeValK1.Text = ds.Tables("TmpSizingDB").Rows(0)("FACTOR_K1").ToString
             Else
                 SizeValK1.Text = Nothing
-                MsgBox("Coefficient not applicable in relation to the reference parameter ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Coefficient not applicable in relation to the reference parameter ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
             End If
 
             tmpConnection.Close()
@@ -399,7 +399,7 @@ Partial Public Class ProjectCable
 
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -418,7 +418,7 @@ Partial Public Class ProjectCable
             SizeValAmpacityDerated.Text = Nothing
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -434,7 +434,7 @@ Partial Public Class ProjectCable
 
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -449,7 +449,7 @@ Partial Public Class ProjectCable
         Dim tmpConnection As New SQLiteConnection
         Try
             If String.IsNullOrEmpty(SizeValTemperatureGround.Text) = True Then
-                MsgBox("Temperature Ground value not correct ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Temperature Ground value not correct ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
                 Exit Sub
             End If
 
@@ -483,7 +483,7 @@ Partial Public Class ProjectCable
                 SizeValK2B.Text = ds.Tables("TmpSizingDB").Rows(0)("FACTOR_K2B").ToString
             Else
                 SizeValK2B.Text = Nothing
-                MsgBox("Coefficient not applicable in relation to the reference parameters ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Coefficient not applicable in relation to the reference parameters ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
             End If
 
             tmpConnection.Close()
@@ -491,7 +491,7 @@ Partial Public Class ProjectCable
 
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -508,7 +508,7 @@ Partial Public Class ProjectCable
 
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally
@@ -519,7 +519,7 @@ Partial Public Class ProjectCable
     Private Sub SizeBtnK3B_Click(sender As Object, e As EventArgs) Handles SizeBtnK3B.Click
         Try
             If String.IsNullOrEmpty(SizeValCircuitNumbers.Text) = True Then
-                MsgBox("Circuit Numbers value not correct ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Circuit Numbers value not correct ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
                 Exit Sub
             End If
 
@@ -549,14 +549,14 @@ Partial Public Class ProjectCable
                 SizeValK3B.Text = ds.Tables("TmpSizingDB").Rows(0)("FACTOR_K3B").ToString
             Else
                 SizeValK3B.Text = Nothing
-                MsgBox("Coefficient not applicable in relation to the reference parameter ...", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Coefficient not applicable in relation to the reference parameter ...", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
             End If
 
             tmpConnection.Close()
             tmpConnection.Dispose()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message + ControlChars.NewLine + "Stack Trace: " + ControlChars.NewLine + ex.StackTrace)
         Finally

@@ -45,7 +45,7 @@ Public Class ProjectInstallation
             My.Settings.ActiveArea_Installation = True
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -71,7 +71,7 @@ Public Class ProjectInstallation
             My.Settings.ActiveArea_Installation = False
             Visible = False
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -90,7 +90,7 @@ Public Class ProjectInstallation
             Me.Close()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -123,7 +123,7 @@ Public Class ProjectInstallation
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -143,7 +143,7 @@ Public Class ProjectInstallation
             End If
             My.MySettings.Default.Save()
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -155,7 +155,7 @@ Public Class ProjectInstallation
             Clipboard.Clear()
             Clipboard.SetText(RibbonButton1.Text)
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -187,7 +187,7 @@ Public Class ProjectInstallation
             CESqlite_Connection.Close()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -216,7 +216,7 @@ Public Class ProjectInstallation
 
             ' Concurrency management verify if the last timestamp is equal to the database one.
             If Rec_Timestamp.Text.ToString <> CheckTimeStamp(Rec_ID.Text).ToString Then
-                MsgBox("Concurrency Management error ..." & vbCrLf & "Reload data !", 16 + 0, "Cavplus Enterprise error ...")
+                MsgBox("Concurrency Management error ..." & vbCrLf & "Reload data !", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
                 e.Cancel = True
                 Exit Sub
             End If
@@ -263,9 +263,9 @@ Public Class ProjectInstallation
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             If ex.Message = "constraint failed" & vbCrLf & "FOREIGN KEY constraint failed" Then
-                MsgBox("This data can not be changed directly because it is related to other tables. Delete the relationship and proceed with the modification of the data.", 64 + 0, "Cavplus Enterprise error ...")
+                MsgBox("This data can not be changed directly because it is related to other tables. Delete the relationship and proceed with the modification of the data.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             End If
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
@@ -327,7 +327,7 @@ Public Class ProjectInstallation
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             e.Cancel = True
@@ -348,7 +348,7 @@ Public Class ProjectInstallation
             C1TrueDBGrid1.FirstRow = CE_CheckFirstRow
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -360,7 +360,7 @@ Public Class ProjectInstallation
             CE_CheckTimestamp = System.DateTime.UtcNow
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -376,7 +376,7 @@ Public Class ProjectInstallation
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -406,7 +406,7 @@ Public Class ProjectInstallation
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             Return Nothing
@@ -447,7 +447,7 @@ Public Class ProjectInstallation
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -462,7 +462,7 @@ Public Class ProjectInstallation
             C1TrueDBGrid1.Row = C1TrueDBGrid1.Row + 1
             C1TrueDBGrid1.Select()
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -493,7 +493,7 @@ Public Class ProjectInstallation
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -513,7 +513,7 @@ Public Class ProjectInstallation
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -525,7 +525,7 @@ Public Class ProjectInstallation
             Aggiorna_Dati_Griglia()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally

@@ -98,7 +98,7 @@ Public Class ProjectRoute
             My.Settings.ActiveArea_Route = True
             '-------------------------------------------------------------------------------------------------------------------------
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -133,7 +133,7 @@ Public Class ProjectRoute
             My.Settings.ActiveArea_Route = False
             Visible = False
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -153,7 +153,7 @@ Public Class ProjectRoute
             Me.Close()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -191,7 +191,7 @@ Public Class ProjectRoute
             C1TrueDBGrid1.Splits(0).DisplayColumns("PROJECT_FRAMEWORK").Locked = True
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -233,7 +233,7 @@ Public Class ProjectRoute
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             Return -1
@@ -257,7 +257,7 @@ Public Class ProjectRoute
             Application.DoEvents()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -298,7 +298,7 @@ Public Class ProjectRoute
             Application.DoEvents()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -310,7 +310,7 @@ Public Class ProjectRoute
             C1TrueDBGrid1.ExportTo()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -322,7 +322,7 @@ Public Class ProjectRoute
             Clipboard.Clear()
             Clipboard.SetText(RibbonButton1.Text)
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -465,7 +465,7 @@ Public Class ProjectRoute
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -478,7 +478,7 @@ Public Class ProjectRoute
             Clipboard.Clear()
             If QueryComboBox.Text <> "" Then Clipboard.SetText(QueryComboBox.Text)
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -492,7 +492,7 @@ Public Class ProjectRoute
             QueryComboBox.Items.Add(Clipboard.GetText())
             QueryComboBox.SelectedIndex = QueryComboBox.Items.Count - 1
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -516,7 +516,7 @@ Public Class ProjectRoute
             Application.DoEvents()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -555,7 +555,7 @@ Public Class ProjectRoute
             CESqlite_Connection.Close()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -599,7 +599,7 @@ Public Class ProjectRoute
             CESqlite_Connection.Close()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -631,7 +631,7 @@ Public Class ProjectRoute
                 ' Reached when the timestamp shown for this row differs from the one now stored,
                 ' meaning the row was saved elsewhere after it was loaded. Cancelling keeps the
                 ' user on the cell and writes nothing.
-                MsgBox("Concurrency Management error ..." & vbCrLf & "Reload data !", 16 + 0, "Cavplus Enterprise error ...")
+                MsgBox("Concurrency Management error ..." & vbCrLf & "Reload data !", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
                 e.Cancel = True
                 Exit Sub
             End If
@@ -723,11 +723,11 @@ Public Class ProjectRoute
             If Information.IsNothing(linkOpen) = False Then linkOpen.Close()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             ' SQLite reports a foreign key failure with this exact text. Any other wording only
             ' gets the generic message.
             If ex.Message = "constraint failed" & vbCrLf & "FOREIGN KEY constraint failed" Then
-                MsgBox("This data can not be changed directly because it is related to other tables. Delete the relationship and proceed with the modification of the data.", 64 + 0, "Cavplus Enterprise error ...")
+                MsgBox("This data can not be changed directly because it is related to other tables. Delete the relationship and proceed with the modification of the data.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             End If
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
@@ -799,7 +799,7 @@ Public Class ProjectRoute
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             e.Cancel = True
@@ -826,7 +826,7 @@ Public Class ProjectRoute
             C1TrueDBGrid1.FirstRow = CE_CheckFirstRow
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -838,7 +838,7 @@ Public Class ProjectRoute
             CE_CheckTimestamp = System.DateTime.UtcNow
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -855,7 +855,7 @@ Public Class ProjectRoute
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -893,7 +893,7 @@ Public Class ProjectRoute
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             Return Nothing
@@ -951,7 +951,7 @@ Public Class ProjectRoute
                 End If
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -990,7 +990,7 @@ Public Class ProjectRoute
                 Return 0
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise Error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise Error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             Return Nothing
@@ -1027,7 +1027,7 @@ Public Class ProjectRoute
                 Return 0
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise Error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise Error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             Return Nothing
@@ -1076,7 +1076,7 @@ Public Class ProjectRoute
             End If
             Return Info_Series
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
             Return Nothing
@@ -1092,7 +1092,7 @@ Public Class ProjectRoute
             C1TrueDBGrid1.Row = C1TrueDBGrid1.Row + 1
             C1TrueDBGrid1.Select()
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1125,7 +1125,7 @@ Public Class ProjectRoute
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1175,11 +1175,11 @@ Public Class ProjectRoute
                 Me.Cursor = Cursors.Default
                 Application.DoEvents()
 
-                MsgBox("Data deleted permanently ... ", 64 + 0, "Cavplus Enterprise info ...")
+                MsgBox("Data deleted permanently ... ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Cavplus Enterprise info ...")
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1200,7 +1200,7 @@ Public Class ProjectRoute
             End If
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1212,7 +1212,7 @@ Public Class ProjectRoute
             Aggiorna_Dati_Griglia()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1312,7 +1312,7 @@ Public Class ProjectRoute
 
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
@@ -1395,7 +1395,7 @@ Public Class ProjectRoute
             C1TrueDBGrid1.Columns("ROUTE_NOISE_LEVEL").Value = Sub_noise_quotes
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16 + 0, "Cavplus Enterprise error ...")
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
             Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
