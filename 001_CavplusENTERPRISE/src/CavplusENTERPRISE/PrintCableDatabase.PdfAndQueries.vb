@@ -183,7 +183,7 @@ Partial Public Class PrintCableDatabase
             Clipboard.Clear()
             ' The message and stack trace replace anything on the clipboard, including a query
             ' copied there.
-            Clipboard.SetText(myerror.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & myerror.StackTrace)
+            Clipboard.SetText(myerror.Message & vbCrLf & "Stack Trace: " & vbCrLf & myerror.StackTrace)
             ' Finally still runs after Exit Sub, so the cursor is restored on error too.
             Exit Sub
         Finally
@@ -202,7 +202,7 @@ Partial Public Class PrintCableDatabase
         Catch myerror As Exception
             MsgBox(myerror.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(myerror.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & myerror.StackTrace)
+            Clipboard.SetText(myerror.Message & vbCrLf & "Stack Trace: " & vbCrLf & myerror.StackTrace)
             Exit Sub
         Finally
             Me.Cursor = Cursors.Default
@@ -221,7 +221,7 @@ Partial Public Class PrintCableDatabase
         Catch myerror As Exception
             MsgBox(myerror.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(myerror.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & myerror.StackTrace)
+            Clipboard.SetText(myerror.Message & vbCrLf & "Stack Trace: " & vbCrLf & myerror.StackTrace)
             Exit Sub
         Finally
             Me.Cursor = Cursors.Default
@@ -252,7 +252,7 @@ Partial Public Class PrintCableDatabase
         Catch myerror As Exception
             MsgBox(myerror.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(myerror.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & myerror.StackTrace)
+            Clipboard.SetText(myerror.Message & vbCrLf & "Stack Trace: " & vbCrLf & myerror.StackTrace)
             Exit Sub
         Finally
             Me.Cursor = Cursors.Default

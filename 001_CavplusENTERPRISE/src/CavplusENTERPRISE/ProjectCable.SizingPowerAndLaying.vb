@@ -38,7 +38,7 @@ Partial Public Class ProjectCable
             ' stack trace, separated by CR LF, to the clipboard so they can be pasted.
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             ' The Finally block restores the default cursor whether the handler returned early,
             ' finished or failed.
@@ -54,7 +54,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -74,7 +74,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -86,7 +86,7 @@ Partial Public Class ProjectCable
                 ' ContainsText rejects typed text that is not a list entry and empties the field.
                 ' An empty field is accepted as it is.
                 If SizeValPowerType.Items.ContainsText(SizeValPowerType.Text) = False Then
-                    MsgBox("Currente value Not correct ! " & Chr(13) & Chr(10) & "Select data from list", MsgBoxStyle.Critical, "Cavplus Enterprise info ...")
+                    MsgBox("Currente value Not correct ! " & vbCrLf & "Select data from list", MsgBoxStyle.Critical, "Cavplus Enterprise info ...")
                     SizeValPowerType.Text = Nothing
                 End If
             End If
@@ -97,7 +97,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -119,7 +119,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -134,7 +134,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -163,7 +163,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -176,7 +176,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -195,7 +195,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -263,8 +263,8 @@ Partial Public Class ProjectCable
                     SizeValAmpacity.Text = Convert.ToInt32(((Double.Parse(SizeValPower.Text) * 1000) / (Double.Parse(SizeValVoltage.Text) * Double.Parse(SizeValEfficiency.Text))))
                 ElseIf SizeValPowerType.Text = "Reactive Power" Then
                     '[Reactive Power] ' [Potenza reattiva]
-                    MsgBox("Calculation Not possible with parameters:" & Chr(13) & Chr(10) &
-                           "System: DC" & Chr(13) & Chr(10) &
+                    MsgBox("Calculation Not possible with parameters:" & vbCrLf &
+                           "System: DC" & vbCrLf &
                            "Power: REACTIVE", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
                     ' Only active power gives a DC result, as Power × 1000 / (Voltage ×
                     ' Efficiency). For example, 10, 400 and 1 give 25. Reactive and apparent power
@@ -273,8 +273,8 @@ Partial Public Class ProjectCable
                     SizeValAmpacity.Text = Nothing
                 ElseIf SizeValPowerType.Text = "Apparent Power" Then
                     '[Apparent Power] ' [Potenza apparente] VA ...
-                    MsgBox("Calculation not possible with parameters:" & Chr(13) & Chr(10) &
-                           "System: DC" & Chr(13) & Chr(10) &
+                    MsgBox("Calculation not possible with parameters:" & vbCrLf &
+                           "System: DC" & vbCrLf &
                            "Power: APPARENT", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
                     SizeValAmpacity.Text = Nothing
                 End If
@@ -326,7 +326,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -336,7 +336,7 @@ Partial Public Class ProjectCable
         Try
             If Not String.IsNullOrEmpty(SizeValConductor.Text) Then
                 If SizeValConductor.Items.ContainsText(SizeValConductor.Text) = False Then
-                    MsgBox("Currente value not correct ! " & Chr(13) & Chr(10) & "Select data from list", MsgBoxStyle.Critical, "Cavplus Enterprise info ...")
+                    MsgBox("Currente value not correct ! " & vbCrLf & "Select data from list", MsgBoxStyle.Critical, "Cavplus Enterprise info ...")
                     SizeValConductor.Text = Nothing
                 End If
             End If
@@ -383,7 +383,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -393,7 +393,7 @@ Partial Public Class ProjectCable
         Try
             If Not String.IsNullOrEmpty(SizeValCoresType.Text) Then
                 If SizeValCoresType.Items.ContainsText(SizeValCoresType.Text) = False Then
-                    MsgBox("Currente value not correct ! " & Chr(13) & Chr(10) & "Select data from list", MsgBoxStyle.Critical, "Cavplus Enterprise info ...")
+                    MsgBox("Currente value not correct ! " & vbCrLf & "Select data from list", MsgBoxStyle.Critical, "Cavplus Enterprise info ...")
                     SizeValCoresType.Text = Nothing
                 End If
             End If
@@ -444,7 +444,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -476,7 +476,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -486,7 +486,7 @@ Partial Public Class ProjectCable
         Try
             If Not String.IsNullOrEmpty(SizeValLaying.Text) Then
                 If SizeValLaying.Items.ContainsText(SizeValLaying.Text) = False Then
-                    MsgBox("Currente value not correct ! " & Chr(13) & Chr(10) & "Select data from list", MsgBoxStyle.Critical, "Cavplus Enterprise info ...")
+                    MsgBox("Currente value not correct ! " & vbCrLf & "Select data from list", MsgBoxStyle.Critical, "Cavplus Enterprise info ...")
                     SizeValLaying.Text = Nothing
                 End If
             End If
@@ -559,7 +559,7 @@ Partial Public Class ProjectCable
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
         Finally
             Me.Cursor = Cursors.Default
         End Try

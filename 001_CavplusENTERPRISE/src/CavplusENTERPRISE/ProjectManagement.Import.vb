@@ -770,9 +770,9 @@ Partial Public Class ProjectManagement
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Cavplus Enterprise error ...")
             Clipboard.Clear()
-            ' Chr(13) & Chr(10) is CR LF. The message and stack trace are placed on the clipboard
+            ' The message and stack trace are placed on the clipboard on lines of their own
             ' so they can be pasted elsewhere.
-            Clipboard.SetText(ex.Message & Chr(13) & Chr(10) & "Stack Trace: " & Chr(13) & Chr(10) & ex.StackTrace)
+            Clipboard.SetText(ex.Message & vbCrLf & "Stack Trace: " & vbCrLf & ex.StackTrace)
 
             Exit Sub
         Finally
