@@ -1,7 +1,7 @@
 Imports System.IO
 Imports CavplusENTERPRISE
 
-' Administration and account jobs (J38-J41): Users Logged, Users Management, the users-db and string
+' Administration and account jobs: Users Logged, Users Management, the users-db and string
 ' crypto tools, Account info.
 Public Class AdminTests
 

@@ -1,6 +1,6 @@
 Imports System.IO
 
-' J23: the converter program reads a .DAN project file through its own Open Project handler.
+' The converter program reads a .DAN project file through its own Open Project handler.
 Public Class CevoXMLTests
 
     <Fact>

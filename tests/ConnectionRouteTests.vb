@@ -1,6 +1,6 @@
 Imports CavplusENTERPRISE
 
-' Cable interconnections (J18), project routes (J19) and cable installation (J20).
+' Cable interconnections, project routes and cable installation.
 Public Class ConnectionRouteTests
 
     ' A new project with FW1 selected and the grid layouts in place; test data: a 3-wire catalog cable of 10 mm, a 50 mm
@@ -20,7 +20,7 @@ Public Class ConnectionRouteTests
         Return db
     End Function
 
-    ' J18: terminals typed on one cable, exported and imported into the next, a bridge added and removed, a double
+    ' Terminals typed on one cable, exported and imported into the next, a bridge added and removed, a double
     ' terminal reported and mended by importing the other cable's terminals over it, then the other cable's rows deleted.
     <Fact>
     Public Sub Connections_TypedCopiedBetweenCablesBridgedAndChecked()
@@ -85,7 +85,7 @@ Public Class ConnectionRouteTests
              End Sub)
     End Sub
 
-    ' J19: a route typed in, duplicated (F7) under the next free name, its code and filling shown in the status bar;
+    ' A route typed in, duplicated (F7) under the next free name, its code and filling shown in the status bar;
     ' a noise level that refuses a cable laid on the route is put back.
     <Fact>
     Public Sub Routes_AddedAndDuplicated_ShowCodeAndFilling()
@@ -124,7 +124,7 @@ Public Class ConnectionRouteTests
              End Sub)
     End Sub
 
-    ' J20: cables assigned to a route in Cable Installation (each one's first route), and the route's filling follows.
+    ' Cables assigned to a route in Cable Installation (each one's first route), and the route's filling follows.
     <Fact>
     Public Sub Installation_AssignsCablesToRoutes_AndTheRouteFillingFollows()
         OnUi(Sub()

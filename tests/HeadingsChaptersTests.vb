@@ -1,10 +1,10 @@
 Imports System.IO
 Imports CavplusENTERPRISE
 
-' Headings, reference drawings and chapter lists (J10-J12).
+' Headings, reference drawings and chapter lists.
 Public Class HeadingsChaptersTests
 
-    ' J10: a heading row typed into each of the five heading grids; closing each reloads its revision into the Rev label.
+    ' A heading row typed into each of the five heading grids; closing each reloads its revision into the Rev label.
     <Fact>
     Public Sub Headings_RowPerTable_RefreshTheRevisionLabel()
         OnUi(Sub()
@@ -63,7 +63,7 @@ Public Class HeadingsChaptersTests
              End Sub)
     End Sub
 
-    ' J11: two drawings added in the grid; an edit of a row someone else changed meanwhile is refused.
+    ' Two drawings added in the grid; an edit of a row someone else changed meanwhile is refused.
     <Fact>
     Public Sub ReferenceDrawings_TwoRows_StaleEditRefused()
         OnUi(Sub()
@@ -93,7 +93,7 @@ Public Class HeadingsChaptersTests
              End Sub)
     End Sub
 
-    ' J12: boards of the cables dragged into Selected, numbered from the start number by the step, the selection exported.
+    ' Boards of the cables dragged into Selected, numbered from the start number by the step, the selection exported.
     <Fact>
     Public Sub Chapters_SelectedBoards_NumberedAndExported()
         OnUi(Sub()

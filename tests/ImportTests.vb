@@ -2,7 +2,7 @@ Imports System.IO
 Imports CavplusENTERPRISE
 Imports NPOI.XSSF.UserModel
 
-' Import jobs: Eplan cable list (J21), Cavplus EVO XML (J22).
+' Import jobs: Eplan cable list, Cavplus EVO XML.
 Public Class ImportTests
 
     ' An Eplan cable list: three header lines, then one row per cable in the 19 columns the form reads

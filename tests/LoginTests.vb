@@ -1,7 +1,7 @@
 Imports System.IO
 Imports CavplusENTERPRISE
 
-' J1: the users db of a new install, signing in behind the licence check, the forced password change.
+' The users db of a new install, signing in behind the licence check, the forced password change.
 Public Class LoginTests
 
     <Fact>

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports CavplusENTERPRISE
 
-' Main window jobs (J2-J4, J37, J42-J44).
+' Main window jobs.
 Public Class MainWindowTests
 
     <Fact>

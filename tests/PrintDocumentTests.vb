@@ -1,7 +1,7 @@
 Imports System.IO
 Imports CavplusENTERPRISE
 
-' Solvanex documents (J24-J28): the print database, its preview, and its PDF and XLS exports.
+' Solvanex documents: the print database, its preview, and its PDF and XLS exports.
 Public Class PrintDocumentTests
 
     ' A project with framework FW1 holding headings, a reference drawing, chapters for boards QE1 and QE2,

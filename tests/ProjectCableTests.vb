@@ -1,6 +1,6 @@
 Imports CavplusENTERPRISE
 
-' Project cable jobs: the cable list (J16) and cable sizing (J17).
+' Project cable jobs: the cable list and cable sizing.
 Public Class ProjectCableTests
 
     ' System catalogs (test data): wire W3 with 3 connections, W2 with 2, and a cable code for each (plus a 1-core code).

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports CavplusENTERPRISE
 
-' Frameworks and local management: ProjectManagement (J5-J9).
+' Frameworks and local management: ProjectManagement.
 Public Class ProjectManagementTests
 
     <Fact>

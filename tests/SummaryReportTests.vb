@@ -2,7 +2,7 @@ Imports System.IO
 Imports NPOI.HSSF.UserModel
 Imports CavplusENTERPRISE
 
-' Summary Document reports (J29-J34): cable and cabletray quantities (PDF + CSV), cable-length MTO and
+' Summary Document reports: cable and cabletray quantities (PDF + CSV), cable-length MTO and
 ' routes filling (.xls), interconnection quantities and planning (CSV).
 Public Class SummaryReportTests
 

@@ -2,7 +2,7 @@ Imports System.IO
 Imports C1.Win.C1TrueDBGrid
 Imports CavplusENTERPRISE
 
-' System catalog jobs (J13-J15): wire codes and their connections, cable codes, route codes, and
+' System catalog jobs: wire codes and their connections, cable codes, route codes, and
 ' the CSV import (CavplusImport) their Import buttons open.
 Public Class SystemCatalogTests
 
