@@ -155,12 +155,13 @@ Public Class ProjectCableTests
                  Assert.Equal("MCC1-W3001", r("CABLE_NAME"))
                  Assert.Equal(60L, r("SIZE_AMPACITY"))
                  Assert.Equal(0.728, CDbl(r("SIZE_AMPACITY_CORRECTION_FACTORS")), 3)
-                 ' The largest 1-core tray ampacity not above 82.4 A: 1x10 (71 A), one cable per phase.
+                 ' The largest 1-core tray ampacity not above 82.4 A: 1x10 (71 A), two cables per phase to carry it.
                  Assert.Equal("1x10", r("SIZE_PROPOSED_FORMATION"))
                  Assert.Equal(71L, r("SIZE_PROPOSED_AMPACITY"))
-                 Assert.Equal(1L, r("SIZE_PROPOSED_CABLE_PHASE"))
-                 ' 1.73 x (R 2.3334 x 0.8 + X 0.09 x 0.6) x 60 A x 50 m / 1000 = 9.97 V, 2.49 % of 400 V.
-                 Assert.Equal(2.49, CDbl(r("SIZE_DV")), 2)
+                 Assert.Equal(2L, r("SIZE_PROPOSED_CABLE_PHASE"))
+                 ' 1.73 x (R 2.3334 x 0.8 + X 0.09 x 0.6) x 60 A x 50 m / 1000 = 9.97 V over one cable, 2.49 % of 400 V;
+                 ' the two cables in parallel halve it.
+                 Assert.Equal(1.25, CDbl(r("SIZE_DV")), 2)
                  Assert.Equal("Verified", r("SIZE_I2T_K2S2"))
                  ' PE: 1 kA x sqrt(0.1 s) / 115 = 2.75 mm2, next section 1x4.
                  Assert.Equal("1x4", r("SIZE_PE_PROPOSED_FORMATION"))
@@ -217,6 +218,59 @@ Public Class ProjectCableTests
                  Next
                  Assert.Equal("", pc.SizeValCableProposedFormation.Text)
                  Assert.Contains("Coefficient not applicable in relation to the reference parameter ... | Cavplus Enterprise info ...", Messages)
+             End Sub)
+    End Sub
+
+    ' A smaller section proposed in place of 1x10 keeps enough cables per phase: 82.4 A over 1x4 (40 A) takes 3.
+    ' The IP4X tray derates by K1, K2B and K3B, and asks for K2B, not for the K3A it does not use.
+    <Fact>
+    Public Sub Sizing_SmallerSectionAndIP4XTray_CarryTheDeratedCurrent()
+        OnUi(Sub()
+                 Dim db As String = Nothing
+                 Dim pc = OpenCables(db, "MCC1-W3001")
+                 ClickRow(pc, pc.C1TrueDBGrid1, 0)
+                 pc.C1DockingTab1.SelectedIndex = 2
+                 SizingInputs(pc, "3P+PE (motor)", "Active Power")
+                 For Each b In {"SizeBtnCalculateAmpacity", "SizeBtnCustomDerating", "SizeBtnK2A", "SizeBtnK3A", "SizeBtnCalculateAmpacityDerated", "SizeBtnSelectFormationCable"}
+                     Click(pc, b & "_Click")
+                 Next
+                 For i = 1 To 2
+                     Answers.Enqueue(DialogResult.Yes)
+                     Click(pc, "SizeBtnSelectFormationCableLower_Click")
+                 Next
+                 Assert.Equal("1x4", pc.SizeValCableProposedFormation.Text)
+                 Assert.Equal("3", pc.SizeValCableProposedCableForPhase.Text)
+
+                 pc.SizeValLaying.Text = "CableTray IP4X (T)"
+                 pc.SizeValK1.Text = "1" : pc.SizeValTemperatureGround.Text = "20" : pc.SizeValK3B.Text = "0.8" : pc.SizeValK2B.Text = ""
+                 Answers.Enqueue(DialogResult.Yes)
+                 Click(pc, "SizeBtnCalculateAmpacityDerated_Click")
+                 Assert.Equal("K2B value not correct ... | Cavplus Enterprise info ...", Messages.Last())
+                 pc.SizeValK2B.Text = "0.96" : pc.SizeValK3A.Text = ""
+                 Answers.Enqueue(DialogResult.Yes)
+                 Click(pc, "SizeBtnCalculateAmpacityDerated_Click")
+                 ' 60 A / (1 x 0.96 x 0.8 x 1) = 78 A
+                 Assert.Equal(78.0, CDbl(pc.SizeValAmpacityDerated.Value), 0)
+             End Sub)
+    End Sub
+
+    ' The sizing of a cable whose name has an underscore is saved and deleted as its own; the sizing of the cable
+    ' that the name would match as a LIKE pattern stays as it was.
+    <Fact>
+    Public Sub Sizing_NameWithUnderscore_LeavesTheOtherCablesSizing()
+        OnUi(Sub()
+                 Dim db As String = Nothing
+                 Dim pc = OpenCables(db, "MCC1-W3001", "MCC1_W3001")
+                 Execute(db, "INSERT INTO TABLE_CABLE_SIZING (CABLE_NAME, SIZE_PROPOSED_FORMATION) VALUES ('MCC1-W3001', '1x10')")
+                 ClickRow(pc, pc.C1TrueDBGrid1, RowOf(pc.C1TrueDBGrid1, "CABLE_NAME", "MCC1_W3001"))
+                 pc.C1DockingTab1.SelectedIndex = 2
+                 SizingInputs(pc, "3P+PE (motor)", "Active Power")
+                 Click(pc, "SizeBtnCalculateAmpacity_Click")
+                 Click(pc, "SizeBtnSaveSizing_Click")
+                 Assert.Equal({"MCC1-W3001|1x10|", "MCC1_W3001||60"}, Rows(db, "SELECT CABLE_NAME, SIZE_PROPOSED_FORMATION, SIZE_AMPACITY FROM TABLE_CABLE_SIZING ORDER BY ID"))
+                 Answers.Enqueue(DialogResult.Yes)
+                 Click(pc, "SizeBtnDeleteSizing_Click")
+                 Assert.Equal({"MCC1-W3001|1x10"}, Rows(db, "SELECT CABLE_NAME, SIZE_PROPOSED_FORMATION FROM TABLE_CABLE_SIZING"))
              End Sub)
     End Sub
 

@@ -106,10 +106,8 @@ Partial Public Class ProjectCable
 
             SizingConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SizingConnection.Open()
-            ' The name is bound as a parameter, so quotes in it are harmless. Because LIKE is
-            ' used, a % or _ in the name still acts as a pattern. SQLite's LIKE also ignores ASCII
-            ' case, so several rows may match and only Rows(0) is shown.
-            Dim dbSelect As String = "SELECT * FROM TABLE_CABLE_SIZING WHERE CABLE_NAME LIKE @cable;"
+            ' The name is bound as a parameter, so quotes in it are harmless.
+            Dim dbSelect As String = "SELECT * FROM TABLE_CABLE_SIZING WHERE CABLE_NAME = @cable;"
             Dim Tmp_DS_LoadCableSizing As New DataSet
             Dim Tmp_DA_LoadCableSizing As New SQLiteDataAdapter(dbSelect, SizingConnection)
             Tmp_DA_LoadCableSizing.SelectCommand.Parameters.AddWithValue("@cable", Cable.ToString)
@@ -309,9 +307,7 @@ Partial Public Class ProjectCable
 
             SizingConnection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SizingConnection.Open()
-            ' The same LIKE matching as SizingLoadData applies, so a name containing % or _ can
-            ' report a different cable's timestamp.
-            Dim dbSelect As String = "SELECT * FROM TABLE_CABLE_SIZING WHERE CABLE_NAME LIKE @cable;"
+            Dim dbSelect As String = "SELECT * FROM TABLE_CABLE_SIZING WHERE CABLE_NAME = @cable;"
             Dim Tmp_DS_CableExist As New DataSet
             Dim Tmp_DA_CableExist As New SQLiteDataAdapter(dbSelect, SizingConnection)
             Tmp_DA_CableExist.SelectCommand.Parameters.AddWithValue("@cable", Cable.ToString)

@@ -151,9 +151,7 @@ Partial Public Class ProjectCable
                 Dim sqlTrComm As String = Nothing
 
                 sqlc = _connTmpPrj.CreateCommand
-                ' Every row whose name matches is removed. LIKE is case-insensitive here, and
-                ' wildcard characters in the name would match other cables too.
-                sqlTrComm = "DELETE FROM TABLE_CABLE_SIZING WHERE CABLE_NAME LIKE @CABLE_NAME;"
+                sqlTrComm = "DELETE FROM TABLE_CABLE_SIZING WHERE CABLE_NAME = @CABLE_NAME;"
                 sqlc.CommandText = sqlTrComm
                 sqlc.Parameters.AddWithValue("@CABLE_NAME", SizeValLinkedCable.Text.ToString)
                 sqlc.ExecuteNonQuery()

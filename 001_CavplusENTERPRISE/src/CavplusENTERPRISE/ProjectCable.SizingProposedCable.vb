@@ -55,8 +55,8 @@ Partial Public Class ProjectCable
                     MsgBox("Temperature Ground value not correct ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
                     Exit Sub
                 End If
-                If String.IsNullOrEmpty(SizeValK3A.Text) Then
-                    MsgBox("K3A value not correct ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
+                If String.IsNullOrEmpty(SizeValK2B.Text) Then
+                    MsgBox("K2B value not correct ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
                     Exit Sub
                 End If
                 If String.IsNullOrEmpty(SizeValK3B.Text) Then
@@ -198,10 +198,10 @@ Partial Public Class ProjectCable
                 SizeValCableProposedSection.Text = SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("SECTION").ToString
                 SizeValCableProposedAmpacity.Text = SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY").ToString
                 SizeValCableProposedTable.Text = SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("TABLE").ToString
-                ' Cables per phase is the derated value divided by the chosen cable's ampacity.
-                ' Example: 250 A over 120 A is 2.08, which gives 2. Math.Round rounds halves to
-                ' even, so 2.5 gives 2 and 3.5 gives 4.
-                SizeValCableProposedCableForPhase.Text = Math.Round(Convert.ToDouble(SizeValAmpacityDerated.Value / SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY")))
+                ' Cables per phase is the derated value divided by the chosen cable's ampacity,
+                ' rounded up so the cables together carry it. Example: 250 A over 120 A is 2.08,
+                ' which gives 3.
+                SizeValCableProposedCableForPhase.Text = Math.Ceiling(Convert.ToDouble(SizeValAmpacityDerated.Value / SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY")))
             Else
                 ' When no single cable fits, the proposal is cleared so no stale result stays on
                 ' screen.
@@ -311,8 +311,8 @@ Partial Public Class ProjectCable
                 SizeValCableProposedAmpacity.Text = SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY").ToString
                 SizeValCableProposedTable.Text = SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("TABLE").ToString
                 ' Cables per phase is worked out again against the ampacity of the new section,
-                ' with the same rounding as in the main lookup.
-                SizeValCableProposedCableForPhase.Text = Math.Round(Convert.ToDouble(SizeValAmpacityDerated.Value / SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY")))
+                ' rounded up as in the main lookup.
+                SizeValCableProposedCableForPhase.Text = Math.Ceiling(Convert.ToDouble(SizeValAmpacityDerated.Value / SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY")))
             Else
                 MsgBox("Section not  available ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
             End If
@@ -397,7 +397,7 @@ Partial Public Class ProjectCable
                 SizeValCableProposedSection.Text = SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("SECTION").ToString
                 SizeValCableProposedAmpacity.Text = SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY").ToString
                 SizeValCableProposedTable.Text = SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("TABLE").ToString
-                SizeValCableProposedCableForPhase.Text = Math.Round(Convert.ToDouble(SizeValAmpacityDerated.Value / SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY")))
+                SizeValCableProposedCableForPhase.Text = Math.Ceiling(Convert.ToDouble(SizeValAmpacityDerated.Value / SizingDBDataSet.Tables("TmpSizingDB").Rows(0)("AMPACITY")))
             Else
                 MsgBox("Section not  available ...", MsgBoxStyle.Information, "Cavplus Enterprise info ...")
             End If

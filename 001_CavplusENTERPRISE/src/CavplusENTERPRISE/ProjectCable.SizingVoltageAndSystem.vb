@@ -181,8 +181,7 @@ Partial Public Class ProjectCable
             ' which selects the UPDATE branch. Otherwise the INSERT branch runs.
             If Not SizingCableExist(SizeValLinkedCable.Text) = Nothing Then
                 ' CABLE_NAME is both set and matched through the same @CABLE_NAME parameter, so
-                ' the row keeps its name. SQLite's LIKE ignores ASCII case and treats % and _ in
-                ' the name as wildcards, so the match is not a plain equality test.
+                ' the row keeps its name.
                 SQLCmd = "UPDATE TABLE_CABLE_SIZING 
                                         SET
                                         CABLE_NAME = @CABLE_NAME , 
@@ -248,7 +247,7 @@ Partial Public Class ProjectCable
                                         SIZE_PEN_PROPOSED_TABLE = @SIZE_PEN_PROPOSED_TABLE, 
                                         SIZE_PEN_PROPOSED_CABLE_PHASE = @SIZE_PEN_PROPOSED_CABLE_PHASE, 
                                         SIZE_PEN_PROPOSED_SOLVANEX_CODE = @SIZE_PEN_PROPOSED_SOLVANEX_CODE
-                                        WHERE CABLE_NAME LIKE @CABLE_NAME;"
+                                        WHERE CABLE_NAME = @CABLE_NAME;"
                 ' On update the revision date comes from the date control, so a date the user
                 ' edited or loaded is kept rather than restamped.
                 CMDPRJ.Parameters.AddWithValue("@SIZE_REVISION_DATE", SizeValSizingRevisionDate.Value.ToString("yyyy-MM-dd HH:mm:ss.fff"))

@@ -503,11 +503,10 @@ Partial Public Class ProjectCable
                 SQLConn.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
                 SQLConn.Open()
 
-                Dim querySQL As String = "SELECT * FROM TABLE_CABLE_SIZING WHERE CABLE_NAME LIKE @cable_name;"
+                Dim querySQL As String = "SELECT * FROM TABLE_CABLE_SIZING WHERE CABLE_NAME = @cable_name;"
 
                 Dim CMD_CableList As New SQLite.SQLiteCommand(querySQL, SQLConn)
-                ' Names are matched with LIKE, so % or _ in a name acts as a wildcard. Only the
-                ' first matching row is added.
+                ' Only the first matching row is added.
                 CMD_CableList.Parameters.AddWithValue("@cable_name", cable_list_dv_pc_line(i))
 
                 Dim DS_CableList As New DataSet, DA_CableList As New SQLite.SQLiteDataAdapter(CMD_CableList)
