@@ -160,6 +160,13 @@ Public Class PrintDocumentTests
                  Click(form, "CreateDatabase_Click")
                  Assert.Equal({"1|QE1-W001|L1|X1:1|M101:U|21", "1||L2|X1:2|M101:V|", "1||L3|||", "1|QE1-W002|L1|||0", "1||L2|||", "1||L3|||", "2|QE2-W001|L1|X9:1|LS201:1|15", "2||N|||"}, Rows(Document("CABLE_INSTALLATION (Table of Cable & Interconnection)", ".cavdb"), "SELECT CHAPTER_NUMBER, CABLE_NAME, CONNECTION_NAME, CONNECTION_FROM, CONNECTION_TO, CABLE_LENGTH_TOTAL FROM TABLE_CABLE_INTERCONNECTION_DOCUMENT ORDER BY ID"))
                  PreviewAndExport(Of PrintCableInterconnection)(form, "CABLE_INSTALLATION (Table of Cable & Interconnection)", "X9:1", "M101:V", "LS201:1")
+                 ' Made again with the E3D lengths (21.2, 33.6, 18), which a cable without routes has too.
+                 form.Close()
+                 Answers.Enqueue(DialogResult.Yes)
+                 form = Opened(Of PrintCableInterconnectionDatabase)(main, "PrintTCIRibbonButton_Click")
+                 form.CableLengthfromE3D.Checked = True
+                 Click(form, "CreateDatabase_Click")
+                 Assert.Equal({"QE1-W001|22", "QE1-W002|34", "QE2-W001|18"}, Rows(Document("CABLE_INSTALLATION (Table of Cable & Interconnection)", ".cavdb"), "SELECT CABLE_NAME, CABLE_LENGTH_TOTAL FROM TABLE_CABLE_INTERCONNECTION_DOCUMENT WHERE CABLE_NAME <> '' ORDER BY ID"))
              End Sub)
     End Sub
 

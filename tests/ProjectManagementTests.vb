@@ -21,6 +21,13 @@ Public Class ProjectManagementTests
                      Pump()
                  Next
                  Assert.Equal({"FW1|P01|B-01", "FW2|P01|B-01"}, Rows(db, "SELECT PROJECT_FRAMEWORK, PROJECT_WP_SYSTEM_PLANT, PROJECT_AREA FROM PROJECT_DOCUMENT ORDER BY ID"))
+                 ' The plant-type and document-type columns each get their own list when clicked
+                 g.Row = 0 : g.Col = 5
+                 Click(pm, "C1TrueDBGrid1_MouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                 Assert.Equal({"CONV", "HVAC", "LIGHT", "MCC", "PUMP"}, g.Columns(5).ValueItems.Values.Select(Function(v) v.Value).ToArray())
+                 g.Col = 6
+                 Click(pm, "C1TrueDBGrid1_MouseClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                 Assert.Equal({"B-n", "CL-n", "IL-n", "RL-n"}, g.Columns(6).ValueItems.Values.Select(Function(v) v.Value).ToArray())
 
                  ' View All reloads the rows with their IDs and stamps. A voltage out of 0-999 is refused and
                  ' nothing is written; a right one is saved

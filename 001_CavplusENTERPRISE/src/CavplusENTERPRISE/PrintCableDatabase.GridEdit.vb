@@ -473,6 +473,7 @@ Partial Public Class PrintCableDatabase
                         End If
                     End If
                 Next
+                If CE_QRYString.EndsWith(" OR") Then CE_QRYString = CE_QRYString.Remove(CE_QRYString.Length - 3)
                 CE_QRYString = CE_QRYString & "ORDER BY " & CE_FieldString_DataField & "; "
 
                 Load_DataBASE(CE_QRYString, CE_TableName)

@@ -779,7 +779,7 @@ Partial Public Class PrintCableInterconnectionDatabase
                         Dim builder2 As SQLiteCommandBuilder = New SQLiteCommandBuilder(adapter2)
                         adapter2.Fill(DataSetROUTE, "Tmp_Printing_2")
 
-                        If (DataSetROUTE.Tables("Tmp_Printing_2").Rows.Count - 1) <> -1 Then
+                        If (DataSetROUTE.Tables("Tmp_Printing_2").Rows.Count - 1) <> -1 OrElse CableLengthfromE3D.Checked Then
 
                             Dim cable_length As Double = 0
                             ' Example without 3D: routes 12.3 + 7.5 = 19.8, plus initial 1.5 and

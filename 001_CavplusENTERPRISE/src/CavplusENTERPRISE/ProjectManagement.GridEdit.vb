@@ -368,11 +368,11 @@ Partial Public Class ProjectManagement
                     End If
                 End If
             End If
-            If C1TrueDBGrid1.Col = 4 Then
+            If C1TrueDBGrid1.Col = 5 Then
                 Dim CE_Sub_QRYString As String = "SELECT DISTINCT PLANT_TYPE FROM PLANT_TYPE ORDER BY PLANT_TYPE ASC; "
                 LoadAREAS(CE_Sub_QRYString, "PLANT_TYPE", "PLANT_TYPE")
             End If
-            If C1TrueDBGrid1.Col = 5 Then
+            If C1TrueDBGrid1.Col = 6 Then
                 Dim CE_Sub_QRYString As String = "SELECT DISTINCT DOC_TYPE FROM DOC_TYPE ORDER BY DOC_TYPE ASC; "
                 LoadAREAS(CE_Sub_QRYString, "DOC_TYPE", "DOC_TYPE")
             End If
