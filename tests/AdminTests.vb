@@ -42,6 +42,17 @@ Public Class AdminTests
                  Assert.Equal({"CE.Sys.Route", "R-P"}, Rows(db, "SELECT ROUTE_CODE FROM SYSTEM_ROUTE ORDER BY ID"))
                  Assert.Equal(1, grid.Rows.Count)
                  Assert.DoesNotContain(Messages, Function(m) m.Contains("error"))
+
+                 ' A read-only user cannot delete all the locks.
+                 form.Close()
+                 Execute(db, "INSERT INTO NETWORK_LOCKED (PROJECT_USERNAME, PROJECT_FRAMEWORK) VALUES ('OTHER', 'FW1')")
+                 My.MySettings.Default.User_VIEWER = True
+                 Click(main, "UsersLoggedButton_Click")
+                 form = My.MyProject.Forms.CavplusAccountLogged
+                 Answers.Enqueue(DialogResult.Yes)
+                 form.DeleteAllDataToolStripMenuItem.PerformClick()
+                 Pump()
+                 Assert.Equal({admin, "OTHER"}, Rows(db, "SELECT PROJECT_USERNAME FROM NETWORK_LOCKED ORDER BY ID"))
              End Sub)
     End Sub
 

@@ -186,4 +186,30 @@ Public Class MainWindowTests
              End Sub)
     End Sub
 
+    ' A user limited to some jobs sees in the job list only those their list names, not one whose name is part of a listed one.
+    <Fact>
+    Public Sub JobList_LimitedUserSeesOnlyTheJobsNamedForThem()
+        OnUi(Sub()
+                 Dim main = OpenMainWindow()
+                 Dim s = My.MySettings.Default
+                 Dim folder = s.User_MYDOCUMENT_FOLDER & "/Jobs"
+                 Directory.CreateDirectory(folder)
+                 For Each job In {"APlant.cavdb", "Plant.cavdb", "Other.cavdb"}
+                     CavplusE_db.Db_Management.CreateDB(folder, job)
+                 Next
+                 s.CavplusE_Solvanex_Job_Path = folder
+                 s.USER_LIMITED_PROJECT = True
+                 s.User_PROJECT_ACCESSIBLE = "APlant.cavdb; Other.cavdb"
+                 Try
+                     Dim jobs = My.MyProject.Forms.CavplusSelectJob
+                     jobs.MdiParent = main
+                     jobs.Show()
+                     Pump()
+                     Assert.Equal({"APlant.cavdb", "Other.cavdb"}, Enumerable.Range(0, jobs.C1List1.Rows.Count).Select(Function(r) jobs.C1List1.Columns(0).CellText(r)).Where(Function(j) Not String.IsNullOrEmpty(j)).OrderBy(Function(j) j).ToArray())
+                 Finally
+                     s.CavplusE_Solvanex_Job_Path = "" : s.USER_LIMITED_PROJECT = False : s.User_PROJECT_ACCESSIBLE = Nothing
+                 End Try
+             End Sub)
+    End Sub
+
 End Class

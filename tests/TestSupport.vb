@@ -121,7 +121,7 @@ Public Module TestSupport
         End If
         Using connection As New SQLiteConnection(s.LorsaNor_StrConn)
             connection.Open()
-            Dim adapter As New SQLiteDataAdapter("SELECT * FROM USERS WHERE USERNAME LIKE @USERNAME AND PASSWORD LIKE @PASSWORD;", connection)
+            Dim adapter As New SQLiteDataAdapter("SELECT * FROM USERS WHERE USERNAME = @USERNAME AND PASSWORD = @PASSWORD;", connection)
             adapter.SelectCommand.Parameters.AddWithValue("@USERNAME", Crypto_Management.Encrypt(user, s.CavplusE_CryptoKEY))
             adapter.SelectCommand.Parameters.AddWithValue("@PASSWORD", Crypto_Management.Encrypt(password, s.CavplusE_CryptoKEY))
             Dim users As New DataTable

@@ -173,6 +173,7 @@ Public Class CavplusAccountLogged
                 AddNewButton.Enabled = False
                 DeleteButton.Enabled = False
                 DeleteFilterdDataToolStripMenuItem.Enabled = False
+                DeleteAllDataToolStripMenuItem.Enabled = False
             Else
                 C1TrueDBGrid1.AllowAddNew = True
                 C1TrueDBGrid1.AllowDelete = True
@@ -805,9 +806,9 @@ Public Class CavplusAccountLogged
     ''' rows or fails. The result has no declared type, so callers get Object.
     ''' </summary>
     Public Function CheckTimeStamp(ByVal CE_Sub_QRYString As String)
+        Dim CE_myConnStringDb As New SQLiteConnection
         Try
 
-            Dim CE_myConnStringDb As New SQLiteConnection
             CE_myConnStringDb.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             CE_myConnStringDb.Open()
 
@@ -833,6 +834,7 @@ Public Class CavplusAccountLogged
             CheckTimeStamp = Nothing
 
         Finally
+            CE_myConnStringDb.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Function

@@ -129,7 +129,7 @@ Public Class CavplusLogin
             connection = New SQLiteConnection(My.Settings.LorsaNor_StrConn)
             connection.Open()
 
-            Dim CE_Query As String = "SELECT * FROM USERS WHERE USERNAME LIKE @USERNAME AND PASSWORD LIKE @PASSWORD;"
+            Dim CE_Query As String = "SELECT * FROM USERS WHERE USERNAME = @USERNAME AND PASSWORD = @PASSWORD;"
 
             Dim CE_Dataset As New DataSet
             Dim CE_Dataadapter As SQLiteDataAdapter = New SQLiteDataAdapter(CE_Query, connection)

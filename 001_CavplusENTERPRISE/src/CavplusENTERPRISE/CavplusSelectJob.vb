@@ -68,15 +68,14 @@ Public Class CavplusSelectJob
                     Else
                         If Not String.IsNullOrEmpty(SearchBox.Text) Then
                             If UCase((My.Computer.FileSystem.GetName(foundFile) & ";" & JobDate).ToString).Contains(UCase(SearchBox.Text)) Then
-                                ' The access check is a substring search, so a file name counts as
-                                ' accessible when it appears anywhere in the
-                                ' User_PROJECT_ACCESSIBLE text.
-                                If My.Settings.User_PROJECT_ACCESSIBLE.IndexOf(My.Computer.FileSystem.GetName(foundFile)) <> -1 Then
+                                ' A file name counts as accessible when it is one of the ";"-separated
+                                ' names in User_PROJECT_ACCESSIBLE.
+                                If Array.IndexOf(Array.ConvertAll(My.Settings.User_PROJECT_ACCESSIBLE.Split(";"c), Function(j) j.Trim()), My.Computer.FileSystem.GetName(foundFile)) <> -1 Then
                                     C1List1.AddItem(My.Computer.FileSystem.GetName(foundFile) & ";" & JobDate)
                                 End If
                             End If
                         Else
-                            If My.Settings.User_PROJECT_ACCESSIBLE.IndexOf(My.Computer.FileSystem.GetName(foundFile)) <> -1 Then
+                            If Array.IndexOf(Array.ConvertAll(My.Settings.User_PROJECT_ACCESSIBLE.Split(";"c), Function(j) j.Trim()), My.Computer.FileSystem.GetName(foundFile)) <> -1 Then
                                 C1List1.AddItem(My.Computer.FileSystem.GetName(foundFile) & ";" & JobDate)
                             End If
                         End If

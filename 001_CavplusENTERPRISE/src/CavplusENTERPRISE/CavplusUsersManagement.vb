@@ -644,8 +644,8 @@ Public Class CavplusUsersManagement
     End Function
 
     Private Function CheckTimeStamp(ByVal CE_Sub_QRYString As String, ByVal CE_Sub_ID As String) As Object
+        Dim SqliteConnect As SQLite.SQLiteConnection = New SQLite.SQLiteConnection()
         Try
-            Dim SqliteConnect As SQLite.SQLiteConnection = New SQLite.SQLiteConnection()
 
             SqliteConnect.ConnectionString = CE_dbUsers_StrConn
             SqliteConnect.Open()
@@ -675,6 +675,7 @@ Public Class CavplusUsersManagement
             Clipboard.SetText(ex.Message & vbNewLine & "Stack Trace: " & vbNewLine & ex.StackTrace)
             Return Nothing
         Finally
+            SqliteConnect.Dispose()
             Me.Cursor = Cursors.Default
         End Try
     End Function

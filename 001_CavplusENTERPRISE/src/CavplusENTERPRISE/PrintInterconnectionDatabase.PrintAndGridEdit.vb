@@ -9,8 +9,8 @@ Partial Public Class PrintInterconnectionDatabase
     ''' no rows come back or when any step throws.
     ''' </summary>
     Public Function CheckTimeStamp(ByVal CE_Sub_QRYString As String) As Object
+        Dim CE_Sub_sqlite_conn As New SQLiteConnection
         Try
-            Dim CE_Sub_sqlite_conn As New SQLiteConnection
 
             CE_Sub_sqlite_conn.ConnectionString = My.Settings.CavplusE_PrintDB_StrConn
 
@@ -48,6 +48,7 @@ Partial Public Class PrintInterconnectionDatabase
 
         Finally
 
+            CE_Sub_sqlite_conn.Dispose()
             ' The cursor is reset here even though this function never sets it.
             Me.Cursor = Cursors.Default
 

@@ -320,8 +320,8 @@ Partial Public Class ProjectCable
     Public Function CheckTimeStamp(ByVal CE_Sub_QRYString As String) As Object
         ' Returns ID_TIMESTAMP of the first row the query yields, or Nothing when there are no
         ' rows or on any error, after showing the error.
+        Dim SqliteTmp_Connection As New SQLite.SQLiteConnection
         Try
-            Dim SqliteTmp_Connection As New SQLite.SQLiteConnection
             SqliteTmp_Connection.ConnectionString = My.Settings.CavplusE_PrjDB_StrConn
             SqliteTmp_Connection.Open()     ' Open DB connection
             Dim SQLiteQueryString As String = CE_Sub_QRYString
@@ -341,6 +341,7 @@ Partial Public Class ProjectCable
             Clipboard.SetText((ex.Message + vbNewLine & "Stack Trace: " & vbNewLine & ex.StackTrace()))
             CheckTimeStamp = Nothing
         Finally
+            SqliteTmp_Connection.Dispose()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
 
