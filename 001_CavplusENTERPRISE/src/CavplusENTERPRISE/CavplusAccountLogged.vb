@@ -156,8 +156,8 @@ Public Class CavplusAccountLogged
 
     ''' <summary>
     ''' Non-administrators lose the SQL query panel, and viewers get a read-only grid. For other
-    ''' users only the grid flags are set back; the Add, Delete and Delete Filtered buttons keep
-    ''' whatever state they already have.
+    ''' users only the grid flags are set back; the Add, Delete, Delete Filtered and Delete All
+    ''' items keep whatever state they already have.
     ''' </summary>
     Private Sub Settings_USER()
         Try
